@@ -1,0 +1,129 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Ctl_Configure_DiscreteSignal_CR142_Lorrovex
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents tapsgrid As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblInputVoltage As System.Windows.Forms.Label
+    Friend WithEvents cboInputVoltage As System.Windows.Forms.ComboBox
+    Friend WithEvents lblNumTaps As System.Windows.Forms.Label
+    Friend WithEvents cboNumTaps As System.Windows.Forms.ComboBox
+    Friend WithEvents ChartDemand As Ctl_Chart_2D
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Ctl_Configure_DiscreteSignal_CR142_Lorrovex))
+        Me.tapsgrid = New C1.Win.C1FlexGrid.C1FlexGrid
+        Me.lblInputVoltage = New System.Windows.Forms.Label
+        Me.cboInputVoltage = New System.Windows.Forms.ComboBox
+        Me.lblNumTaps = New System.Windows.Forms.Label
+        Me.cboNumTaps = New System.Windows.Forms.ComboBox
+        Me.ChartDemand = New Controls_Configuration.Ctl_Chart_2D
+        CType(Me.tapsgrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'tapsgrid
+        '
+        Me.tapsgrid.AllowSorting = C1.Win.C1FlexGrid.AllowSortingEnum.None
+        Me.tapsgrid.ColumnInfo = resources.GetString("tapsgrid.ColumnInfo")
+        Me.tapsgrid.FocusRect = C1.Win.C1FlexGrid.FocusRectEnum.Heavy
+        Me.tapsgrid.Font = New System.Drawing.Font("Courier New", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.tapsgrid.KeyActionTab = C1.Win.C1FlexGrid.KeyActionEnum.MoveAcross
+        Me.tapsgrid.Location = New System.Drawing.Point(8, 60)
+        Me.tapsgrid.Name = "tapsgrid"
+        Me.tapsgrid.Rows.Count = 3
+        Me.tapsgrid.Rows.DefaultSize = 17
+        Me.tapsgrid.Size = New System.Drawing.Size(376, 84)
+        Me.tapsgrid.StyleInfo = resources.GetString("tapsgrid.StyleInfo")
+        Me.tapsgrid.TabIndex = 8
+        '
+        'lblInputVoltage
+        '
+        Me.lblInputVoltage.Location = New System.Drawing.Point(8, 8)
+        Me.lblInputVoltage.Name = "lblInputVoltage"
+        Me.lblInputVoltage.Size = New System.Drawing.Size(88, 14)
+        Me.lblInputVoltage.TabIndex = 66
+        Me.lblInputVoltage.Text = "Input Voltage"
+        '
+        'cboInputVoltage
+        '
+        Me.cboInputVoltage.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboInputVoltage.Enabled = False
+        Me.cboInputVoltage.Items.AddRange(New Object() {"Line Voltage", "24 V"})
+        Me.cboInputVoltage.Location = New System.Drawing.Point(104, 8)
+        Me.cboInputVoltage.Name = "cboInputVoltage"
+        Me.cboInputVoltage.Size = New System.Drawing.Size(132, 21)
+        Me.cboInputVoltage.TabIndex = 65
+        Me.cboInputVoltage.Visible = True
+        '
+        'lblNumTaps
+        '
+        Me.lblNumTaps.Location = New System.Drawing.Point(8, 40)
+        Me.lblNumTaps.Name = "lblNumTaps"
+        Me.lblNumTaps.Size = New System.Drawing.Size(88, 14)
+        Me.lblNumTaps.TabIndex = 68
+        Me.lblNumTaps.Text = "Num. Speeds"
+        '
+        'cboNumTaps
+        '
+        Me.cboNumTaps.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboNumTaps.Items.AddRange(New Object() {"1", "2", "3"})
+        Me.cboNumTaps.Location = New System.Drawing.Point(104, 32)
+        Me.cboNumTaps.Name = "cboNumTaps"
+        Me.cboNumTaps.Size = New System.Drawing.Size(132, 21)
+        Me.cboNumTaps.TabIndex = 67
+        '
+        'ChartDemand
+        '
+        Me.ChartDemand.ChartType = C1.Win.C1Chart.Chart2DTypeEnum.XYPlot
+        Me.ChartDemand.ControlPanelVisible = False
+        Me.ChartDemand.Inverted = False
+        Me.ChartDemand.LegendVisible = True
+        Me.ChartDemand.Location = New System.Drawing.Point(391, 4)
+        Me.ChartDemand.Name = "ChartDemand"
+        Me.ChartDemand.Size = New System.Drawing.Size(315, 268)
+        Me.ChartDemand.TabIndex = 79
+        Me.ChartDemand.Title = "Demand"
+        Me.ChartDemand.TitleVisible = False
+        Me.ChartDemand.Use3D = False
+        Me.ChartDemand.XAxisLabelRotation = 0
+        Me.ChartDemand.XAxisLabelsStyle = C1.Win.C1Chart.TickLabelsEnum.NextToAxis
+        Me.ChartDemand.XAxisTickMajorStyle = C1.Win.C1Chart.TickMarksEnum.Outside
+        Me.ChartDemand.XAxisTickMinorStyle = C1.Win.C1Chart.TickMarksEnum.Outside
+        Me.ChartDemand.XAxisTitle = "Programmed Speed"
+        Me.ChartDemand.YAxisLabelRotation = 0
+        Me.ChartDemand.YAxisLabelsStyle = C1.Win.C1Chart.TickLabelsEnum.NextToAxis
+        Me.ChartDemand.YAxisTickMajorStyle = C1.Win.C1Chart.TickMarksEnum.Outside
+        Me.ChartDemand.YAxisTickMinorStyle = C1.Win.C1Chart.TickMarksEnum.Outside
+        Me.ChartDemand.YAxisTitle = "Speed (RPM)"
+        '
+        'Ctl_Configure_DiscreteSignal_CR142_Lorrovex
+        '
+        Me.Controls.Add(Me.ChartDemand)
+        Me.Controls.Add(Me.lblNumTaps)
+        Me.Controls.Add(Me.cboNumTaps)
+        Me.Controls.Add(Me.lblInputVoltage)
+        Me.Controls.Add(Me.cboInputVoltage)
+        Me.Controls.Add(Me.tapsgrid)
+        Me.Name = "Ctl_Configure_DiscreteSignal_CR142_Lorrovex"
+        Me.Size = New System.Drawing.Size(713, 277)
+        CType(Me.tapsgrid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,136 @@
+Imports ECM_Toolbox_Application
+Imports ECM_Toolbox_Application.ECMApplication
+Imports ECM_Objects.UserMemory
+Public Module Globals
+    ' Application singleton instance
+    Public App As ECMApplication
+
+    ' Application main form
+    Public MainForm As frmMain
+
+    ' Help file
+    Public Const HelpFile As String = "ECM_Help.chm"
+
+
+    ' This module will contain the general settings that require public access
+    Public DirtyFlagAirFlow As Boolean = False
+    Public DirtyFlagMacros As Boolean = False
+
+    ' Log
+    Public IOLog As frmIOLogger = New frmIOLogger
+
+    ' Password
+    Public SuperUserPassword As String = "<SUPERUSER_PASSWORD>"
+
+    ''' <summary>
+    ''' Keyed by product. Each Get function below copies these entries into a new table, so an empty
+    ''' dictionary gives empty tables.
+    ''' </summary>
+    Public dicCustomerLicense As Dictionary(Of ProductTypes, LicenseOptions) = New Dictionary(Of ProductTypes, LicenseOptions)
+
+    Public ReadOnly Property Settings As My.MySettings
+        Get
+            Return ECMApplication.Settings
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' This is a value type, so reading an entry yields a copy and changing a flag means storing
+    ''' the whole struct back under its key.
+    ''' </summary>
+    Public Structure LicenseOptions
+        Public ProductFriendlyName As String
+        Public AllowApplicationAndProgramFunctions As Boolean
+        Public AllowGroupAndMacroFunctions As Boolean
+        Public AllowVirtualDevUnit As Boolean
+        Public AllowPWMFunctions As Boolean
+        Public AllowPWMConstantSpeedFunctions As Boolean
+        Public AllowAirflowFunctions As Boolean
+        Public AllowProgramVSpd As Boolean
+        Public AllowHiLimitOscillation As Boolean
+        Public AllowHighSpeed As Boolean
+        Public AllowPropFunctions As Boolean
+        Public AllowEVRALIXFunctions As Boolean
+    End Structure
+
+    Public Function GetProductFriendlyNames() As Dictionary(Of ProductTypes, String)
+        Dim dicTemp As New Dictionary(Of ProductTypes, String)
+        For Each key As ProductTypes In dicCustomerLicense.Keys
+            dicTemp.Add(key, dicCustomerLicense(key).ProductFriendlyName)
+        Next
+        Return dicTemp
+    End Function
+
+    Public Function GetAllowApplicationAndProgramFunctions() As Dictionary(Of ProductTypes, Boolean)
+        Dim dicTemp As New Dictionary(Of ProductTypes, Boolean)
+        For Each key As ProductTypes In dicCustomerLicense.Keys
+            dicTemp.Add(key, dicCustomerLicense(key).AllowApplicationAndProgramFunctions)
+        Next
+        Return dicTemp
+    End Function
+
+    Public Function GetAllowGroupAndMacroFunctions() As Dictionary(Of ProductTypes, Boolean)
+        Dim dicTemp As New Dictionary(Of ProductTypes, Boolean)
+        For Each key As ProductTypes In dicCustomerLicense.Keys
+            dicTemp.Add(key, dicCustomerLicense(key).AllowGroupAndMacroFunctions)
+        Next
+        Return dicTemp
+    End Function
+
+
+    ''' <summary>
+    ''' Both All_OutdoorPremium and LCDiagnostics must be keys, or the Item lookups below throw
+    ''' KeyNotFoundException.
+    ''' </summary>
+    Public Function GetAllowPWMFunctions() As Dictionary(Of ProductTypes, Boolean)
+        Dim dicTemp As New Dictionary(Of ProductTypes, Boolean)
+        For Each key As ProductTypes In dicCustomerLicense.Keys
+            dicTemp.Add(key, dicCustomerLicense(key).AllowPWMFunctions)
+        Next
+        'temp overrides below
+        If dicTemp.Item(ProductTypes.All_OutdoorPremium) = True Then
+            ' A licensed outdoor product loses this permission and LCDiagnostics gains it. If the
+            ' outdoor product is not licensed, both keep their licence values.
+            dicTemp.Item(ProductTypes.All_OutdoorPremium) = False
+            If dicTemp.Item(ProductTypes.LCDiagnostics) = False Then
+                dicTemp.Item(ProductTypes.LCDiagnostics) = True
+            End If
+        End If
+        Return dicTemp
+    End Function
+
+    ''' <summary>
+    ''' Same override and key requirement as GetAllowPWMFunctions.
+    ''' </summary>
+    Public Function GetAllowVirtualDevUnit() As Dictionary(Of ProductTypes, Boolean)
+        Dim dicTemp As New Dictionary(Of ProductTypes, Boolean)
+        For Each key As ProductTypes In dicCustomerLicense.Keys
+            dicTemp.Add(key, dicCustomerLicense(key).AllowVirtualDevUnit)
+        Next
+        'temp overrides below
+        If dicTemp.Item(ProductTypes.All_OutdoorPremium) = True Then
+            dicTemp.Item(ProductTypes.All_OutdoorPremium) = False
+            If dicTemp.Item(ProductTypes.LCDiagnostics) = False Then
+                dicTemp.Item(ProductTypes.LCDiagnostics) = True
+            End If
+        End If
+        Return dicTemp
+    End Function
+
+    ''' <summary>
+    ''' The parameter hides the module field of the same name. Only True entries are counted, so
+    ''' {True, False, True} gives 2 and an empty table gives 0.
+    ''' </summary>
+    Public ReadOnly Property NumberOfMotors(ByVal dicCustomerLicense As Dictionary(Of ProductTypes, Boolean)) As Integer
+        Get
+            Dim intCount As Integer = 0
+            For Each key As ProductTypes In dicCustomerLicense.Keys
+                If dicCustomerLicense.Item(key) = True Then
+                    intCount += 1
+                End If
+            Next
+            Return intCount
+        End Get
+    End Property
+
+End Module

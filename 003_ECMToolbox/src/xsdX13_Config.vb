@@ -1,0 +1,4 @@
+Imports ECM_Objects
+
+Partial Class xsdX13_Config
+End Class

@@ -1,0 +1,12 @@
+Imports ECM_Objects
+Imports System.Drawing
+Imports C1.WPF.C1Chart
+Imports System.Windows.Controls.DataVisualization.Charting
+
+''' <summary>
+''' Only two regulation modes; other RegMode values have no member here.
+''' </summary>
+Public Enum ECM142RRegMode
+    Reg100 = UserMemory.RegMode.Regulated
+    Reg95 = UserMemory.RegMode.Reg_95_25HP
+End Enum

@@ -1,0 +1,8 @@
+Imports ECM_Objects
+''' <summary>
+''' Only two regulation modes; other RegMode values have no member here.
+''' </summary>
+Public Enum ECMCR59LorrovexRegMode
+    Reg100 = UserMemory.RegMode.Regulated
+    Reg50 = UserMemory.RegMode.Reg_50_25HP
+End Enum

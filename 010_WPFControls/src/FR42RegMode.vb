@@ -1,0 +1,7 @@
+Imports ECM_Objects
+''' <summary>
+''' Single member; any other RegMode value has no name in this enum.
+''' </summary>
+Public Enum FR42RegMode
+    Reg100 = UserMemory.RegMode.Regulated
+End Enum
