@@ -1,0 +1,34 @@
+Imports System.Threading
+Imports Controls_UIObjects
+
+Public Class CFNumericControlTests
+    <Fact>
+    Public Sub AValueTypedInIsReportedOnceByTheTimer()
+        Using ctl As New CFNumericControl()
+            Dim reported As New List(Of Double)
+            AddHandler ctl.ValueChanged, Sub(v)
+                                              SyncLock reported
+                                                  reported.Add(v)
+                                              End SyncLock
+                                          End Sub
+            ctl.ReportingInterval = 100
+            ctl.Value = 42
+            Thread.Sleep(600)
+            SyncLock reported
+                Assert.Equal(New Double() {42}, reported.ToArray())
+            End SyncLock
+            Assert.Equal(42.0, ctl.CurrentValue)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AValueOutsideTheRangeIsIgnored()
+        Using ctl As New CFNumericControl()
+            ctl.Value = 42
+            ctl.Value = 150
+            Assert.Equal(42.0, ctl.Value)
+            ctl.MaxValue = 30
+            Assert.Equal(30.0, ctl.Value)
+        End Using
+    End Sub
+End Class
