@@ -207,6 +207,11 @@ Public Class dlg23ImportMacroGen
         Me.DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
+    Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Hidden, not closed, so the caller reads the answers from the properties.
+        Me.DialogResult = DialogResult.OK
+        Me.Hide()
+    End Sub
 
     Private Sub cboTstatMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboTstatMode.SelectedIndexChanged
         p_TstatMode = GetTstatModeOptionFromString(CStr(cboTstatMode.SelectedItem))

@@ -641,6 +641,16 @@ Partial Public Class frmAirflowCalc
         DirtyFlagAirFlow = True
     End Sub
 
+    Private Sub txtMaxAirflow_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxAirflow.Validating
+        ' Later code reads the value with Short.Parse, so it must be a whole number above 0 that fits a Short.
+        Dim maxAirflow As Short
+        If Not Short.TryParse(txtMaxAirflow.Text, maxAirflow) OrElse maxAirflow <= 0 Then
+            e.Cancel = True
+            txtMaxAirflow.Select(0, txtMaxAirflow.Text.Length)
+            ErrorProvider1.SetError(txtMaxAirflow, "The Max Airflow value is invalid.  Please provide a valid value.")
+        End If
+    End Sub
+
     Private Sub txtMaxAirflow_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMaxAirflow.Validated
         ' Max airflow is kept in reference units, so the session does not depend on display units.
         _afUnitConverter.MaxValue = _afUnitConverter.Convert(Double.Parse(txtMaxAirflow.Text), AirflowUnits, _afUnitConverter.RefUnits)

@@ -389,4 +389,11 @@ Public Class frmMotorControlDiscX13
 
     End Sub
 
+    Private Sub mnuLogLevel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuInfoOnly.Click, mnuInfoAndComm.Click, mnuInfoCommAndPolling.Click
+        ' The three log levels exclude each other, as on frmMacros.
+        mnuInfoOnly.Checked = sender Is mnuInfoOnly
+        mnuInfoAndComm.Checked = sender Is mnuInfoAndComm
+        mnuInfoCommAndPolling.Checked = sender Is mnuInfoCommAndPolling
+    End Sub
+
 End Class

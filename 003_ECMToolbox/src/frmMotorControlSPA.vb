@@ -83,6 +83,24 @@ Public Class frmMotorControlSPA
         Me.txtComLog.Log(Type, Msg)
     End Sub
 
+    Private Sub txtAvailableMotors_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+        ' UpdateMotorsList reads the number of motors to find as a Short.
+        Dim count As Short
+        If Not Short.TryParse(txtAvailableMotors.Text, count) OrElse count < 1 Then
+            e.Cancel = True
+            txtAvailableMotors.Select(0, txtAvailableMotors.Text.Length)
+            MessageBox.Show("The number of motors must be a whole number of at least 1.", "Available Motors", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    Private Sub mnuLogLevel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuInfoOnly.Click, mnuInfoAndComm.Click, mnuInfoCommAndPolling.Click
+        ' The three log levels exclude each other, as on frmMacros.
+        mnuInfoOnly.Checked = sender Is mnuInfoOnly
+        mnuInfoAndComm.Checked = sender Is mnuInfoAndComm
+        mnuInfoCommAndPolling.Checked = sender Is mnuInfoCommAndPolling
+        If mtrController IsNot Nothing Then mtrController.ReportPollingStatusMessages = mnuInfoCommAndPolling.Checked
+    End Sub
+
 
     ''' <summary>
     ''' Picks the macros named "aquakom" and "meta", case-insensitively, from the protocol files for
