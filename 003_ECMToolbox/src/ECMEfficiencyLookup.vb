@@ -200,6 +200,7 @@ Partial Public Class ECMEfficiencyLookup
     End Sub
 
     Private definedtorques() As Double
+    Private definedTorquesFilter As String
 
     Private Sub PopulateDefinedTorques()
         Dim dv As New DataView(dtEff)
@@ -220,6 +221,7 @@ Partial Public Class ECMEfficiencyLookup
         l_search = "Volts = '" & [Enum].GetName(GetType(MotorVoltageRatingOptions), l_MotorVoltageRating) & "'"
         sfilter = sfilter + l_search
 
+        definedTorquesFilter = sfilter
         dv.RowFilter = sfilter
         ' Rows come back in ascending TqPct order. The loop below drops repeated torques, so
         ' definedtorques holds each torque once.
@@ -275,6 +277,57 @@ Partial Public Class ECMEfficiencyLookup
         Efficiency
         TorqueOzFt
     End Enum
+
+    ''' <summary>
+    ''' Until the control rev and type have resolved, or when no reference points are found, the
+    ''' last value found is reported again.
+    ''' </summary>
+    Public Function LookupEfficiency(ByVal MotorTorquePct As Double, ByVal MotorRPM As Double) As Double
+        If controlRevInitialized And controlTypeInitialized Then
+            Dim eff As Double = QueryAndInterpolateEfficiency(MotorTorquePct, MotorRPM)
+            If eff <> 0 Then l_LastReportedEfficiency = eff
+        End If
+        Return l_LastReportedEfficiency
+    End Function
+
+    Public Function LookupTqOzFt(ByVal MotorTorquePct As Double, ByVal MotorRPM As Double) As Double
+        If controlRevInitialized And controlTypeInitialized Then
+            Dim tq As Double = QueryAndInterpolateTqOzFt(MotorTorquePct, MotorRPM)
+            If tq <> 0 Then l_LastReportedTqOzFt = tq
+        End If
+        Return l_LastReportedTqOzFt
+    End Function
+
+    ''' <summary>
+    ''' Sets MtrPt and, as RefPt1 and RefPt2, the two defined torques next to it (the lowest or
+    ''' highest pair when it lies outside them), each read at the defined speed nearest the motor's.
+    ''' </summary>
+    Private Function PrepReferencePoints(ByVal MotorTorquePct As Double, ByVal MotorRPM As Double) As Boolean
+        If definedtorques Is Nothing OrElse definedtorques.Length < 2 Then Return False
+        MtrPt.TorquePct = MotorTorquePct
+        MtrPt.RPM = MotorRPM
+        Dim i As Integer = 1
+        Do While i < definedtorques.GetUpperBound(0) AndAlso definedtorques(i) < MotorTorquePct
+            i += 1
+        Loop
+        Return ReadReferencePoint(definedtorques(i - 1), MotorRPM, RefPt1) AndAlso ReadReferencePoint(definedtorques(i), MotorRPM, RefPt2)
+    End Function
+
+    Private Function ReadReferencePoint(ByVal TorquePct As Double, ByVal MotorRPM As Double, ByRef RefPt As MotorOperatingPointStruc) As Boolean
+        Dim dv As New DataView(dtEff)
+        dv.RowFilter = definedTorquesFilter & " And TqPct = " & TorquePct.ToString(Globalization.CultureInfo.InvariantCulture)
+        Dim nearest As DataRowView = Nothing
+        For Each row As DataRowView In dv
+            If nearest Is Nothing OrElse Math.Abs(CDbl(row("RPM")) - MotorRPM) < Math.Abs(CDbl(nearest("RPM")) - MotorRPM) Then nearest = row
+        Next
+        dv.Dispose()
+        If nearest Is Nothing Then Return False
+        RefPt.TorquePct = TorquePct
+        RefPt.RPM = CDbl(nearest("RPM"))
+        RefPt.Efficiency = CDbl(nearest("Eff"))
+        RefPt.TorqueOzFt = CDbl(nearest("TqOzFt"))
+        Return True
+    End Function
 
     Private Function QueryAndInterpolateEfficiency(ByVal MotorTorquePct As Double, ByVal MotorRPM As Double) As Double
         ' Returns 0 when PrepReferencePoints reports False.

@@ -17,6 +17,109 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Construction"
+    ''' <summary>
+    ''' Builds what the licence allows: the Airflow, Apps/Pgms and Grps/Macs list-bar groups with
+    ''' their File menus, then the Tools group and the saved shortcuts. The item keys are the Case
+    ''' labels of vlbMainToolbar_ItemClicked.
+    ''' </summary>
+    Private Sub LoadFeatures()
+        InitializeToolbar()
+        SetBackgroundImage()
+
+        If App.AllowAirflowFunctions Then
+            AddToolbarGroup("Airflow", _
+                New ListBarControl.VSNetListBarItem("New Session", 0, "", "", "NewAFSession"), _
+                New ListBarControl.VSNetListBarItem("Open Session", 1, "", "", "OpenAFSession"), _
+                New ListBarControl.VSNetListBarItem("Save Session", 2, "", "", "SaveAFSession"), _
+                New ListBarControl.VSNetListBarItem("Mail Session File to ECM Eng. Team", 3, "", "", "MailAFSession"))
+            mnuFileAirflow.Visible = True
+        End If
+
+        If App.AllowApplicationAndProgramFunctions Then
+            mnuFileAppPgm.MenuItems.AddRange(New MenuItem() {mnuFileAppPgmNew, mnuFileAppPgmOpen, mnuFileAppPgmSave, mnu_FileAppPgmSaveAs, _
+                mnuFileAppPgmCopy, mnuFileAppPgmDelete, mnuFileAppPgmImport2P3, mnuFileAppPgmBatchImport2P3, mnuFileAppPgmBatchImportX13, _
+                mnuFileAppPgmSaveLegacy2P3, MenuSeparator17, mnuFileAppPgmMail, MenuSeparator19, mnuFileAppPgmRead, mnuFileAppPgmWrite})
+            AddToolbarGroup("Apps/Pgms", _
+                New ListBarControl.VSNetListBarItem("New Application", 4, "", "", "NewAPApp"), _
+                New ListBarControl.VSNetListBarItem("Open Program", 5, "", "", "OpenAPPgm"), _
+                New ListBarControl.VSNetListBarItem("Save Program", 8, "", "", "SaveAPPgm"), _
+                New ListBarControl.VSNetListBarItem("Save As", 8, "", "", "SaveAPPgmAs"), _
+                New ListBarControl.VSNetListBarItem("Copy Application", 9, "", "", "CopyAPApp"), _
+                New ListBarControl.VSNetListBarItem("Delete Application", 10, "", "", "DeleteAPApp"), _
+                New ListBarControl.VSNetListBarItem("Mail Application File to ECM Eng. Team", 3, "", "", "MailAPApp"), _
+                New ListBarControl.VSNetListBarItem("Read From Motor", 12, "", "", "ReadAPMotor"), _
+                New ListBarControl.VSNetListBarItem("Write To Motor", 12, "", "", "WriteAPMotor"))
+            mnuFileAppPgm.Visible = True
+        End If
+
+        If App.AllowGroupAndMacroFunctions Then
+            AddToolbarGroup("Grps/Macs", _
+                New ListBarControl.VSNetListBarItem("Open Editor and Performance Monitor", 1, "", "", "OpenGMEditor"), _
+                New ListBarControl.VSNetListBarItem("Generate Macro from ECM 2.3 Motor Program", 4, "", "", "GenerateGMFile"), _
+                New ListBarControl.VSNetListBarItem("Mail File(s) to ECM Eng. Team", 3, "", "", "MailGMApp"))
+            mnuFileGroup.Visible = True
+        End If
+
+        LoadToolFeatures()
+        LoadToolbarShortcuts()
+    End Sub
+
+    ''' <summary>
+    ''' The caption is the key, as the welcome dispatch and MdiChildActivate look the groups up.
+    ''' </summary>
+    Private Sub AddToolbarGroup(ByVal key As String, ByVal ParamArray items() As ListBarControl.VSNetListBarItem)
+        Dim group As New ListBarControl.VSNetListBarGroup(key, items)
+        group.Key = key
+        vlbMainToolbar.Groups.Add(group)
+    End Sub
+
+    ''' <summary>
+    ''' A "Ready" panel, a panel that springs to fill the rest, and the progress bar (0 to 100) that
+    ''' UpdateStatusBarProgress and ResetStatusBarProgress move.
+    ''' </summary>
+    Private Sub InitializeStatusBar()
+        StatusBar = New Controls_UIObjects.ProgressStatus
+        Dim panel1, panel2 As New System.Windows.Forms.StatusBarPanel()
+        panel1.Text = "Ready"
+        panel1.Width = 100
+        panel2.AutoSize = System.Windows.Forms.StatusBarPanelAutoSize.Spring
+        With StatusBar
+            .Panels.Add(panel1)
+            .Panels.Add(panel2)
+            .ShowPanels = True
+            .setProgressBar = 1
+            .progressBar.Minimum = 0
+            .progressBar.Maximum = 100
+        End With
+        Me.Controls.Add(StatusBar)
+    End Sub
+
+    Private Sub UpdateStatusBarProgress(ByVal percent As Integer)
+        If StatusBar IsNot Nothing Then StatusBar.progressBar.Value = percent
+    End Sub
+
+    Private Sub ResetStatusBarProgress()
+        If StatusBar IsNot Nothing Then StatusBar.progressBar.Value = 0
+    End Sub
+
+    ''' <summary>
+    ''' The main window drives no motor itself; whatever motor the port still drives is stopped, as
+    ''' the X13 controller stops its motor before it lets the port go.
+    ''' </summary>
+    Private Sub StopMotor()
+        If App Is Nothing OrElse App.ComPort Is Nothing OrElse Not App.ComPort.Connected Then Exit Sub
+        With App.ComPort
+            .StopMotor(True) : .Disconnect(False)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Two or more of the flags set lets the user choose the product type.
+    ''' </summary>
+    Private Function CheckIf2Of9AreTrue(ByVal ParamArray flags() As Boolean) As Boolean
+        Return flags.Count(Function(flag) flag) >= 2
+    End Function
+
     Private Sub LoadToolFeatures()
         Dim newItems() As vbAccelerator.Components.ListBarControl.VSNetListBarItem = {New vbAccelerator.Components.ListBarControl.VSNetListBarItem, _
                                                                                       New vbAccelerator.Components.ListBarControl.VSNetListBarItem, _
