@@ -14,7 +14,6 @@ Partial Public Class frmAirflowCalc
 
 #Region " PROPERTIES "
 
-    Public Property Session As ECM_Objects.ZALVOLOR.Airflow.Session
 
 #End Region
 

@@ -390,6 +390,14 @@ Partial Public Class frmAirflowCalc
         Return True
     End Function
 
+    ''' <summary>
+    ''' Fits both constant sets to the step's measured points; the fit gives each point its
+    ''' calculated counterpart and regression error, which the grid then shows.
+    ''' </summary>
+    Private Sub AnalyzeDataPoints(ByVal DisplayWarnings As Boolean)
+        RunOpt(Optimization.CalculationModeOptions.CalculateBothConstants, True, DisplayWarnings)
+    End Sub
+
     Private Sub RunOpt(Mode As Optimization.CalculationModeOptions, Optional ValidatePoints As Boolean = True, Optional ByRef DisplayWarnings As Boolean = True)
         ' When validation fails, nothing is calculated and the manual-run flag is cleared.
         If ValidatePoints AndAlso Not InputsReadyForMathOptimization() Then blnRunManual = False : Exit Sub

@@ -20,8 +20,6 @@ Partial Public Class frmMacros
     Inherits System.Windows.Forms.Form
 
     'Characterized Import Sheet Variables
-    Dim FullDemand As Double  'The full airflow/torque demand is the most recent demand because demands are cumulative
-    Dim MostRecentDemand As Double  'This is not always the full demand.  However, when commands are re-ordered, the most recent demand is the one used for RPM/Percent calculations.
     'Converted Import Sheet Variables
 
 #Region "SaveMacroTextile"

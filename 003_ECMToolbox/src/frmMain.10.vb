@@ -12,7 +12,7 @@ Partial Public Class frmMain
     ''' Its UTF-8 bytes are the byte argument when hashing the password. Every call to the
     ''' dealer service uses the same password hash.
     ''' </summary>
-    Private Const SLT2 As String = "FentaFen"
+    Private Const WS_SLT As String = "FentaFen"
 
 
     ''' <summary>
@@ -291,7 +291,7 @@ Partial Public Class frmMain
             ' upper-cased OEM to reach the same account.
             acct = ComputeHash(WS_Acct & OEM.ToUpper, "MD5", System.Text.Encoding.UTF8.GetBytes(OEM.ToUpper))
             ' Independent of OEM, so this value is the same for every upload.
-            pwd = ComputeHash(WS_Acct, "SHA1", System.Text.Encoding.UTF8.GetBytes(SLT2))
+            pwd = ComputeHash(WS_Acct, "SHA1", System.Text.Encoding.UTF8.GetBytes(WS_SLT))
 
             blnFileUploaded = WS.LoadFile(WS_Acct, acct, pwd, app.Customer.ToUpper, ECMApp)
         Next
@@ -322,7 +322,7 @@ Partial Public Class frmMain
                 ' Same derivation as in the first pass. The values change only when OEM
                 ' changes, which happens at most once in this loop.
                 acct = ComputeHash(WS_Acct & OEM.ToUpper, "MD5", System.Text.Encoding.UTF8.GetBytes(OEM.ToUpper))
-                pwd = ComputeHash(WS_Acct, "SHA1", System.Text.Encoding.UTF8.GetBytes(SLT2))
+                pwd = ComputeHash(WS_Acct, "SHA1", System.Text.Encoding.UTF8.GetBytes(WS_SLT))
 
                 'send to web service here 
                 blnFileUploaded = WS.LoadFile(WS_Acct, acct, pwd, OEM.ToUpper, fileName, strTextFileContents)
@@ -343,7 +343,7 @@ Partial Public Class frmMain
         Dim WS As New ECM_Proxy.FileOperationsProxy
         Dim FileList As String = String.Empty
         Dim acct = ComputeHash(WS_Acct & OEM, "MD5", System.Text.Encoding.UTF8.GetBytes(OEM))
-        Dim pwd As String = ComputeHash(WS_Acct, "SHA1", System.Text.Encoding.UTF8.GetBytes(SLT2))
+        Dim pwd As String = ComputeHash(WS_Acct, "SHA1", System.Text.Encoding.UTF8.GetBytes(WS_SLT))
 
         ' The list is returned only when GetFilesList reports True.
         If WS.GetFilesList(WS_Acct, acct, pwd, OEM, FileList) Then

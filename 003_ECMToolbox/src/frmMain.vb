@@ -69,7 +69,8 @@ Partial Public Class frmMain
 #Region " Member Variables "
 
     Private HF As String
-    Private SettingsWindow As WPF_Controls.wdwSettings
+    ' Held as Object: a field of a WPF type keeps the form from loading where WPF is absent (Mono).
+    Private SettingsWindow As Object
     Private m_BackgroundImage As Image
     Private m_ProductType As ProductTypes
 
