@@ -23,6 +23,8 @@ Partial Public Class frmMain
     ''' labels of vlbMainToolbar_ItemClicked.
     ''' </summary>
     Private Sub LoadFeatures()
+        ' The user's shortcuts are kept, and saved on close, among the user's documents.
+        toolbarShortcutFilePath = System.IO.Path.Combine(ECM_Objects.Globals.DocumentPath, shortcutDataFilename)
         InitializeToolbar()
         SetBackgroundImage()
 
