@@ -1,0 +1,102 @@
+Imports System.Configuration
+Imports ECM_Toolbox_Application
+Imports EcmMath.ZALVOLOR.Math
+
+Public Class SupportLibTests
+
+    ''' <summary>The two program settings the application object reads.</summary>
+    Private Class ProgramSettings
+        Inherits ApplicationSettingsBase
+
+        <UserScopedSetting(), DefaultSettingValue("1")>
+        Public Property COMMPORT As Integer
+            Get
+                Return CInt(Me("COMMPORT"))
+            End Get
+            Set(value As Integer)
+                Me("COMMPORT") = value
+            End Set
+        End Property
+
+        <UserScopedSetting(), DefaultSettingValue("")>
+        Public Property MODEL_COMPILER_VERSION As String
+            Get
+                Return CStr(Me("MODEL_COMPILER_VERSION"))
+            End Get
+            Set(value As String)
+                Me("MODEL_COMPILER_VERSION") = value
+            End Set
+        End Property
+    End Class
+
+    Private Shared Function NewApplication() As ECMApplication
+        ECMApplication.Settings = New ProgramSettings()
+        Return New ECMApplication()
+    End Function
+
+    <Fact>
+    Public Sub LogInfoAppendsTheLineToTheLogsFile()
+        Dim message As String = "support lib test " & Guid.NewGuid().ToString()
+        ECM_Logger.Log.Info(message, "Toolbox")
+        Dim text As String = File.ReadAllText(Path.Combine(ECM_Logger.Log.Folder, ECM_Logger.Log.FileName))
+        Assert.Contains("[Toolbox] " & message, text)
+    End Sub
+
+    <Fact>
+    Public Sub RoundToNearestHalfGivesTheNearestHalfTiesToEven()
+        Assert.Equal(&H3E00US, Half.GetBits(AirflowHelper.RoundToNearestHalf(1.5)))
+        Assert.Equal(&H3C00US, Half.GetBits(AirflowHelper.RoundToNearestHalf(1 + 2 ^ -11)))
+        Assert.Equal(&H3C02US, Half.GetBits(AirflowHelper.RoundToNearestHalf(1 + 3 * 2 ^ -11)))
+        Assert.Equal(&H1US, Half.GetBits(AirflowHelper.RoundToNearestHalf(2 ^ -24)))
+        Assert.Equal(&H7C00US, Half.GetBits(AirflowHelper.RoundToNearestHalf(70000)))
+        Assert.Equal(-65504.0, CDbl(-Half.MaxValue))
+    End Sub
+
+    <Fact>
+    Public Sub TorqueSpeedToAirflowInvertsAirflowToTorque()
+        Dim curve As New CurveConstants(2, 0.5, 0.000001, 2, 0, False, False)
+        ' At 1000 rpm the speed factor is 0.5 + 1e-6 * 1000^2 = 1.5, so half the airflow needs 0.25 * 1.5.
+        Assert.Equal(0.375, AirflowHelper.AirflowToTorque(1000, 0.5, curve), 9)
+        Assert.Equal(0.5, AirflowHelper.TorqueSpeedToAirflow(1000, 37.5, curve), 9)
+    End Sub
+
+    <Fact>
+    Public Sub StoredConstantsComeBackToTheHalfPrecisionAndTooLargeOnesFail()
+        Dim kF As Double = 65535 / 1200
+        Dim constants As Double() = {12.5, 0.02, 0.01, 0.001, 0.0001, 0.00001, 1.3}
+        Dim back As Double() = AirflowHelper.ConvertConstantsFromStorage(AirflowHelper.ConvertConstantsToStorage(constants, kF), kF)
+        For i As Integer = 0 To constants.Length - 1
+            Assert.InRange(back(i) / constants(i), 0.995, 1.005)
+        Next
+        Assert.Throws(Of OverflowException)(Sub() AirflowHelper.ConvertConstantsToStorage({10000000.0, 0, 0, 0, 0, 0, 0}, kF))
+    End Sub
+
+    <Fact>
+    Public Sub TheLicenceRefusesAndAllowsNothing()
+        Dim app As ECMApplication = NewApplication()
+        app.License.LicenseFileNotFound = False
+        Assert.True(app.LicenseFileNotFound)
+        Assert.False(app.UsageAllowed())
+        Assert.True(app.Expired)
+        Assert.False(app.AllowApplicationAndProgramFunctions_X13)
+    End Sub
+
+    <Fact>
+    Public Sub TheApplicationSavesAndReadsTheProgramSettings()
+        Dim app As ECMApplication = NewApplication()
+        DirectCast(ECMApplication.Settings, ProgramSettings).MODEL_COMPILER_VERSION = "7"
+        app.WriteCurrentConfigData()
+        Assert.Equal("7", New ProgramSettings().MODEL_COMPILER_VERSION)
+        Assert.Equal("7", app.SchemaVersion(0))
+    End Sub
+
+    <Fact>
+    Public Sub FullOutputTorqueFollowsHorsepowerAndWindingSpeed()
+        Dim app As ECMApplication = NewApplication()
+        Dim endura As ECM_Objects.UserMemory.ProductTypes = ECM_Objects.UserMemory.ProductTypes.Endura_Pro
+        Assert.Equal(40.0F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.HP_050_SP_NM, endura))
+        Assert.Equal(25.5F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.HP_050_2_SP_NM, endura))
+        Assert.Equal(0.0F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.None, endura))
+    End Sub
+
+End Class
