@@ -17,6 +17,10 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
         Protected Overrides Sub OnCreateMainForm()
+            ' Every part reads the program's own settings through the application object; the port
+            ' library takes the address of a device that answers over TCP from them too.
+            Global.ECM_Toolbox_Application.ECMApplication.Settings = My.Settings
+            Global.ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = My.Settings.COMMADDRESS
             Me.MainForm = Global.ECM_Toolbox.frmMain
         End Sub
     End Class

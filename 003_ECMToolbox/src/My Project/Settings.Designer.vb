@@ -315,6 +315,16 @@ Namespace My
             End Set
         End Property
 
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("")>
+        Public Property COMMADDRESS() As String
+            Get
+                Return CType(Me("COMMADDRESS"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("COMMADDRESS") = value
+            End Set
+        End Property
+
         <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("False")>
         Public Property LOG_SERIAL_TRAFFIC() As Boolean
             Get
