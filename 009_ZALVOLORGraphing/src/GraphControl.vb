@@ -35,7 +35,7 @@ Partial Public Class GraphControl
     Public Event OnAfterScaleChanged()
     Public Event OnPointsSelectedChanged(selectedPointKeys() As Object)
     Public Event OnPointRequestDelete(deletePointKeys() As Object)
-    Public Event OnPointWeightChange(pointKey As Object, weight As MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions)
+    Public Event OnPointWeightChange(pointKey As Object, weight As ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions)
     Public Event OnPointEnabledChanged(pointKey As Object, enabled As Boolean)
     Public Event OnCanvasMousePosition(x As Integer, y As Integer)
     Public Event OnMeasureLineCreated(line As MeasureLine)
@@ -1256,7 +1256,7 @@ Partial Public Class GraphControl
             For Each thisMeasureLine As MeasureLine In Me.m_MeasureLineCollection
                 ' A line just started by a mouse press has no end point until the mouse moves, and
                 ' is skipped until then.
-                If Not thisMeasureLine.EndPoint.Equals(System.Drawing.Point.Empty) Then
+                If Not thisMeasureLine.EndPoint.Equals(System.Drawing.PointF.Empty) Then
                     Dim startPt As System.Drawing.Point = GraphPointToCanvasPoint(thisMeasureLine.StartPoint)
                     Dim endPt As System.Drawing.Point = GraphPointToCanvasPoint(thisMeasureLine.EndPoint)
                     g.DrawLine(linePen, startPt, endPt)
@@ -2527,9 +2527,9 @@ Partial Public Class GraphControl
             ' A weight is checked only when every selected point that allows weights has that same
             ' weight.
             Me.mnuContextDisable.Checked = (consistentActivationStatus AndAlso activationStatus = 0)
-            Me.mnuContextWeightHigh.Checked = (consistentWeight AndAlso weight = CInt(MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High))
-            Me.mnuContextWeightNormal.Checked = (consistentWeight AndAlso weight = CInt(MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal))
-            Me.mnuContextWeightLow.Checked = (consistentWeight AndAlso weight = CInt(MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Low))
+            Me.mnuContextWeightHigh.Checked = (consistentWeight AndAlso weight = CInt(ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High))
+            Me.mnuContextWeightNormal.Checked = (consistentWeight AndAlso weight = CInt(ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal))
+            Me.mnuContextWeightLow.Checked = (consistentWeight AndAlso weight = CInt(ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Low))
         End If
 
         'Enable/disable relevant menu items
@@ -2580,8 +2580,8 @@ Partial Public Class GraphControl
     Private Sub mnuContextWeightLow_Click(sender As Object, e As System.EventArgs)
         For Each thisPoint As Point In Points.Values
             'Identify selected points whose weight may be set
-            If thisPoint.Selected AndAlso thisPoint.AllowSetWeight AndAlso thisPoint.Weight <> MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Low Then
-                SetPointWeight(thisPoint, MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Low)
+            If thisPoint.Selected AndAlso thisPoint.AllowSetWeight AndAlso thisPoint.Weight <> ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Low Then
+                SetPointWeight(thisPoint, ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Low)
             End If
         Next
     End Sub 'mnuContextWeightLow_Click
@@ -2589,8 +2589,8 @@ Partial Public Class GraphControl
     Private Sub mnuContextWeightNormal_Click(sender As Object, e As System.EventArgs)
         For Each thisPoint As Point In Points.Values
             'Identify selected points whose weight may be set
-            If thisPoint.Selected AndAlso thisPoint.AllowSetWeight AndAlso thisPoint.Weight <> MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal Then
-                SetPointWeight(thisPoint, MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal)
+            If thisPoint.Selected AndAlso thisPoint.AllowSetWeight AndAlso thisPoint.Weight <> ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal Then
+                SetPointWeight(thisPoint, ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal)
             End If
         Next
     End Sub 'mnuContextWeightNormal_Click
@@ -2598,13 +2598,13 @@ Partial Public Class GraphControl
     Private Sub mnuContextWeightHigh_Click(sender As Object, e As System.EventArgs)
         For Each thisPoint As Point In Points.Values
             'Identify selected points whose weight may be set
-            If thisPoint.Selected AndAlso thisPoint.AllowSetWeight AndAlso thisPoint.Weight <> MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High Then
-                SetPointWeight(thisPoint, MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High)
+            If thisPoint.Selected AndAlso thisPoint.AllowSetWeight AndAlso thisPoint.Weight <> ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High Then
+                SetPointWeight(thisPoint, ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High)
             End If
         Next
     End Sub 'mnuContextWeightHigh_Click
 
-    Private Sub SetPointWeight(ByVal graphPoint As Point, ByVal weight As MELVAVEL_Objects.ZALVOLOR.Airflow.Point.WeightOptions)
+    Private Sub SetPointWeight(ByVal graphPoint As Point, ByVal weight As ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions)
 
         'Set point weight to specified value
         graphPoint.Weight = weight

@@ -1,5 +1,5 @@
 Imports System.Drawing.Drawing2D
-Imports MELVAVEL_Objects.ZALVOLOR
+Imports ECM_Objects.ZALVOLOR
 
 ''' <summary>
 ''' A chart data point holds a coordinate with its style, selection state, weight, and permissions

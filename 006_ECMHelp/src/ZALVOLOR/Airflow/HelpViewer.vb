@@ -5,6 +5,7 @@ Namespace ZALVOLOR.Airflow
 Public Enum HelpTypes
     Focus = 0
     Hover = 1
+    Popup = 2
 End Enum
 
 <ProvideProperty("HelpID", GetType(Control)), ProvideProperty("HelpType", GetType(Control))> _
@@ -161,8 +162,8 @@ Public Property CustomHelpPath() As String
     Private Sub OnControlEnter(ByVal sender As Object, ByVal e As EventArgs)
         _activeControl = CType(sender, Control)
         ' A control with no stored help type casts Nothing to 0, which is Focus, so untyped
-        ' controls get focus help.
-        If CType(_helptypes(_activeControl), HelpTypes) = HelpTypes.Focus Then
+        ' controls get focus help. Popup help is shown on focus too.
+        If CType(_helptypes(_activeControl), HelpTypes) <> HelpTypes.Hover Then
             ID = CStr(_helpIDs(_activeControl))
             LoadHelpText(ID)
         End If

@@ -1,0 +1,45 @@
+Imports System.Drawing
+Imports ECM_Objects.ZALVOLOR.Airflow
+Imports ZALVOLOR.Graphing
+
+Public Class GraphingTests
+    <Fact>
+    Public Sub TheAirflowGraphPlacesASessionsPointsAndCfmBandsOnItsAxes()
+        Dim st As New SessionStep With {.MaxAirFlow = 1000}
+        For Each p As Double() In {New Double() {20, 450}, New Double() {45, 800}, New Double() {70, 1150}}
+            st.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.TorquePercent = p(0), .Speed = p(1)})
+        Next
+
+        Using graph As New AirflowGraph
+            graph.GraphType = AirflowGraph.GraphTypeOptions.TorqueToSpeed
+            graph.MaxAirflow = CSng(st.MaxAirFlow)
+            graph.AirflowConstants = New AirflowConstants(0, 1, 0.02, 0.0001, 1.5, 0, 0)
+            graph.AddPoint(st.OriginalPoints)
+            graph.ShowConstantCfmBands = True
+
+            Dim bmp As New Bitmap(600, 400)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                graph.DrawGraph(g, New Rectangle(0, 0, 600, 400))
+            End Using
+
+            Assert.Equal(0.0, graph.XAxis.Origin)
+            Assert.Equal(100.0, graph.XAxis.Maximum)
+            Assert.Equal(1200.0, graph.YAxis.Maximum)
+            ' Each point is drawn in its colour where its torque and speed fall in the plot area.
+            Dim plot As Rectangle = CType(GetType(GraphControl).GetField("graphRect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(graph), Rectangle)
+            For Each p As ECM_Objects.ZALVOLOR.Airflow.Point In st.OriginalPoints
+                Dim x As Integer = CInt(plot.X + plot.Width * p.TorquePercent / 100)
+                Dim y As Integer = CInt(plot.Y + plot.Height - plot.Height * p.Speed / 1200)
+                Assert.Equal(p.Color.ToArgb(), bmp.GetPixel(x, y).ToArgb())
+            Next
+
+            Dim bands As List(Of Line) = graph.Lines.Values.Cast(Of Line)().Where(Function(l) l.Visible).ToList()
+            Assert.Equal(10, bands.Count)
+            For Each band As Line In bands
+                Dim top As Coordinate = band.Points(band.Points.Length - 1)
+                Assert.Equal(1200.0, top.Y, 3)
+                Assert.Equal(graph.ConstantCfmLine(1200, band.LineBuilderCallbackFunctionParam), CSng(top.X))
+            Next
+        End Using
+    End Sub
+End Class
