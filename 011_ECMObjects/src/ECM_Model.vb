@@ -144,6 +144,7 @@ Partial Public Class ECM_Model
             New XAttribute("Editor", Editor), New XAttribute("OEMPartNumber", OEMPartNumber), New XAttribute("RPartNumber", RPartNumber),
             New XAttribute("ID", ID), New XAttribute("PublicationStatus", CInt(PublicationStatus)),
             New XElement("Overrides", String.Join(",", EE.ModelOverrides)),
+            New XElement("Label", EE.Label.EncodedReportDefinition), New XElement("LabelDistributor", EE.LabelDistributor.EncodedReportDefinition),
             New XElement("EE", BitConverter.ToString(EE.vEE).Replace("-", "")))
     End Function
 
@@ -160,6 +161,8 @@ Partial Public Class ECM_Model
             img(i) = Convert.ToByte(hex.Substring(2 * i, 2), 16)
         Next
         mem.vEE = img
+        If x.<Label>.Any() Then mem.Label.EncodedReportDefinition = x.<Label>.Value
+        If x.<LabelDistributor>.Any() Then mem.LabelDistributor.EncodedReportDefinition = x.<LabelDistributor>.Value
         For Each p As String In x.<Overrides>.Value.Split(","c)
             If p <> "" Then mem.Override(p) = True
         Next

@@ -30,10 +30,6 @@ Partial Public Class ECM_Archive_Field
 End Class
 
 Partial Public Class ECM_Model
-    Public Enum MotorProductTypes
-        ICM = 59
-    End Enum
-
     Public Enum PubState
         CURRENT = 0
         DELETED = 1
@@ -105,11 +101,6 @@ End Enum
 
 
 Partial Public Class Profile
-    Public Enum ProfileRun5P0
-        Demand = 0
-        Time = 1
-    End Enum
-
     Public Enum Profile_Heat_Pump_Run_Mode
         Full_Value = 0
         Slew_Rate_To_Full_Backup_Demand_Then_Slew_to_Selected_Demand_Level = 1
@@ -1211,6 +1202,7 @@ Partial Public Class UserMemory
         SMU_Package = 290
         TrueCoat = 291
         VSSC_Package = 292
+        ICM = 59
     End Enum
 
     Public Enum R4_Application

@@ -194,12 +194,6 @@ Public Class ProfileCommand
     End Property
 End Class
 
-''' <summary>Demand and time of one run of a profile.</summary>
-Public Class ProfileRun
-    Public Property Demand As Double
-    Public Property Time As Double
-End Class
-
 ''' <summary>A motor profile: its runs, or for spa motors its commands; saved in profile data files (XML).</summary>
 Partial Public Class Profile
     Public Const ProfileFileType As String = ".ecmprofile"
@@ -209,11 +203,17 @@ Partial Public Class Profile
     Public Property PreLoad As Boolean
     Public Property Number As Byte
     Public Property Commands As New List(Of ProfileCommand)
-    Private ReadOnly m_Runs As New Dictionary(Of Integer, ProfileRun)
+    Private ReadOnly m_Runs As New Dictionary(Of Integer, ProfileRun5P0)
 
-    Public ReadOnly Property Run(runType As Profile_Run) As ProfileRun
+    ''' <summary>Demand and time of one run of a profile.</summary>
+    Public Class ProfileRun5P0
+        Public Property Demand As Double
+        Public Property Time As Double
+    End Class
+
+    Public ReadOnly Property Run(runType As Profile_Run) As ProfileRun5P0
         Get
-            If Not m_Runs.ContainsKey(runType) Then m_Runs(runType) = New ProfileRun
+            If Not m_Runs.ContainsKey(runType) Then m_Runs(runType) = New ProfileRun5P0
             Return m_Runs(runType)
         End Get
     End Property
@@ -234,15 +234,21 @@ Partial Public Class Profile
         For Each c As ProfileCommand In Commands
             x.Add(New XElement("Command", New XAttribute("Command", c.Command), String.Join(" ", c.Parameters)))
         Next
-        For Each kv As KeyValuePair(Of Integer, ProfileRun) In m_Runs
+        For Each kv As KeyValuePair(Of Integer, ProfileRun5P0) In m_Runs
             x.Add(New XElement("Run", New XAttribute("Type", kv.Key), New XAttribute("Demand", kv.Value.Demand), New XAttribute("Time", kv.Value.Time)))
         Next
         Return x
     End Function
 
-    Public Sub LoadData(fileName As String)
-        FromXml(XElement.Load(fileName))
-    End Sub
+    ''' <summary>Loads the profile; False when the file is not a readable profile file.</summary>
+    Public Function LoadData(fileName As String) As Boolean
+        Try
+            FromXml(XElement.Load(fileName))
+            Return True
+        Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is Xml.XmlException OrElse TypeOf ex Is FormatException
+            Return False
+        End Try
+    End Function
 
     Friend Sub FromXml(x As XElement)
         Name = x.@Name : Notes = x.@Notes : PreLoad = CBool(x.@PreLoad)
@@ -254,7 +260,7 @@ Partial Public Class Profile
         Next
         m_Runs.Clear()
         For Each r As XElement In x.Elements("Run")
-            m_Runs(CInt(r.@Type)) = New ProfileRun With {.Demand = CDbl(r.@Demand), .Time = CDbl(r.@Time)}
+            m_Runs(CInt(r.@Type)) = New ProfileRun5P0 With {.Demand = CDbl(r.@Demand), .Time = CDbl(r.@Time)}
         Next
     End Sub
 End Class
@@ -297,6 +303,20 @@ End Class
 Public Class ProfileCollection
     Inherits List(Of Profile)
 
+    Private ReadOnly m_HeatPumpRunModes As New Dictionary(Of Profile.Profile_Run, Profile.Profile_Heat_Pump_Run_Mode)
+
+    ''' <summary>How the heat pump runs in each run of the profiles.</summary>
+    Public Property HeatPumpRunMode(run As Profile.Profile_Run) As Profile.Profile_Heat_Pump_Run_Mode
+        Get
+            Dim m As Profile.Profile_Heat_Pump_Run_Mode
+            m_HeatPumpRunModes.TryGetValue(run, m)
+            Return m
+        End Get
+        Set(value As Profile.Profile_Heat_Pump_Run_Mode)
+            m_HeatPumpRunModes(run) = value
+        End Set
+    End Property
+
     Default Public Shadows ReadOnly Property Item(index As Integer) As Profile
         Get
             While Count <= index
@@ -315,14 +335,21 @@ Public Class ProfileCollection
         x.Save(fileName)
     End Sub
 
-    Public Sub LoadData(fileName As String)
+    Public Function LoadData(fileName As String) As Boolean
+        Dim x As XElement
+        Try
+            x = XElement.Load(fileName)
+        Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is Xml.XmlException
+            Return False
+        End Try
         Clear()
-        For Each px As XElement In XElement.Load(fileName).Elements("Profile")
+        For Each px As XElement In x.Elements("Profile")
             Dim p As New Profile
             p.FromXml(px)
             Add(p)
         Next
-    End Sub
+        Return True
+    End Function
 End Class
 
 ''' <summary>A field of the archive (production data) area of the memory.</summary>

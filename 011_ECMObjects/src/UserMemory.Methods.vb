@@ -209,8 +209,8 @@ Partial Public Class UserMemory
         Return SpeedInRPM(value)
     End Function
 
-    Public Function SpeedInRPM(speedByte As Double, Optional rpmPerStep As Double = RpmPerSpeedByte) As Double
-        Return speedByte * rpmPerStep
+    Public Function SpeedInRPM(speedByte As Double, Optional rpmPerStep As Double = RpmPerSpeedByte) As Integer
+        Return CInt(Math.Round(speedByte * rpmPerStep))
     End Function
 
     Public Function SpeedInByte(rpm As Double) As Byte

@@ -56,28 +56,36 @@ Public MustInherit Class MemoryImage
         End Set
     End Property
 
+    Private Function ReadWord(i As Integer) As Integer
+        Return CInt(m_EE(i)) << 8 Or m_EE(i + 1)
+    End Function
+
+    Private Sub WriteWord(i As Integer, value As Integer)
+        m_EE(i) = CByte((value >> 8) And &HFF)
+        m_EE(i + 1) = CByte(value And &HFF)
+    End Sub
+
     ''' <summary>Big-endian 16-bit word, as the motor stores it.</summary>
     Public Property WordValueAt(address As Object) As Integer
         Get
-            Dim i As Integer = OffsetOf(address)
-            Return CInt(m_EE(i)) << 8 Or m_EE(i + 1)
+            Return ReadWord(OffsetOf(address))
         End Get
         Set(value As Integer)
-            Dim i As Integer = OffsetOf(address)
-            m_EE(i) = CByte((value >> 8) And &HFF)
-            m_EE(i + 1) = CByte(value And &HFF)
+            WriteWord(OffsetOf(address), value And &HFFFF)
         End Set
     End Property
 
-    Public Property LongWordValueAt(address As Object) As Integer
+    ''' <summary>Big-endian 32-bit word.</summary>
+    Public Property LongWordValueAt(address As Object) As Long
         Get
             Dim i As Integer = OffsetOf(address)
-            Return WordValueAt(i) << 16 Or WordValueAt(i + 2)
+            Return CLng(ReadWord(i)) << 16 Or ReadWord(i + 2)
         End Get
-        Set(value As Integer)
+        Set(value As Long)
+            Dim v As Long = value
             Dim i As Integer = OffsetOf(address)
-            WordValueAt(i) = (value >> 16) And &HFFFF
-            WordValueAt(i + 2) = value And &HFFFF
+            WriteWord(i, CInt((v >> 16) And &HFFFF))
+            WriteWord(i + 2, CInt(v And &HFFFF))
         End Set
     End Property
 
@@ -133,7 +141,7 @@ Public MustInherit Class MemoryImage
             Else
                 v = CInt(a)
             End If
-            n = n * 256 + v
+            n = If(args.Length > 1, n * 16 + (v And 15), v)
         Next
         Return n
     End Function
@@ -143,8 +151,8 @@ Public MustInherit Class MemoryImage
         Dim i As Integer = p.OffsetOf(Index(args))
         Select Case p.Size
             Case "B" : Return m_EE(i)
-            Case "W" : Return CShort(WordValueAt(i) - If(WordValueAt(i) > Short.MaxValue, 65536, 0))
-            Case Else : Return BitConverter.ToSingle(BitConverter.GetBytes(LongWordValueAt(i)), 0)
+            Case "W" : Return ReadWord(i) - If(ReadWord(i) > Short.MaxValue, 65536, 0)
+            Case Else : Return BitConverter.ToSingle(BitConverter.GetBytes(ReadWord(i) << 16 Or ReadWord(i + 2)), 0)
         End Select
     End Function
 
@@ -153,7 +161,7 @@ Public MustInherit Class MemoryImage
         Dim i As Integer = p.OffsetOf(Index(args))
         Select Case p.Size
             Case "B" : m_EE(i) = CByte(CInt(value) And &HFF)
-            Case "W" : WordValueAt(i) = CUShort(CInt(value) And &HFFFF)
+            Case "W" : WriteWord(i, CInt(value) And &HFFFF)
             Case Else : LongWordValueAt(i) = BitConverter.ToInt32(BitConverter.GetBytes(CSng(value)), 0)
         End Select
     End Sub
