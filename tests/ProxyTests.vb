@@ -32,7 +32,7 @@ Public Class ProxyTests
         Assert.Equal("PN-100", listed.PrtNbr)
     End Sub
 
-    <Fact(Skip:="ECMProgramMgr.ProgramMotor takes bare hex; the program data is ECM_Objects' distributor file (; headers, S-records)")>
+    <Fact>
     Public Sub ProgramDataFromTheServiceProgramsTheMotor()
         Dim appFile As String = Path.Combine(m_Folder, "FanCoil." & ECM_Application.AppFileType)
         m_App.Save(appFile)

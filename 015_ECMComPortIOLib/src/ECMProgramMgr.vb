@@ -58,7 +58,7 @@ Public Class ECMProgramMgr
     End Function
 
     Public Function ProgramMotor(ByVal byteStream As String) As Boolean
-        Dim hex As String = New String(byteStream.Where(Function(c) Not Char.IsWhiteSpace(c)).ToArray())
+        Dim hex As String = If(byteStream.TrimStart().StartsWith(";"), SRecordData(byteStream), New String(byteStream.Where(Function(c) Not Char.IsWhiteSpace(c)).ToArray()))
         If hex.Length = 0 OrElse hex.Length Mod 2 <> 0 OrElse Not hex.All(AddressOf Uri.IsHexDigit) Then
             Return SetStatus(200, "The program data is not a valid byte stream.")
         End If
@@ -93,6 +93,21 @@ Public Class ECMProgramMgr
         Finally
             cm.Disconnect(False)
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The program data of an application file (";" header lines, then S1 records) as the bytes of
+    ''' its image in hex pairs; a cross program after ";CROSS" is another motor's and is left out.
+    ''' </summary>
+    Private Shared Function SRecordData(ByVal distributorFile As String) As String
+        Dim image As New SortedDictionary(Of Integer, String)
+        For Each line As String In distributorFile.Split({ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+            If line.StartsWith(";CROSS") Then Exit For
+            If Not line.StartsWith("S1") OrElse line.Length < 10 Then Continue For
+            Dim count As Integer = Convert.ToInt32(line.Substring(2, 2), 16)
+            image(Convert.ToInt32(line.Substring(4, 4), 16)) = line.Substring(8, 2 * (count - 3))
+        Next
+        Return String.Concat(image.Values)
     End Function
 
     ''' <summary>Writes again the stream of the latest interrupted programming in RecoveryPath.</summary>
