@@ -1,0 +1,59 @@
+Imports System.Diagnostics
+Imports System.Threading
+Imports System.Windows.Forms
+Imports ZALVOLOR.Graphing
+
+' Mono loads its printer list on first use without a lock, and forms share one UI state: tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' The print jobs go to the local CUPS queue "PDF" (see .ci/run), which writes each job as a PDF
+' file into $HOME/PDF.
+Public Class PrintingTests
+    Friend Shared ReadOnly Property PdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+
+    ''' <summary>Runs the print job and returns the text of the PDF it leaves in the queue's folder.</summary>
+    Friend Shared Function PrintedText(ByVal printJob As Action) As String
+        Dim before As New HashSet(Of String)(If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf"), New String() {}))
+        printJob()
+        Dim deadline As DateTime = Now.AddSeconds(30)
+        Do
+            Dim added As String = If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf").FirstOrDefault(Function(f) Not before.Contains(f)), Nothing)
+            If added IsNot Nothing AndAlso New FileInfo(added).Length > 0 Then
+                Thread.Sleep(500)
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & added & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim text As String = p.StandardOutput.ReadToEnd()
+                    p.WaitForExit()
+                    Return text
+                End Using
+            End If
+            Assert.True(Now < deadline, "no PDF came out of the print queue")
+            Thread.Sleep(250)
+        Loop
+    End Function
+
+    ''' <summary>Answers OK to the next dialog the job opens.</summary>
+    Friend Shared Sub AcceptNextDialog()
+        Dim t As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Modal Then
+                                       t.Stop()
+                                       f.DialogResult = DialogResult.OK
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Fact>
+    Public Sub AGraphPrintsWithItsTitle()
+        Using graph As New AirflowGraph With {.Title = "Blower 42 Characterization", .Size = New Drawing.Size(600, 400)}
+            Dim text As String = PrintedText(Sub()
+                                                 AcceptNextDialog()
+                                                 graph.PrintDocument(False)
+                                             End Sub)
+            Assert.Contains("Blower 42 Characterization", text)
+        End Using
+    End Sub
+End Class
