@@ -774,7 +774,7 @@ Partial Public Class LineGraph
                 If legend.Lines.IndexOf(line) = 0 Then
                     ' Line is the first one in the collection, so add in the time stamp.
                     ' Time is just the count of samples in the data series.
-                    val = line.Points.Item(line.Points.Count - 1).Item(0)
+                    val = line.Points.Item(line.Points.Count - 1)(0)
                     logData &= val.ToString & ","
                 End If
             Next
@@ -839,7 +839,7 @@ Partial Public Class LineGraph
                 'get the index xpos first
                 sb.Append((i + 1).ToString("F4"))
                 For l As Integer = 0 To lines.Count - 1
-                    value = lines.Item(l).Points.Item(i).Item(1).ToString
+                    value = lines.Item(l).Points.Item(i)(1).ToString
                     sb.Append(delim & value)
                 Next
                 ' The Mark column is always present. It is empty unless a marker's X equals this

@@ -7,7 +7,7 @@ Public Class LineGraphLegend
 
     Private update As Boolean = True
     Public Lines As New ObservableCollection(Of DataLine)
-    Private lineTypes As New List(Of LineTypes)
+    Private addedTypes As New List(Of LineTypes)
 
     ''' <summary>
     ''' Lines is the grid's ItemsSource, so adding or replacing an item updates the legend rows
@@ -73,14 +73,14 @@ Public Class LineGraphLegend
                 dataLine.Color = New SolidColorBrush(Colors.DarkViolet)
         End Select
 
-        lineTypes.Add(dataLine.Type)
+        addedTypes.Add(dataLine.Type)
         Me.Lines.Add(dataLine)
     End Sub
 
     Public Sub UpdateLine(ByVal Type As LineTypes, ByVal xVal As Double, ByVal yVal As Double)
         ' Points for a type never passed to AddLine are ignored. If a type was added twice, only
         ' its first line receives points.
-        If lineTypes.Contains(Type) Then
+        If addedTypes.Contains(Type) Then
             Dim dataLine As New DataLine
             Dim index As Integer = -1
 
