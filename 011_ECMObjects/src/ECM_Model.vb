@@ -145,6 +145,7 @@ Partial Public Class ECM_Model
             New XAttribute("ID", ID), New XAttribute("PublicationStatus", CInt(PublicationStatus)),
             New XElement("Overrides", String.Join(",", EE.ModelOverrides)),
             New XElement("Label", EE.Label.EncodedReportDefinition), New XElement("LabelDistributor", EE.LabelDistributor.EncodedReportDefinition),
+            New XElement("LabelReplacement", EE.LabelReplacement.EncodedReportDefinition),
             New XElement("EE", BitConverter.ToString(EE.vEE).Replace("-", "")))
     End Function
 
@@ -163,6 +164,7 @@ Partial Public Class ECM_Model
         mem.vEE = img
         If x.<Label>.Any() Then mem.Label.EncodedReportDefinition = x.<Label>.Value
         If x.<LabelDistributor>.Any() Then mem.LabelDistributor.EncodedReportDefinition = x.<LabelDistributor>.Value
+        If x.<LabelReplacement>.Any() Then mem.LabelReplacement.EncodedReportDefinition = x.<LabelReplacement>.Value
         For Each p As String In x.<Overrides>.Value.Split(","c)
             If p <> "" Then mem.Override(p) = True
         Next
@@ -178,9 +180,10 @@ Public Class ECM_Model_2P3
     Inherits ECM_Model
 
     Public Property ImportErrorMsg As String = ""
-    Public Property LabelDistributor As String = ""
-    Public Property LabelReplacement As String = ""
-    Private ReadOnly m_Label As New List(Of String)
+    ''' <summary>Lines of the 2.3 program's label, distributor label and replacement label.</summary>
+    Public Property Label As String() = {}
+    Public Property LabelDistributor As String() = {}
+    Public Property LabelReplacement As String() = {}
 
     Public Sub New(firmware As String)
         MyBase.New(firmware)
@@ -194,21 +197,19 @@ Public Class ECM_Model_2P3
         Return New UserMemory5P0(firmware)
     End Function
 
-    ''' <summary>Label lines of the 2.3 program.</summary>
-    Public ReadOnly Property Label(Optional line As Integer = 0) As String
-        Get
-            Return If(line < m_Label.Count, m_Label(line), "")
-        End Get
-    End Property
-
-    ''' <summary>Loads the image from the 2.3 program's Motorola hex file; lines ";LABEL=" give the label, ";NOTES=" the notes.</summary>
+    ''' <summary>
+    ''' Loads the image from the 2.3 program's Motorola hex file; lines ";LABEL=", ";LABELDIST=" and ";LABELREPL=" give the
+    ''' label lines, ";NOTES=" the notes.
+    ''' </summary>
     Public Function ImportModel(fileName As String) As Boolean
         Try
             EE.LoadFromMotorolaHexFile(fileName)
-            For Each l As String In IO.File.ReadAllLines(fileName)
-                If l.StartsWith(";LABEL=") Then m_Label.Add(l.Substring(7))
-                If l.StartsWith(";NOTES=") Then Notes = l.Substring(7)
-            Next
+            Dim lines() As String = IO.File.ReadAllLines(fileName)
+            Dim valuesOf = Function(key As String) lines.Where(Function(l) l.StartsWith(key)).Select(Function(l) l.Substring(key.Length)).ToArray()
+            Label = valuesOf(";LABEL=")
+            LabelDistributor = valuesOf(";LABELDIST=")
+            LabelReplacement = valuesOf(";LABELREPL=")
+            Notes = String.Join(vbCrLf, valuesOf(";NOTES="))
             MdlName = IO.Path.GetFileNameWithoutExtension(fileName)
             LastEdited = IO.File.GetLastWriteTime(fileName).ToString(Globalization.CultureInfo.InvariantCulture)
             Editor = Environment.UserName
@@ -340,7 +341,7 @@ Public Class ECM_Model_X13
             message = m.ImportErrorMsg
             Return String.Empty
         End If
-        Return m.DistributorFile(oem, m.Label(0), internalUse, labelDefinition)
+        Return m.DistributorFile(oem, m.Label.FirstOrDefault(), internalUse, labelDefinition)
     End Function
 End Class
 

@@ -9,6 +9,7 @@ Partial Public Class UserMemory
 
     Public Property Label As LabelInfo = New LabelInfo(False)
     Public Property LabelDistributor As LabelInfo = New LabelInfo(True)
+    Public Property LabelReplacement As LabelInfo = New LabelInfo(True)
     Public Property ArchiveInfo As New ECM_Archive_Info
     Public Property Profiles As New ProfileCollection
 

@@ -128,6 +128,8 @@ Namespace ZALVOLOR.Airflow
         Public Property DirectionOfRotation As DirectionOfRotationOptions
         Public Property CutbackSlope As CutbackSlopeOptions
         Public Property MotorProductType As UserMemory.ProductTypes
+        ''' <summary>True for a session created in this run, False for one loaded from its file.</summary>
+        <XmlIgnore()> Public Property NewAirflowCalcflg As Boolean = True
 
         Public Overrides Function ToString() As String
             Return Name
@@ -191,6 +193,7 @@ Namespace ZALVOLOR.Airflow
         Private Function LoadFile(fileName As String) As Session
             Using fs As New IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read)
                 Dim s As Session = CType(New XmlSerializer(GetType(Session)).Deserialize(fs), Session)
+                s.Info.NewAirflowCalcflg = False
                 For Each st As SessionStep In s.SessionSteps
                     For i As Integer = 0 To Math.Min(st.OriginalPoints.Count, st.CalculatedPoints.Count) - 1
                         st.OriginalPoints(i).CalculatedPoint = st.CalculatedPoints(i)
