@@ -11,7 +11,7 @@ Public Class MotorPerformanceGraph
     ''' <summary>
     ''' These values are indexes into Graph.Lines and into listLines rows. They must follow the
     ''' order of the AddLine calls in PopulateLines, and LineData needs the line count to equal the
-    ''' member count.
+    ''' number of distinct values.
     ''' </summary>
     Public Enum LineIndex As Integer
         Speed = 0
@@ -21,6 +21,14 @@ Public Class MotorPerformanceGraph
         Temperature = 4
         Voltage = 5
         Efficiency = 6
+        ' Other names of the lines above: the freeze-mode plot's measured and target lines (the
+        ' first two) and the PWM controller's demand.
+        iMeasuredRPM = 0
+        ActualTorque = 0
+        V0 = 0
+        iSetRPM = 1
+        V1 = 1
+        Demand = 1
     End Enum
 
 #Region " User Control Events and Declarations "
@@ -744,7 +752,7 @@ Public Class MotorPerformanceGraph
 
         Dim output As String = ""
         'check only allow when line count has been initalized.
-        Dim maxLineCount As Integer = [Enum].GetValues(GetType(LineIndex)).Length
+        Dim maxLineCount As Integer = [Enum].GetValues(GetType(LineIndex)).Cast(Of LineIndex)().Distinct().Count()
 
         If Graph.Lines.Count = maxLineCount And Graph.Lines.Count > 0 Then
             Dim builder As New System.Text.StringBuilder
