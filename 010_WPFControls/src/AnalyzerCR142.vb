@@ -174,9 +174,9 @@ Public Class AnalyzerCR142
    End Sub
 
    Public Overrides Sub PerformAnalysis()
-      _sbSummary = New Text.StringBuilder()
+      _sbSummary = New System.Text.StringBuilder()
 
-      _sbAnalysis = New Text.StringBuilder()
+      _sbAnalysis = New System.Text.StringBuilder()
 
       ' Without a program, both texts carry the same message and no mode analysis runs.
       If UserMem Is Nothing Then

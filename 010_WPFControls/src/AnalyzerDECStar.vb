@@ -1286,7 +1286,7 @@ Public Class AnalyzerDECStar
 
 #Region "TSTAT ANALYSIS"
     '---Members
-    Private Default ReadOnly Property TStatZoneFactor(ByVal zone As UserMemory.Multiplier_K_Zone) As Double
+    Private ReadOnly Property TStatZoneFactor(ByVal zone As UserMemory.Multiplier_K_Zone) As Double
         Get
             ' Zone scaling is bypassed (1.0) when G is active or G is the master line. ZoneFactors
             ' code 7 is 1.0; codes 0 and 15 give 0.13 and 2.0. Codes outside 0..15 throw.

@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.Drawing
 Imports ECM_Objects
+Imports ECM_Objects.UserMemory.Tap
 
 Public Class AnalyzerX13
     Inherits Analyzer
@@ -186,8 +187,8 @@ Public Class AnalyzerX13
     Public Overrides Sub PerformAnalysis()
 
         ' Fresh builders each call, so no text carries over from a previous analysis.
-        _sbSummary = New Text.StringBuilder
-        _sbAnalysis = New Text.StringBuilder
+        _sbSummary = New System.Text.StringBuilder
+        _sbAnalysis = New System.Text.StringBuilder
 
         If UserMem Is Nothing Then
             _sbSummary.AppendLine("No Program Selected")

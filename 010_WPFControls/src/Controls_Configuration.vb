@@ -200,4 +200,5 @@ End Enum
     ''' when converted to Byte.
     ''' </summary>
     LineSpecial = &H100
+    Line8 = LineSpecial
 End Enum

@@ -19,7 +19,7 @@ Public MustInherit Class Drawable
     Implements ISerializable
 
     ' These properties are available for all object displayed by an easy report viewer
-    <XmlIgnore()> Public ReportData As Data.DataRow
+    <XmlIgnore()> Public ReportData As System.Data.DataRow
 #Region "Colors and appearances"
 
     ''' <summary>

@@ -7,6 +7,6 @@ Imports System.Windows.Controls.DataVisualization.Charting
 ''' Only two regulation modes; other RegMode values have no member here.
 ''' </summary>
 Public Enum ECM142RRegMode
-    Reg100 = UserMemory.RegMode.Regulated
-    Reg95 = UserMemory.RegMode.Reg_95_25HP
+    Reg100 = UserMemory.RegulationMode.Regulated
+    Reg95 = UserMemory.RegulationMode.Reg_95_25HP
 End Enum

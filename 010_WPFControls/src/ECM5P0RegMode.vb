@@ -4,8 +4,8 @@ Imports ECM_Objects
 ''' Members alias UserMemory.RegMode values, so casting between both types keeps the number.
 ''' </summary>
 Public Enum ECM5P0RegMode
-    Reg100 = UserMemory.RegMode.Regulated    '00 + 00
-    Reg99 = UserMemory.RegMode.Reg_99_11HP  ' FF + 00 
-    Reg95 = UserMemory.RegMode.Reg_95_25HP    ' FF + FF
+    Reg100 = UserMemory.RegulationMode.Regulated    '00 + 00
+    Reg99 = UserMemory.RegulationMode.Reg_99_11HP  ' FF + 00 
+    Reg95 = UserMemory.RegulationMode.Reg_95_25HP    ' FF + FF
 End Enum
 #End Region

@@ -3,5 +3,5 @@ Imports ECM_Objects
 ''' Single member; any other RegMode value has no name in this enum.
 ''' </summary>
 Public Enum ECMCR142RegMode
-    Reg100 = UserMemory.RegMode.Regulated
+    Reg100 = UserMemory.RegulationMode.Regulated
 End Enum

@@ -3,6 +3,6 @@ Imports ECM_Objects
 ''' Only two regulation modes; other RegMode values have no member here.
 ''' </summary>
 Public Enum ECMCR59IceRegMode
-    Reg100 = UserMemory.RegMode.Regulated
-    Reg95 = UserMemory.RegMode.Reg_95_25HP
+    Reg100 = UserMemory.RegulationMode.Regulated
+    Reg95 = UserMemory.RegulationMode.Reg_95_25HP
 End Enum

@@ -3,6 +3,6 @@ Imports ECM_Objects
 ''' Only two regulation modes; other RegMode values have no member here.
 ''' </summary>
 Public Enum ECMCR59LorrovexRegMode
-    Reg100 = UserMemory.RegMode.Regulated
-    Reg50 = UserMemory.RegMode.Reg_50_25HP
+    Reg100 = UserMemory.RegulationMode.Regulated
+    Reg50 = UserMemory.RegulationMode.Reg_50_25HP
 End Enum

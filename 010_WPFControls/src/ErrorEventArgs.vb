@@ -36,5 +36,8 @@ Public Class ErrorEventArgs
         MaxFailures = 1
         SetPWMState = 2
         ReadMotorState = 3
+        DevBox = 4
+        Analyzer = 5
+        ComPort = 6
     End Enum
 End Class

@@ -434,6 +434,13 @@ Public Class LabelEditor
         End Set
     End Property
 
+    ''' <summary>The editor of the label whose tab is selected.</summary>
+    Public ReadOnly Property ReportEditor1() As ReportEditor
+        Get
+            Return If(tc.SelectedIndex = tc.Items.IndexOf(tiDistributor), lblDistributor.editor, lblFactory.editor)
+        End Get
+    End Property
+
     Public ReadOnly Property PrinterSettings() As System.Drawing.Printing.PrinterSettings
         Get
             If tc.SelectedIndex = tc.Items.IndexOf(tiDistributor) Then
@@ -460,7 +467,7 @@ Public Class LabelEditor
         lblDistributor.FromFileContentToFixed()
     End Sub
 
-    Private Sub ReportEditor1_SelectionChanged(ByVal SelectedDrawable As ECM.Painting.DrawableCollection) Handles lblDistributor.SelectionChanged, lblFactory.SelectionChanged
+    Private Sub ReportEditor1_SelectionChanged(ByVal SelectedDrawable As DrawableCollection) Handles lblDistributor.SelectionChanged, lblFactory.SelectionChanged
         SetMenuState()
 
         If tc.SelectedIndex = tc.Items.IndexOf(tiDistributor) Then

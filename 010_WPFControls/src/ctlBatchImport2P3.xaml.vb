@@ -72,7 +72,7 @@ Public Class ctlBatchImport2P3
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
 
-        For Each sSym As String In System.Enum.GetNames(GetType(FentaFen.Reports.DrawableBarcode.ZALVOLORSymbologies))
+        For Each sSym As String In System.Enum.GetNames(GetType(DrawableBarcode.ZALVOLORSymbologies))
             ' The names are added in enum value order, so each combo index stays in step with the
             ' minus-one mapping in Symbology.
             Me.cboSymbology.Items.Add(sSym)
@@ -381,17 +381,17 @@ Public Class ctlBatchImport2P3
         End Set
     End Property
 
-    Public Property Symbology As FentaFen.Reports.DrawableBarcode.ZALVOLORSymbologies
+    Public Property Symbology As DrawableBarcode.ZALVOLORSymbologies
         Get
             Return Me.GetSymbology()
         End Get
-        Set(ByVal value As FentaFen.Reports.DrawableBarcode.ZALVOLORSymbologies)
+        Set(ByVal value As DrawableBarcode.ZALVOLORSymbologies)
             ' This is the inverse of GetSymbology: value 1 selects index 0.
             Me.cboSymbology.SelectedIndex = value - 1
         End Set
     End Property
 
-    Private Function GetSymbology() As FentaFen.Reports.DrawableBarcode.ZALVOLORSymbologies
+    Private Function GetSymbology() As DrawableBarcode.ZALVOLORSymbologies
         Try
             ' Reading a WPF control from the import thread throws, so the catch repeats the read
             ' on the UI thread through the Dispatcher. The combo index is the enum value minus
@@ -399,7 +399,7 @@ Public Class ctlBatchImport2P3
             ' gaps.
             Return Me.cboSymbology.SelectedIndex + 1
         Catch ex As Exception
-            Return CType(Me.Dispatcher.Invoke(New GetValueDelegate(Function() GetSymbology())), FentaFen.Reports.DrawableBarcode.ZALVOLORSymbologies)
+            Return CType(Me.Dispatcher.Invoke(New GetValueDelegate(Function() GetSymbology())), DrawableBarcode.ZALVOLORSymbologies)
         End Try
     End Function
 

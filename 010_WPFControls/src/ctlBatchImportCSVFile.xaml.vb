@@ -329,7 +329,7 @@ Public Class ctlBatchImportCSVFile
                 End If
 
                 If Not sstreamWrite Is Nothing Then
-                    For Each data In ImportedData
+                    For Each data As CSVData In ImportedData
                         For Each chrAppName In data.ApplicationName
                             ReDim Preserve chrData(chrData.Length)
                             ' Each character is written as one byte, mirroring the

@@ -29,6 +29,7 @@ Public Class ctlLabelPrinting
     Text
     Code
     Actual
+    Off
   End Enum
 
   Private _labelOptions As LabelOptions

@@ -188,7 +188,7 @@ Public Class ctlNewBatchImport2P3 : Inherits ctlBatchImport
             app = New ECM_Application("")
             app.Info.AppName = mdl5P0.MdlName
             app.Info.Notes = ECM_Objects.ECM_Model.RemoveInvalidNotesChars("App created from ECM 2_3 import file " & filename)
-            app.Info.MotorProductType = ECM_Model.MotorProductTypes.ICM
+            app.Info.MotorProductType = UserMemory.ProductTypes.ICM
             ' Files ending in "GEM" stay InWork even when publishing is requested.
             If bolConvertAsPublished And ext.ToUpper <> "GEM" Then mdl5P0.PublicationStatus = ECM_Objects.ECM_Model.PubState.Published Else mdl5P0.PublicationStatus = ECM_Objects.ECM_Model.PubState.InWork
             appFileSpec = DataFilePath & app.Info.AppName & "." & ECM_Application.AppFileType
@@ -230,7 +230,7 @@ Public Class ctlNewBatchImport2P3 : Inherits ctlBatchImport
 
             app.Models.Add(mdl5P0)
             ' This is a shared setting, so it is set right before Save for every file.
-            ECM_Objects.ECM_ModelFileCompiler.MotorProductType = ECM_Model.MotorProductTypes.ICM
+            ECM_Objects.ECM_ModelFileCompiler.MotorProductType = UserMemory.ProductTypes.ICM
             app.Save(app.Info.FileSpec, "", "")
 
             'Generate Motorola Hex File

@@ -225,7 +225,7 @@ Public Class ctlProgramSummaryDisplay
         m_Label = New LabelInfo(True)
         m_Label.EncodedReportDefinition = Label
 
-        Dim frm As New FentaFen.Reports.ReportPrinter
+        Dim frm As New RegalBeloit.Reports.ReportPrinter
 
         ' The text-filling overload is used only when some text is supplied; with every value
         ' empty the plain values table is used.
@@ -242,7 +242,7 @@ Public Class ctlProgramSummaryDisplay
     ''' hold the substituted text afterwards.
     ''' </summary>
     Public Sub PrintLabel_2P3(ByVal Label() As String, Optional ByVal preview As Boolean = False, Optional ByVal copies As Integer = 1)
-        Dim frm As New FentaFen.Reports.ReportPrinter
+        Dim frm As New RegalBeloit.Reports.ReportPrinter
 
         For Each lbl As String In Label
             Dim i As String = lbl

@@ -193,7 +193,7 @@ Partial Public Class ctlProgrammer
 
         GetMotorProgrammerInformation()
 
-        Dim motorRecover As New FentaFen.Programming.MotorProgramming
+        Dim motorRecover As New ProgrammingInterface.MotorProgrammingInterface
 
         motorRecover.ComPort = _comSelectedPort
         motorRecover.RecoveryFilePath = Me._recoveryFilePath
@@ -1034,7 +1034,7 @@ Partial Public Class ctlProgrammer
 #Region "Programming / Recovery"
     Private Function ProgramMotor() As Boolean
 
-        Dim tstPgmmtr As New FentaFen.Programming.MotorProgramming()
+        Dim tstPgmmtr As New ProgrammingInterface.MotorProgrammingInterface()
         Me.Dispatcher.Invoke(Windows.Threading.DispatcherPriority.Normal, New System.Action(AddressOf GetMotorProgrammerInformation))
 
         tstPgmmtr.ComPort = _comSelectedPort

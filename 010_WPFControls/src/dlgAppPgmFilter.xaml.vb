@@ -292,7 +292,7 @@ Public Class dlgAppPgmFilter
             Return
         End If
         If fileExists Then
-            Dim ti As ECM_Objects.ApplicationInfo = tApp.Info
+            Dim ti As ECM_Objects.ECM_Application_Info = tApp.Info
         End If
         If mdl IsNot Nothing Then
             ' Deleted and Undefined programs cannot be copied. Every other status goes on to

@@ -227,7 +227,7 @@ Public Class func2P3Label
 
         ' Optional fields share one row at the top, laid out left to right from X = 10; each
         ' field moves StartXPos right by its measured width.
-        If Not LabelOpts = ctlLabelPrinting.LabelOptions.Off Then
+        If Not LabelOpts = ctlLabelPrinting.LabelOptions.None Then
 
             Dim StartXPos As Double = 10.0
             If (LabelOpts And ctlLabelPrinting.LabelOptions.Location) = ctlLabelPrinting.LabelOptions.Location Then
@@ -377,7 +377,7 @@ Public Class func2P3Label
             'Determine Post text boxes
 
 
-            If Array.IndexOf(model.Label, s) = model.Label.Count - 1 AndAlso BarCodeOpts <> ctlLabelPrinting.BarCodeOptions.Off AndAlso BarCodeType <> ctlLabelPrinting.BarCodeTypes.Off Then
+            If Array.IndexOf(model.Label, s) = model.Label.Count - 1 AndAlso BarCodeOpts <> ctlLabelPrinting.BarCodeOptions.None AndAlso BarCodeType <> ctlLabelPrinting.BarCodeTypes.Off Then
                 Dim strFormat As New StringFormat()
                 strFormat.Alignment = StringAlignment.Near
                 strFormat.LineAlignment = StringAlignment.Near
