@@ -104,12 +104,12 @@ Public Class Lab_Configuration
 
                         Case "W"
                             strDec = EE.WordValueAt(iOffset).ToString
-                            strHex = ValueAsHex(EE.WordValueAt(iOffset), 4)
+                            strHex = ValueAsHex(EE.WordValueAt(iOffset), 4S)
                             strAsc = ValueAsASCII(EE.WordValueAt(iOffset))
 
                         Case "L"
                             strDec = EE.LongWordValueAt(iOffset).ToString
-                            strHex = ValueAsHex(EE.LongWordValueAt(iOffset), 8)
+                            strHex = ValueAsHex(EE.LongWordValueAt(iOffset), 8S)
                             strAsc = ValueAsASCII(EE.LongWordValueAt(iOffset))
 
                         Case "U"

@@ -340,7 +340,7 @@ Partial Public Class SettingsComm
     Protected Sub RaisePropertyChanged(name As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(name))
     End Sub
-    Dim Settings As My.MySettings
+    Dim Settings As Object
 
     Private WithEvents _AutoSelectPort As New BackgroundWorker
     Private _Status As String

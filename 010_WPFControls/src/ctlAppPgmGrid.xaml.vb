@@ -22,7 +22,7 @@ Public Class ctlAppPgmGrid
     Dim _detailsColumn As DataGridColumn
     Dim _imageColumn As DataGridColumn
     Dim _uploadToProd As Boolean
-    Dim Settings As My.MySettings = ECM_Toolbox_Application.ECMApplication.Settings
+    Dim Settings As Object = ECM_Toolbox_Application.ECMApplication.Settings
     Const DELIMCHAR As String = "~"
     Const WS_Acct = "Toolbox"
     Const SLT2 As String = "FentaFen"

@@ -16,7 +16,7 @@ End Class
 Public Class ECM_Model_Info
     Public Property MdlName As String = ""
     Public Property Notes As String = ""
-    Public Property LastEdited As String = ""
+    Public Property LastEdited As Date
     Public Property EditedBy As String = ""
     Public Property OEMPartNumber As String = ""
     Public Property RPartNumber As String = ""
@@ -105,7 +105,7 @@ Public Class ECM_Application
             .Notes = CStr(x.@Notes), .PlantFilter = CStr(x.@PlantFilter), .SchemaVersion = CStr(x.@SchemaVersion),
             .MotorProductType = CType(CInt(x.@MotorProductType), UserMemory.ProductTypes)}
         For Each mx As XElement In x.Elements("Model")
-            i.ModelInfos.Add(New ECM_Model_Info With {.MdlName = mx.@MdlName, .Notes = mx.@Notes, .LastEdited = mx.@LastEdited,
+            i.ModelInfos.Add(New ECM_Model_Info With {.MdlName = mx.@MdlName, .Notes = mx.@Notes, .LastEdited = If(String.IsNullOrEmpty(mx.@LastEdited), Date.MinValue, Date.Parse(mx.@LastEdited, Globalization.CultureInfo.InvariantCulture)),
                 .EditedBy = mx.@Editor, .OEMPartNumber = mx.@OEMPartNumber, .RPartNumber = mx.@RPartNumber,
                 .PubStatus = CType(CInt(mx.@PublicationStatus), ECM_Model.PubState)})
         Next

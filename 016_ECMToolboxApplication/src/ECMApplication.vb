@@ -12,7 +12,7 @@ Partial Public Class ECMApplication
     ''' The program's own My.Settings. The program sets it at start, so every part reads and saves
     ''' the same settings.
     ''' </summary>
-    Public Shared Property Settings As ApplicationSettingsBase
+    Public Shared Property Settings As Object
 
     Public ReadOnly Property License As New License()
 

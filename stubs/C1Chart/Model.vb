@@ -217,15 +217,26 @@ Public Class PointDataArray
         End Set
     End Property
 
-    Public ReadOnly Property Length As Integer
+    ' Setting the length cuts both columns to it or pads them with empty values.
+    Public Property Length As Integer
         Get
             Return Math.Min(_s.X.Length, _s.Y.Length)
         End Get
+        Set(ByVal value As Integer)
+            For Each column As ChartDataArray In {_s.X, _s.Y}
+                If column.Values.Count > value Then column.Values.RemoveRange(value, column.Values.Count - value)
+                While column.Values.Count < value
+                    column.Values.Add(Nothing)
+                End While
+            Next
+        End Set
     End Property
 
-    Public Sub Add(ByVal p As PointF)
+    ' Returns the index of the added point.
+    Public Function Add(ByVal p As PointF) As Integer
         Insert(Length, p)
-    End Sub
+        Return Length - 1
+    End Function
 
     Public Sub Insert(ByVal index As Integer, ByVal p As PointF)
         _s.X.Values.Insert(index, p.X)
