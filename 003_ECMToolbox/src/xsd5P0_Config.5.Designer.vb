@@ -244,7 +244,7 @@ Partial Public Class xsd5P0_Config
             Return type
         End Function
         
-        Public Sub AddProfiles5p0Row(ByVal ee As ECM_Objects.UserMemory5P0)
+        Public Overloads Sub AddProfiles5p0Row(ByVal ee As ECM_Objects.UserMemory5P0)
             AddProfiles5p0Row(NewProfiles5p0Row().Fill(ee))
         End Sub
     End Class
