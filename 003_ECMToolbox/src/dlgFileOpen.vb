@@ -547,7 +547,7 @@ CheckFailed:
             oNewApp.Info.Customer = ECM_ModelFileCompiler.Customer
             ' The file name is derived from the application name, so an existing file with that
             ' name blocks creation.
-            oNewApp.Info.FileSpec = Path.Combine(DATA_FILE_PATH, oNewApp.Info.AppName) & "." & ECM_Application.AppFileType
+            oNewApp.Info.FileSpec = Path.Combine(Settings.DATA_FILE_PATH, oNewApp.Info.AppName) & "." & ECM_Application.AppFileType
             If New System.IO.FileInfo(oNewApp.Info.FileSpec).Exists Then
                 MsgBox("An application by that name already exists.  No new application created.", , "App Exists Error")
                 Exit Sub
@@ -642,14 +642,14 @@ CheckFailed:
 
         ' An empty name, which is also what a cancelled input box returns, copies nothing.
         If newAppFile <> "" Then
-            Dim objNewFile As New FileInfo(Path.Combine(DATA_FILE_PATH, newAppFile) & "." & ECM_Application.AppFileType)
+            Dim objNewFile As New FileInfo(Path.Combine(Settings.DATA_FILE_PATH, newAppFile) & "." & ECM_Application.AppFileType)
             If objNewFile.Exists Then
                 MsgBox("Target file already exists.  Application not copied.", MsgBoxStyle.OkOnly, "Copy Error")
                 Me.Visible = True
                 Exit Sub
             End If
             objCopyApp.Info.AppName = newAppFile
-            objCopyApp.Info.FileSpec = Path.Combine(DATA_FILE_PATH, newAppFile) & "." & ECM_Application.AppFileType
+            objCopyApp.Info.FileSpec = Path.Combine(Settings.DATA_FILE_PATH, newAppFile) & "." & ECM_Application.AppFileType
             objCopyApp.Info.MotorProductType = ECM_ModelFileCompiler.MotorProductType
 
             ' Change GUIDS of all models in app
@@ -679,12 +679,12 @@ CheckFailed:
         If MsgBox("Are you sure you want to delete " & sAppName & "?", MsgBoxStyle.YesNo, "Delete Confirmation") = MsgBoxResult.Yes Then
             ' The current extension is tried before the legacy one. When both files exist, only
             ' the current one is deleted.
-            Dim objAppFile As New System.IO.FileInfo(Path.Combine(DATA_FILE_PATH, sAppName) & "." & ECM_Application.AppFileType)
+            Dim objAppFile As New System.IO.FileInfo(Path.Combine(Settings.DATA_FILE_PATH, sAppName) & "." & ECM_Application.AppFileType)
             If objAppFile.Exists Then
                 objAppFile.Delete()
                 MsgBox("Deleted.", MsgBoxStyle.OkOnly, "Delete Confirmation")
             Else
-                objAppFile = New System.IO.FileInfo(Path.Combine(DATA_FILE_PATH, sAppName) & "." & ECM_Application.AppLegacyFileType)
+                objAppFile = New System.IO.FileInfo(Path.Combine(Settings.DATA_FILE_PATH, sAppName) & "." & ECM_Application.AppLegacyFileType)
                 If objAppFile.Exists Then
                     objAppFile.Delete()
                     MsgBox("Deleted.", MsgBoxStyle.OkOnly, "Delete Confirmation")

@@ -95,11 +95,11 @@ Public Class dlgLabelPrinting
         End Set
     End Property
 
-    Public Property Symbology() As RegalBeloit.Reports.DrawableBarcode.ZALVOLORSymbologies
+    Public Property Symbology() As WPF_Controls.DrawableBarcode.ZALVOLORSymbologies
         Get
             Return _newAppPgm.Symbology
         End Get
-        Set(ByVal value As RegalBeloit.Reports.DrawableBarcode.ZALVOLORSymbologies)
+        Set(ByVal value As WPF_Controls.DrawableBarcode.ZALVOLORSymbologies)
             _newAppPgm.Symbology = value
         End Set
     End Property

@@ -194,7 +194,7 @@ Partial Public Class frmAirflowCalc
 
         ' Row captions still hold the numbering from before the drag. Each calculated point finds
         ' its row by the old caption and takes that row's new index as its RowNum.
-        For Each pt As Point In Session.SessionSteps(Session.CurrentSessionStepIndex).CalculatedPoints
+        For Each pt As ECM_Objects.ZALVOLOR.Airflow.Point In Session.SessionSteps(Session.CurrentSessionStepIndex).CalculatedPoints
             For i As Integer = 1 To grdECMData.Rows.Count - 1
                 If pt.RowNum = grdECMData.Rows(i).Caption Then
                     ' A row dragged past the last original point is clamped to it. For example,
@@ -338,7 +338,7 @@ Partial Public Class frmAirflowCalc
                         Next
 
                         ' Renumber the remaining calc points
-                        For Each pt As Point In Session.SessionSteps(Session.CurrentSessionStepIndex).CalculatedPoints
+                        For Each pt As ECM_Objects.ZALVOLOR.Airflow.Point In Session.SessionSteps(Session.CurrentSessionStepIndex).CalculatedPoints
                             ' If the pt number is according to our deleted row number
                             ' reduce the point number by one
                             If CDbl(pt.RowNum) >= .r1 Then
@@ -527,7 +527,7 @@ Partial Public Class frmAirflowCalc
 
     End Sub
 
-    Private Sub afgraph_OnPointWeightChanged(key As Object, weight As Point.WeightOptions) _
+    Private Sub afgraph_OnPointWeightChanged(key As Object, weight As ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions) _
     Handles afgraph.OnPointWeightChange
 
         ' Note: We are using "object" as opposed to "PointKey", as defined
@@ -620,7 +620,7 @@ Partial Public Class frmAirflowCalc
             Next
 
             ' Renumber calculated points row number after deletion of AirflowPoint
-            For Each pt As Point In Session.SessionSteps(Session.CurrentSessionStepIndex).CalculatedPoints
+            For Each pt As ECM_Objects.ZALVOLOR.Airflow.Point In Session.SessionSteps(Session.CurrentSessionStepIndex).CalculatedPoints
                 ' RemoveItem leaves the remaining captions unchanged, so each calculated point
                 ' finds its old caption's new position. For example, after row 3 is deleted,
                 ' RowNum "5" is found at row 4 and becomes "4".

@@ -308,6 +308,7 @@ Partial Public Class frmAirflowCalc
     Private Enum MotorStates As Integer
         running = 0
         stopped = 1
+        StopMotor = running  ' running: the start/stop button offers Stop Motor
     End Enum
 
     Private Structure PointEvalStruc

@@ -24,43 +24,43 @@ Partial Public Class frmAirflowCalc
     ''' per type. For example, Between_1_And_3 gives "1 (Up to 1200 RPM)" for BLDC_Commercial
     ''' but "1" for ECM. Any combination not listed returns an empty string.
     ''' </summary>
-    Private Function GetHorsepowerString(ByVal hp As SessionInfo.HorsepowerOptions) As String
+    Private Function GetHorsepowerString(ByVal hp As ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions) As String
 
         Select Case MotorProductType
             Case ProductTypes.BLDC_Commercial  '-- 9 : BPM Brushless DC; 1/5, 1/4, 1/3
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1 (Up to 1200 RPM)"
-                    Case SessionInfo.HorsepowerOptions.Less_Than_1_4 : Return "1/15"
-                    Case SessionInfo.HorsepowerOptions.One_Fifth : Return "1/5"
-                    Case SessionInfo.HorsepowerOptions.One_Fifth_Special : Return "1/5 Special"
-                    Case SessionInfo.HorsepowerOptions.One_Half : Return "1/2 (Up to 1200 RPM)"
-                    Case SessionInfo.HorsepowerOptions.One_Half_Above_1200_RPM : Return "1/2 (Up to 1800 RPM)"
-                    Case SessionInfo.HorsepowerOptions.One_Point_Eight : Return "1.8"
-                    Case SessionInfo.HorsepowerOptions.One_Quarter : Return "1/4"
-                    Case SessionInfo.HorsepowerOptions.One_Sixth : Return "1/6"
-                    Case SessionInfo.HorsepowerOptions.One_Special : Return "1 (Up to 1800 RPM)"
-                    Case SessionInfo.HorsepowerOptions.One_Tenth : Return "1/10"
-                    Case SessionInfo.HorsepowerOptions.One_Third : Return "1/3 (Up to 1200 RPM)"
-                    Case SessionInfo.HorsepowerOptions.One_Third_CE : Return "1/3 (Up to 1800 RPM - CE only)"
-                    Case SessionInfo.HorsepowerOptions.One_Third_Special : Return "1/3 (Up to 1800 RPM)"
-                    Case SessionInfo.HorsepowerOptions.Other_Motor : Return "1/20"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4 (Up to 1200 RPM - Short Stack)"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter_New : Return "3/4 (Up to 1800 RPM)"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter_Long_Stack : Return "3/4 (Up to 1200 RPM - Long Stack)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1 (Up to 1200 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Less_Than_1_4 : Return "1/15"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Fifth : Return "1/5"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Fifth_Special : Return "1/5 Special"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Half : Return "1/2 (Up to 1200 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Half_Above_1200_RPM : Return "1/2 (Up to 1800 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Point_Eight : Return "1.8"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Quarter : Return "1/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Sixth : Return "1/6"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Special : Return "1 (Up to 1800 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Tenth : Return "1/10"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Third : Return "1/3 (Up to 1200 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Third_CE : Return "1/3 (Up to 1800 RPM - CE only)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Third_Special : Return "1/3 (Up to 1800 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Other_Motor : Return "1/20"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4 (Up to 1200 RPM - Short Stack)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter_New : Return "3/4 (Up to 1800 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter_Long_Stack : Return "3/4 (Up to 1200 RPM - Long Stack)"
                     Case Else : Return ""
                 End Select
 
             ' ECM1100 and ECM1200 add torque-rated options on top of the four common ones.
             Case ProductTypes.ECM1100, ProductTypes.ECM1200
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
-                    Case SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
-                    Case SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
-                    Case SessionInfo.HorsepowerOptions.One_1200 : Return "1 Up to 1200 RPM (75 Oz-Ft)"
-                    Case SessionInfo.HorsepowerOptions.One_2000 : Return "1 Up to 2000 RPM (40 Oz-Ft)"
-                    Case SessionInfo.HorsepowerOptions.One_3rd_2700 : Return "1/3 Up to 2700 RPM (11 Oz-Ft)"
-                    Case SessionInfo.HorsepowerOptions.Three_4th_1050 : Return "3/4 Up to 1050 RPM (64 Oz-Ft)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_1200 : Return "1 Up to 1200 RPM (75 Oz-Ft)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_2000 : Return "1 Up to 2000 RPM (40 Oz-Ft)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_3rd_2700 : Return "1/3 Up to 2700 RPM (11 Oz-Ft)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_4th_1050 : Return "3/4 Up to 1050 RPM (64 Oz-Ft)"
                     Case Else : Return ""
                 End Select
 
@@ -80,55 +80,55 @@ Partial Public Class frmAirflowCalc
 
             Case ProductTypes.PSC
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.One_Fifth : Return "1/15"
-                    Case SessionInfo.HorsepowerOptions.One_Tenth : Return "1/10"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Fifth : Return "1/15"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Tenth : Return "1/10"
                     Case Else : Return ""
                 End Select
 
             Case ProductTypes.XP10
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.One_Sixth : Return "1/6"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Sixth : Return "1/6"
                     Case Else : Return ""
                 End Select
 
             Case ProductTypes.ECM, ProductTypes.BK91
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
-                    Case SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
-                    Case SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
                     Case Else : Return ""
                 End Select
 
             Case ProductTypes.XH11
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.Less_Than_1_4 : Return "1/15"
-                    Case SessionInfo.HorsepowerOptions.One_Eighth : Return "1/8"
-                    Case SessionInfo.HorsepowerOptions.One_Eighth_Special : Return "1/8 (Up to 1800 RPM)"
-                    Case SessionInfo.HorsepowerOptions.One_Quarter : Return "1/4"
-                    Case SessionInfo.HorsepowerOptions.One_Quarter_Special : Return "1/4 (Up to 1800 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Less_Than_1_4 : Return "1/15"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Eighth : Return "1/8"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Eighth_Special : Return "1/8 (Up to 1800 RPM)"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Quarter : Return "1/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Quarter_Special : Return "1/4 (Up to 1800 RPM)"
                     Case Else : Return ""
                 End Select
 
             Case ProductTypes.CD14
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
                     Case Else : Return ""
                 End Select
 
             Case ProductTypes.BK92, ProductTypes.ECM13
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
-                    Case SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
-                    Case SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
                     Case Else : Return ""
                 End Select
 
             Case ProductTypes.CD15
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.One_Quarter : Return "1/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Quarter : Return "1/4"
                     Case Else : Return ""
                 End Select
 
@@ -136,10 +136,10 @@ Partial Public Class frmAirflowCalc
             ' Types not named above fall back to the four common options.
             Case Else
                 Select Case hp
-                    Case SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
-                    Case SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
-                    Case SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
-                    Case SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Half : Return "1/2"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.One_Third : Return "1/3"
+                    Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Three_Quarter : Return "3/4"
                     Case Else : Return ""
                 End Select
 

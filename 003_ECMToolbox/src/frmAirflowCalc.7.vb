@@ -199,11 +199,11 @@ Partial Public Class frmAirflowCalc
                             ' "high" or "low", including an empty cell, counts as Normal.
                             Select Case strVar
                                 Case "high"
-                                    wt = ZALVOLOR.Airflow.Point.WeightOptions.High
+                                    wt = ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High
                                 Case "low"
-                                    wt = ZALVOLOR.Airflow.Point.WeightOptions.Low
+                                    wt = ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Low
                                 Case Else
-                                    wt = ZALVOLOR.Airflow.Point.WeightOptions.Normal
+                                    wt = ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal
                             End Select
                         Catch ex As Exception
                             ' ''Log the error
@@ -344,7 +344,7 @@ Partial Public Class frmAirflowCalc
         End If
     End Sub
 
-    Private Function CheckMotorConstants(Constants As Double()) As Boolean
+    Private Function CheckMotorConstants(ParamArray Constants As Double()) As Boolean
         For Each val As Double In Constants
             ' Each constant is divided by 2^15 (32768) and its magnitude must not exceed
             ' Half.MaxValue, so a constant of 65536 scales to 2 and passes. An empty array returns

@@ -386,13 +386,13 @@ Partial Public Class frmAirflowCalc
             errMsg = "Cutback Speed must be a numeric value, between " & 0 & " RPM and " & CutbackSpeedMax & " RPM!"
             Return False
         End If
-        Dim cbSpd As Integer = Convert.ToInt32(speed)
+        Dim cbSpd As Integer = System.Convert.ToInt32(speed)
 
         If cbSpd < 0 Then
-            errMsg = "Cutback Speed cannot be lower than: " & Convert.ToString(0) & "  RPM!"
+            errMsg = "Cutback Speed cannot be lower than: " & System.Convert.ToString(0) & "  RPM!"
             Return False
         ElseIf cbSpd > CutbackSpeedMax Then
-            errMsg = "Cutback Speed cannot be greater than: " & Convert.ToString(CutbackSpeedMax) & "  RPM!"
+            errMsg = "Cutback Speed cannot be greater than: " & System.Convert.ToString(CutbackSpeedMax) & "  RPM!"
             Return False
         End If
         Return True

@@ -53,6 +53,13 @@ Partial Public Class frmAirflowCalc : Inherits System.Windows.Forms.Form
     ''' resolves against the process's current directory.
     ''' </summary>
     Private Const sessionFilename As String = "rptSession.xml"
+
+    ' Columns of grdECMData that a captured step reads its target from and writes its action to.
+    Private Enum ColumnSessionGridCheck
+        TargetMotorTorquePercent = 4
+        TargetAirflowCCFM = 5
+        ActionsPerformed = 14
+    End Enum
     ''' <summary>
     ''' The default must stay within CutbackSpeedMin..CutbackSpeedMax. At 1300 it sits inside the 0
     ''' to 2967 range, so any change to the bounds should keep Min &lt;= Default &lt;= Max.

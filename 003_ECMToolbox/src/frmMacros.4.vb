@@ -1,5 +1,5 @@
 Imports ECM_Toolbox.ZALVOLOR.MacroObjects
-Imports ECM_Toolbox.ZALVOLOR.Graphing
+Imports ZALVOLOR.Graphing
 Imports ECM_ComPort_IO_Lib
 Imports C1.Win.C1FlexGrid
 Imports ECM_Objects

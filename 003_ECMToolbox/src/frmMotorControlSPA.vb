@@ -187,7 +187,7 @@ Public Class frmMotorControlSPA
     ''' message and returns False, so False also means the check could not be made.
     ''' </summary>
     Private Function SecondaryMemoryIsSmall(ByVal MotorProductType As ProductTypes) As Boolean
-        Dim UserMemory As SecondaryUserMemory = ECM_Objects.Globals.NewSecondaryMemory(MotorProductType, SecondaryUserMemory.ReadType.ProgramMemory)
+        Dim UserMemory As ECM_Objects.SecondaryUserMemory = ECM_Objects.Globals.NewSecondaryMemory(MotorProductType, ECM_Objects.SecondaryUserMemory.ReadType.ProgramMemory)
 
         Try
             'check if the memory is blank (all 255's).

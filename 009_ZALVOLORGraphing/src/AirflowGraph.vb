@@ -27,6 +27,7 @@ Partial Public Class AirflowGraph
         SpeedToPressure = 4
         ActAirflowPerWattToPressure = 5
         WattsToActAirflowPressurePerWatt = 6
+        ImbeddedSpeed = ActTorqueToSpeed  'the airflow form's name: actual torque against the speed it runs at
     End Enum
 
 #End Region

@@ -1203,6 +1203,14 @@ Partial Public Class GraphControl
                     Dim pointBrush As New SolidBrush(drawColor)
                     g.FillPolygon(pointBrush, corners)
                     pointBrush.Dispose()
+
+                Case Point.StyleOptions.DownTrianglePoint
+                    Dim corners() As PointF = {New PointF(center.X, CSng(center.Y + pointSize / 2)),
+                                               New PointF(CSng(center.X - pointSize / 2), CSng(center.Y - pointSize / 2)),
+                                               New PointF(CSng(center.X + pointSize / 2), CSng(center.Y - pointSize / 2))}
+                    Dim pointPen As New Pen(drawColor, penWidth)
+                    g.DrawPolygon(pointPen, corners)
+                    pointPen.Dispose()
             End Select
         End If
     End Sub 'DrawPoint

@@ -9,6 +9,7 @@ Public Class Grid
         DottedLines
         Dots
         Crosshairs
+        LinesWithAxis = SolidLines
     End Enum
     Public Const CrosshairWidth As Single = 4
     ''' <summary>

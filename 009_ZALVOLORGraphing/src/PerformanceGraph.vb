@@ -30,6 +30,7 @@ Public Class PerformanceGraph
         Medium = &H3E8
         Fast = &H1F4
         Running = &HC8
+        r500ms = Fast
     End Enum
 
     ''' <summary>

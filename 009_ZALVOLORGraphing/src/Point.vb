@@ -18,6 +18,15 @@ Public Class Point
         FilledSquare
         HollowDiamond
         FilledDiamond
+        DownTrianglePoint
+        ' Names the airflow form uses: data points, the motor's operating point (blinking
+        ' between outline and filled), and None for a point that shows only its selection.
+        CirclePoint = FilledCircle
+        Diamond = FilledDiamond
+        DrawnOnly = FilledDiamond
+        AddSelectionIndicatorOnly = None
+        MotorOpPointOutline = HollowSquare
+        MotorOpPointInline = FilledSquare
     End Enum
     Public Event ObjectChanged(sender As Point)
 

@@ -33,6 +33,7 @@ Public Class ECM_Application_Info
     Public Property Customer As String = ""
     Public Property Notes As String = ""
     Public Property PlantFilter As String = ""
+    Public Property CustomerID As String = ""
     Public Property SchemaVersion As String = ECM_Application.CurrentSchemaVersion.ToString()
     Public Property MotorProductType As UserMemory.ProductTypes
     Public ReadOnly Property ModelInfos As New List(Of ECM_Model_Info)

@@ -1885,3 +1885,16 @@ Namespace ZALVOLOR.Airflow
 
     End Class
 End Namespace
+
+''' <summary>The operating-mode bits a program of the older model file format maps its mode to when it is opened.</summary>
+Public Module ECM_Enumerations
+    Public Const vbPWM_Heat_Cool_Program As Integer = &H1
+    Public Const vbPWM_H_T_ As Integer = &H2
+    Public Const vbTstat As Integer = &H4
+    Public Const vbPWM_PSC_HC_Program As Integer = &H8
+    Public Const vbPWM_Cool_Only As Integer = &H10
+    Public Const vbNoRun_Program As Integer = &H20
+    Public Const vbPWM_0_10V As Integer = &H40
+    Public Const vbPWM_4_20mA As Integer = &H80
+    Public Const vbSerialCommand As Integer = &H100
+End Module
