@@ -318,6 +318,26 @@ Partial Public Class frmMacros
         End If
     End Sub
 
+    ''' <summary>
+    ''' Turns the batch in tmpQ into the queue MotorController runs. MotorController sends each command
+    ''' DelayAfterSend seconds after the one before it and handles mwaitforstop and mrepeat itself, so
+    ''' every command is queued with DefaultDelayBetweenCommands, except an mdelay, which sends nothing
+    ''' and waits its argument. Example: selectpulseprofile at 0, mdelay at 0.15, executeprofilebuf at 7.15.
+    ''' </summary>
+    Private Sub BuildCmdQFromTmpQ()
+        Dim cmd As Command
+
+        cmdQ.Clear()
+        For Each cmd In tmpQ
+            If cmd.Name.ToLower = "mdelay" Then
+                cmd.DelayAfterSend = CType(cmd.Arguments.Item(0).Value, Double)
+            Else
+                cmd.DelayAfterSend = DefaultDelayBetweenCommands
+            End If
+            cmdQ.Enqueue(cmd)
+        Next
+    End Sub
+
 #End Region
 
     Private Function GetPollOrder() As String()

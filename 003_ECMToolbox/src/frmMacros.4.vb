@@ -1,4 +1,4 @@
-Imports ECM_Toolbox.ZALVOLOR.MacroObjects
+Imports ZALVOLOR.MacroObjects
 Imports ZALVOLOR.Graphing
 Imports ECM_ComPort_IO_Lib
 Imports C1.Win.C1FlexGrid

@@ -396,6 +396,35 @@ Partial Public Class frmMacros
 	End Function
 
 	''' <summary>
+	''' ICM2File holds the model sheet row by row, as Import_Data keeps it: rows 1 to 6 and 32 to 38
+	''' are text lines kept whole, every other row gives eight cells, columns A to H. The cells are
+	''' put into ICM2SheetCells under their names ("F46"). Returns 3 when nothing was read, 2 when the
+	''' cells do not fill whole rows up to row 98, 1 when the blower mode (F31) is neither airflow (4)
+	''' nor torque (5), and 0 when the sheet can be used.
+	''' </summary>
+	Private Function Inspect_data() As Integer
+		If ICM2File Is Nothing Then Return 3
+		If ICM2File.Length < 693 Or (ICM2File.Length - 213) Mod 8 <> 0 Then Return 2
+
+		Dim Row As Integer = 7
+		Dim Index As Integer = 6
+		Do While Index < ICM2File.Length
+			If Row = 32 Then
+				Index += 7
+				Row = 39
+			End If
+			For Col As Integer = 0 To 7
+				ICM2SheetCells(Chr(Asc("A") + Col) & Row) = ICM2File(Index + Col)
+			Next
+			Index += 8
+			Row += 1
+		Loop
+
+		If ICM2SheetCells("F31") <> "4" And ICM2SheetCells("F31") <> "5" Then Return 1
+		Return 0
+	End Function
+
+	''' <summary>
 	''' Maps codes "0" to "15" to minutes in uneven steps, for example "7" gives "2.50". The input
 	''' must match exactly, so "07" or " 7" gives "Error", and callers must check for that string.
 	''' </summary>

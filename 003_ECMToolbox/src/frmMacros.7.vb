@@ -490,6 +490,40 @@ Partial Public Class frmMacros
 
 #End Region
 
+#Region "CalculateCFM and CalculateTorque"
+    ''' <summary>
+    ''' Airflow demand in CFM. With Percent 0 the cell value is an airflow, scaled by K_Constants; with
+    ''' Percent 1 it is a percentage of BaseDemand. The result is rounded and raised to FloorDemand
+    ''' (G68), and OutputOfRange tells whether it is above MaxDemand, the maximum airflow (G63).
+    ''' </summary>
+    Private Function CalculateCFM(ByRef OutputOfRange As Boolean, _
+                                  ByVal Percent As Integer, _
+                                  ByVal K_Constants As Double, _
+                                  ByVal CellValue As Double, _
+                                  ByVal BaseDemand As Double) As Double
+        Dim Demand As Double = Int(K_Constants * CellValue * IIf(Percent = 1, BaseDemand / 100, 1) + 0.5)
+        If Demand < FloorDemand Then Demand = FloorDemand
+        OutputOfRange = Demand > MaxDemand
+        Return Demand
+    End Function
+
+    ''' <summary>
+    ''' Torque demand in Oz-ft, worked out as in CalculateCFM without the floor. The limit is
+    ''' MaxDemand, which MakeMacro has set from the same horsepower HP (B26); an unknown horsepower
+    ''' leaves it at 0, so any torque is out of range.
+    ''' </summary>
+    Private Function CalculateTorque(ByRef OutputOfRange As Boolean, _
+                                     ByVal Percent As Integer, _
+                                     ByVal K_Constants As Double, _
+                                     ByVal CellValue As Double, _
+                                     ByVal BaseDemand As Double, _
+                                     ByVal HP As String) As Double
+        Dim Demand As Double = Int(K_Constants * CellValue * IIf(Percent = 1, BaseDemand / 100, 1) + 0.5)
+        OutputOfRange = Demand > MaxDemand
+        Return Demand
+    End Function
+#End Region
+
 #End Region
 
 #Region "CheckBoxSpecific"

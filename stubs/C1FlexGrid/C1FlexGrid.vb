@@ -120,7 +120,17 @@ Public Class C1FlexGrid
 
     ' Adds a row holding the tab-separated items, from column 0 on.
     Public Sub AddItem(ByVal items As String)
-        Dim r As Integer = _rows.Add().Index
+        Fill(_rows.Add().Index, items)
+    End Sub
+
+    ' Inserts the row at the index.
+    Public Sub AddItem(ByVal items As String, ByVal index As Integer)
+        BaseRows.Insert(index, 1)
+        ApplyFixed()
+        Fill(index, items)
+    End Sub
+
+    Private Sub Fill(ByVal r As Integer, ByVal items As String)
         Dim parts() As String = items.Split(ControlChars.Tab)
         For c As Integer = 0 To Math.Min(parts.Length, ColumnCount) - 1
             Item(r, c) = parts(c)
