@@ -1,5 +1,5 @@
 #Region "Imports Statements"
-Imports MELVAVEL_Objects.UserMemory
+Imports ECM_Objects.UserMemory
 #End Region
 
 ''' <summary>
@@ -149,6 +149,17 @@ Public Class A_Constants
             Me.txtConstantA4.Enabled = Me._Enabled
         End Set
     End Property
+
+    ''' <summary>The torque table these constants are read against: the one of their product type.</summary>
+    Public ReadOnly Property CurrentTorqueTable As TorqueTableInfo
+        Get
+            Return New TorqueTableInfo With {.Table = m_ProductType}
+        End Get
+    End Property
+
+    Public Structure TorqueTableInfo
+        Public Table As ProductTypes
+    End Structure
 
     Public Property ProductType() As ProductTypes
         Get

@@ -8,7 +8,7 @@ Public Class Ctl_Configure_PWMSignal_3P0
     Private Original_MinDemand As Double
     Private Original_MaxDemand As Double
 
-    Private WithEvents m_EE As ECM_Objects.UserMemory3P0
+    Private WithEvents m_EE As ECM_Objects.UserMemory
 
     Friend _IsLoading As Boolean = False
 
@@ -40,11 +40,11 @@ Public Class Ctl_Configure_PWMSignal_3P0
 
 #Region " Properties "
 
-    Public Property EE() As ECM_Objects.UserMemory3P0
+    Public Property EE() As ECM_Objects.UserMemory
         Get
             Return m_EE
         End Get
-        Set(ByVal value As ECM_Objects.UserMemory3P0)
+        Set(ByVal value As ECM_Objects.UserMemory)
             'This is an error condition.  We need a non-null value to work with here.
             If (value Is Nothing) Then Return
             'Flag the system that we are loading values from EE.

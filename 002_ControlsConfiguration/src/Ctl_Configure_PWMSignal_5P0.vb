@@ -1,5 +1,5 @@
 Imports ECM_Toolbox_Application
-Imports ECM_Toolbox_Application.frmDemandAdj
+Imports Controls_Configuration.frmDemandAdj
 Imports ECM_Objects
 Imports C1.Win.C1Chart
 Imports System.Drawing

@@ -94,11 +94,11 @@ Public Class Ctl_Configure_PWMSignal_CR142_Ice
         ' as "1195".
         Dim MaxSpeed = VarSpeedMax - MinSpeedDifference * VarSpeedMax
         If VarSpeedMin > MaxSpeed Then
-            MsgBox("Speed cannot be greater than " & Format(MaxSpeed, SP_FORMAT) & " RPM.", , "Input Error")
+            MsgBox("Speed cannot be greater than " & Strings.Format(MaxSpeed, SP_FORMAT) & " RPM.", , "Input Error")
             e.Cancel = True
             Exit Sub
         ElseIf VarSpeedMin < MinSpeed Then
-            MsgBox("Speed must be at least " & Format(MinSpeed, SP_FORMAT) & " RPM.", , "Input Error")
+            MsgBox("Speed must be at least " & Strings.Format(MinSpeed, SP_FORMAT) & " RPM.", , "Input Error")
             e.Cancel = True
         End If
     End Sub
@@ -130,14 +130,14 @@ Public Class Ctl_Configure_PWMSignal_CR142_Ice
         ' 300 * 1.004 = 301.2, shown and written back as "301".
         Dim mimimumSpeed = 300 * MinSpeedDifferenceMultiplier
         If VarSpeedMax < mimimumSpeed Then
-            MsgBox("Speed must be at least " & Format(mimimumSpeed, SP_FORMAT) & " RPM.", , "Input Error")
+            MsgBox("Speed must be at least " & Strings.Format(mimimumSpeed, SP_FORMAT) & " RPM.", , "Input Error")
             txtUBSpeed.Text = mimimumSpeed.ToString("F0")
             txtUBSpeed.SelectAll()
             ' Cancelling with the corrected text keeps focus in the box until the value passes.
             e.Cancel = True
             Exit Sub
         ElseIf VarSpeedMax > MAX_SPEED_FOR_HS_MOTOR Then
-            MsgBox("Speed cannot be greater than " & Format(MAX_SPEED_FOR_HS_MOTOR, SP_FORMAT) & " RPM.", , "Input Error")
+            MsgBox("Speed cannot be greater than " & Strings.Format(MAX_SPEED_FOR_HS_MOTOR, SP_FORMAT) & " RPM.", , "Input Error")
             txtUBSpeed.Text = MAX_SPEED_FOR_HS_MOTOR.ToString("F0")
             txtUBSpeed.SelectAll()
             e.Cancel = True
@@ -305,7 +305,7 @@ Public Class Ctl_Configure_PWMSignal_CR142_Ice
             txtLBDC.Text = Round((ValueAsPct(EE.PWMTurnOffPoint) / 100) * 10, 1, MidpointRounding.AwayFromZero).ToString("0")
             txtUBDC.Text = "10"
         Else
-            txtLBDC.Text = Format(ValueAsPct(EE.PWMTurnOffPoint), PCT_FORMAT)
+            txtLBDC.Text = Strings.Format(ValueAsPct(EE.PWMTurnOffPoint), PCT_FORMAT)
             txtUBDC.Text = MaxDutyCycle.ToString(PCT_FORMAT)
         End If
 
@@ -316,8 +316,8 @@ Public Class Ctl_Configure_PWMSignal_CR142_Ice
         ' The stored speeds are passed as the points at raw 0 and 255 and evaluated at the
         ' turn-off point. The Min box therefore reads in the same terms MinVarSpeed converts back
         ' from.
-        txtLBSpeed.Text = Format(ECM_Objects.UserMemory.GetIntercetion(0, VarSpeedMin, 255, VarSpeedMax, m_EE.PWMTurnOffPoint), "0")
-        txtUBSpeed.Text = Format(VarSpeedMax, "0")
+        txtLBSpeed.Text = Strings.Format(ECM_Objects.UserMemory.GetIntercetion(0, VarSpeedMin, 255, VarSpeedMax, m_EE.PWMTurnOffPoint), "0")
+        txtUBSpeed.Text = Strings.Format(VarSpeedMax, "0")
 
         ' 0 is shown as CW, and any other value as CCW.
         If EE.PWMRotation = 0 Then
@@ -408,7 +408,7 @@ Public Class Ctl_Configure_PWMSignal_CR142_Ice
 #End Region
     Private Sub Initialize()
         ' A blank image lets the panel draw before EE is assigned.
-        m_EE = New UserMemoryCR142ICE("")
+        m_EE = New ECM_Objects.UserMemoryCR142ICE("")
         UpdateUserInterface()
 
     End Sub

@@ -1,5 +1,25 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Ctl_Diagnostic
     Inherits System.Windows.Forms.UserControl
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -882,5 +902,23 @@ Partial Class Ctl_Diagnostic
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents pnlEditor As System.Windows.Forms.Panel
+    Friend WithEvents grpGroupNumber As System.Windows.Forms.GroupBox
+    Friend WithEvents grpHP As System.Windows.Forms.GroupBox
+    Friend WithEvents grpFirmware As System.Windows.Forms.GroupBox
+    Friend WithEvents grpSerialNumber As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlHelp As System.Windows.Forms.Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlTabPages As System.Windows.Forms.Panel
+    Friend WithEvents tabFriendlyData As System.Windows.Forms.TabPage
+    Friend WithEvents grpAdditionalInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents Splitter4 As System.Windows.Forms.Splitter
+    Friend WithEvents grpTotals As System.Windows.Forms.GroupBox
+    Friend WithEvents Splitter3 As System.Windows.Forms.Splitter
+    Friend WithEvents grpLastDataPoint As System.Windows.Forms.GroupBox
 
 End Class

@@ -92,7 +92,7 @@ Partial Public Class Ctl_Diagnostic
                 Case "eePassmarks"
                     ' Convert.ToInt16 throws an OverflowException if PassMarks is outside the
                     ' Short range.
-                    lParameterValue = SecondaryUserMemory.DecToBin(Convert.ToInt16(EE.PassMarks))
+                    lParameterValue = ECM_Objects.SecondaryUserMemory.DecToBin(Convert.ToInt16(EE.PassMarks))
                 Case "eePassmarksNew_0"
                     lParameterValue = EE.PassedBurnIn
                 Case "eePassmarksNew_1"
@@ -213,7 +213,7 @@ Partial Public Class Ctl_Diagnostic
 
         ' A new memory object is created for every record, so nothing from the previously shown
         ' record remains.
-        EE = Globals.NewSecondaryMemory(m_MotorProductType, SecondaryUserMemory.ReadType.None)
+        EE = Globals.NewSecondaryMemory(m_MotorProductType, ECM_Objects.SecondaryUserMemory.ReadType.None)
         EE.Firmware = motorVersion
 
         ' A trailing "|" in the byte list leaves an empty last element after Split, and CByte("")

@@ -36,6 +36,7 @@ Partial Class Ctl_Multiplier_Xterior
         Me._auxOutLbl = New System.Windows.Forms.Label()
         Me._auxOutCmb = New System.Windows.Forms.ComboBox()
         Me._toolTips = New System.Windows.Forms.ToolTip(Me.components)
+        Me._airFlowConstCtrl = New Controls_Configuration.A_Constants()
         Me._PIDGrp.SuspendLayout()
         Me._outChannelGrp.SuspendLayout()
         Me.SuspendLayout()
@@ -161,12 +162,20 @@ Partial Class Ctl_Multiplier_Xterior
         Me._auxOutCmb.Size = New System.Drawing.Size(182, 21)
         Me._auxOutCmb.TabIndex = 1
         '
+        '_airFlowConstCtrl
+        '
+        Me._airFlowConstCtrl.Location = New System.Drawing.Point(303, 3)
+        Me._airFlowConstCtrl.Name = "_airFlowConstCtrl"
+        Me._airFlowConstCtrl.Size = New System.Drawing.Size(200, 56)
+        Me._airFlowConstCtrl.Visible = False
+        '
         'Ctl_Multiplier_Xterior
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me._outChannelGrp)
         Me.Controls.Add(Me._PIDGrp)
+        Me.Controls.Add(Me._airFlowConstCtrl)
         Me.Name = "Ctl_Multiplier_Xterior"
         Me.Size = New System.Drawing.Size(560, 274)
         Me._PIDGrp.ResumeLayout(False)

@@ -551,10 +551,10 @@ Public Class Ctl_Profile_Editor
 
                         ' Get the list of all macros in this group
 
-                        Dim MacFileMan As New Controls_Configuration.ZALVOLOR.MacroObjects.MacroFileManager
+                        Dim MacFileMan As New ZALVOLOR.MacroObjects.MacroFileManager
                         MacFileMan.UserFilesPath = Me.DataFilePath
-                        Dim AllGrps As Controls_Configuration.ZALVOLOR.MacroObjects.GroupCollection = MacFileMan.GetGroups()
-                        Dim TargetGroup As Controls_Configuration.ZALVOLOR.MacroObjects.Group = Nothing
+                        Dim AllGrps As ZALVOLOR.MacroObjects.GroupCollection = MacFileMan.GetGroups()
+                        Dim TargetGroup As ZALVOLOR.MacroObjects.Group = Nothing
                         ' Find the group
                         For i As Integer = 0 To AllGrps.Count - 1
                             ' The group lookup uses the full name, before truncation.
@@ -568,15 +568,15 @@ Public Class Ctl_Profile_Editor
                             Exit Try
                         End If
 
-                        Dim AllMacrosList As Controls_Configuration.ZALVOLOR.MacroObjects.MacroCollection = _
-                            MacFileMan.GetMacros(Controls_Configuration.ZALVOLOR.MacroObjects.MacroFileManager.MacroTypeOptions.Macro, _
+                        Dim AllMacrosList As ZALVOLOR.MacroObjects.MacroCollection = _
+                            MacFileMan.GetMacros(ZALVOLOR.MacroObjects.MacroFileManager.MacroTypeOptions.Macro, _
                                                  ECM_Objects.UserMemory.ProductTypes.UserScan)
                         For Each o As Object In TargetGroup.Items
-                            If TypeOf o Is Controls_Configuration.ZALVOLOR.MacroObjects.GroupMacroName Then
-                                Dim gMac As Controls_Configuration.ZALVOLOR.MacroObjects.GroupMacroName
-                                gMac = CType(o, Controls_Configuration.ZALVOLOR.MacroObjects.GroupMacroName)
+                            If TypeOf o Is ZALVOLOR.MacroObjects.GroupMacroName Then
+                                Dim gMac As ZALVOLOR.MacroObjects.GroupMacroName
+                                gMac = CType(o, ZALVOLOR.MacroObjects.GroupMacroName)
                                 ' Have to find the name to find its type
-                                For Each macro As Controls_Configuration.ZALVOLOR.MacroObjects.Macro In AllMacrosList
+                                For Each macro As ZALVOLOR.MacroObjects.Macro In AllMacrosList
                                     If macro.Name = gMac.Name Then
                                         ' Add this Macro
                                         If Not MacFilesToLoad Is Nothing Then

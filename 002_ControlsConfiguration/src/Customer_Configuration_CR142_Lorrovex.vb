@@ -424,7 +424,7 @@ Public Class Customer_Configuration_CR142_Lorrovex
 
         'do the insert
         If insertAt < Me.TabControl1.TabPages.Count - 1 Then
-            For i = insertAt To Me.TabControl1.TabPages.Count - 2
+            For i As Integer = insertAt To Me.TabControl1.TabPages.Count - 2
                 Dim myTab As TabPage = Me.TabControl1.TabPages(insertAt)
                 Me.TabControl1.TabPages.Remove(myTab)
                 Me.TabControl1.TabPages.Add(myTab)

@@ -138,7 +138,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
 
         With Me.ChartDemand.ChartArea
             If Me.rbSpecTq.Checked = True Then
-                .AxisY.Max = GetFullOutputTorque(ThisHP, EE.MotorProductType)
+                .AxisY.Max = App.GetFullOutputTorque(ThisHP, EE.MotorProductType)
             Else
                 .AxisY.Max = 100
             End If
@@ -184,7 +184,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
 
         With Me.Ctl_Chart_2D1.ChartArea
             If Me.rbSpecTq.Checked = True Then
-                .AxisY.Max = GetFullOutputTorque(ThisHP, EE.MotorProductType)
+                .AxisY.Max = App.GetFullOutputTorque(ThisHP, EE.MotorProductType)
             Else
                 .AxisY.Max = 100
             End If

@@ -59,6 +59,8 @@ Partial Class Customer_Configuration_FENVOVEL
         Me.lblPgmVolts = New System.Windows.Forms.Label()
         Me.tabPWM = New System.Windows.Forms.TabPage()
         Me.tabDisc = New System.Windows.Forms.TabPage()
+        Me.Ctl_Configure_PWMSignal1 = New Controls_Configuration.Ctl_Configure_PWMSignal_FENVOVEL()
+        Me.Ctl_Configure_DiscreteSignal1 = New Controls_Configuration.Ctl_Configure_DiscreteSignal_FENVOVEL()
         Me.TabControl1 = New System.Windows.Forms.TabControl()
         Me.lblRegMode = New System.Windows.Forms.Label()
         Me.gpPwrConstants = New System.Windows.Forms.GroupBox()
@@ -175,6 +177,7 @@ Partial Class Customer_Configuration_FENVOVEL
         '
         'tabPWM
         '
+        Me.tabPWM.Controls.Add(Me.Ctl_Configure_PWMSignal1)
         Me.tabPWM.Location = New System.Drawing.Point(4, 22)
         Me.tabPWM.Margin = New System.Windows.Forms.Padding(4)
         Me.tabPWM.Name = "tabPWM"
@@ -182,14 +185,31 @@ Partial Class Customer_Configuration_FENVOVEL
         Me.tabPWM.TabIndex = 0
         Me.tabPWM.Text = "PWM Signal"
         '
+        'Ctl_Configure_PWMSignal1
+        '
+        Me.Ctl_Configure_PWMSignal1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Ctl_Configure_PWMSignal1.Location = New System.Drawing.Point(0, 0)
+        Me.Ctl_Configure_PWMSignal1.Name = "Ctl_Configure_PWMSignal1"
+        Me.Ctl_Configure_PWMSignal1.Size = New System.Drawing.Size(1084, 349)
+        Me.Ctl_Configure_PWMSignal1.TabIndex = 0
+        '
         'tabDisc
         '
+        Me.tabDisc.Controls.Add(Me.Ctl_Configure_DiscreteSignal1)
         Me.tabDisc.Location = New System.Drawing.Point(4, 22)
         Me.tabDisc.Margin = New System.Windows.Forms.Padding(4)
         Me.tabDisc.Name = "tabDisc"
         Me.tabDisc.Size = New System.Drawing.Size(1084, 349)
         Me.tabDisc.TabIndex = 1
         Me.tabDisc.Text = "Discrete Signal"
+        '
+        'Ctl_Configure_DiscreteSignal1
+        '
+        Me.Ctl_Configure_DiscreteSignal1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Ctl_Configure_DiscreteSignal1.Location = New System.Drawing.Point(0, 0)
+        Me.Ctl_Configure_DiscreteSignal1.Name = "Ctl_Configure_DiscreteSignal1"
+        Me.Ctl_Configure_DiscreteSignal1.Size = New System.Drawing.Size(1084, 349)
+        Me.Ctl_Configure_DiscreteSignal1.TabIndex = 0
         '
         'TabControl1
         '

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Imports MELVAVEL_Objects
+Imports ECM_Objects
 Partial Public Class K_Constants
 
     ''' <summary>

@@ -125,11 +125,11 @@ Partial Public Class Lab_Configuration
                     asciVal = ValueAsASCII(EE.ByteValueAt(offset))
                 Case "W"
                     decVal = EE.WordValueAt(offset)
-                    hexVal = ValueAsHex(EE.WordValueAt(offset), 4)
+                    hexVal = ValueAsHex(EE.WordValueAt(offset), 4S)
                     asciVal = ValueAsASCII(EE.WordValueAt(offset))
                 Case "L"
                     decVal = EE.LongWordValueAt(offset)
-                    hexVal = ValueAsHex(EE.LongWordValueAt(offset), 8)
+                    hexVal = ValueAsHex(EE.LongWordValueAt(offset), 8S)
                     asciVal = ValueAsASCII(EE.LongWordValueAt(offset))
                 Case "U"
                     decVal = EE.ByteValueAt(offset)
@@ -246,11 +246,11 @@ Partial Public Class Lab_Configuration
                                     asciVal = ValueAsASCII(EE.ByteValueAt(offset))
                                 Case "W"
                                     decVal = EE.WordValueAt(offset)
-                                    hexVal = ValueAsHex(EE.WordValueAt(offset), 4)
+                                    hexVal = ValueAsHex(EE.WordValueAt(offset), 4S)
                                     asciVal = ValueAsASCII(EE.WordValueAt(offset))
                                 Case "L"
                                     decVal = EE.LongWordValueAt(offset)
-                                    hexVal = ValueAsHex(EE.LongWordValueAt(offset), 8)
+                                    hexVal = ValueAsHex(EE.LongWordValueAt(offset), 8S)
                                     asciVal = ValueAsASCII(EE.LongWordValueAt(offset))
                                 Case "U"
                                     decVal = EE.ByteValueAt(offset)

@@ -1,4 +1,4 @@
-Imports Controls_Configuration.ZALVOLOR.MacroObjects
+Imports ZALVOLOR.MacroObjects
 ''' <summary>
 ''' Lets the user pick one saved group or macro; the caller reads its name from NameOfSelectedGroup
 ''' or NameOfSelectedMacro.

@@ -1,4 +1,4 @@
-Imports Controls_Configuration.ZALVOLOR.MacroObjects
+Imports ZALVOLOR.MacroObjects
 Imports System.Windows.Forms
 Imports C1.Win.C1FlexGrid
 

@@ -1,7 +1,7 @@
 Imports ECM_Toolbox_Exception_Lib
 Imports EcmMath.Math.Expressions
 
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 
 
     ' <summary>
@@ -181,6 +181,9 @@ Namespace ZALVOLOR.MacroObjects
         End Property
 
 
+        ''' <summary>Seconds the motor controller waits after the previous command before sending this one; not saved.</summary>
+        <System.Xml.Serialization.XmlIgnore()> Public Property DelayAfterSend As Double
+
         ''' <summary>
         ''' Property for time when a message should be send 
         ''' </summary>
@@ -313,7 +316,7 @@ Namespace ZALVOLOR.MacroObjects
                 ' started from UnfriendlyString or ToString.
                 If CommandMode <> Command.CommandModes.Receive Then
                     If PromptArgs = True And Arguments.Count > 0 Then
-                        Dim poForm As New frmPromptValues
+                        Dim poForm As New Controls_Configuration.frmPromptValues
                         Dim aArgument As Argument
                         For Each aArgument In Arguments
                             Dim aArg As New NamedValue
@@ -643,11 +646,16 @@ Namespace ZALVOLOR.MacroObjects
             Send
             Receive
             Generic
+            FactoryMode
         End Enum
 
         Public Enum CommandTypes
             Protocol
             Meta
+            SingleCommand
+            InternationalControlCommandSystem
+            Receive
+            <System.Xml.Serialization.XmlIgnore()> Normal = Protocol
         End Enum
     End Class
 

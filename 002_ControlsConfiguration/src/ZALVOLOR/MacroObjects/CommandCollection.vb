@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On 
 
 Imports System.Collections
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 ''' <summary>
 ''' DataChanged is raised before the change is applied, and only by Remove and the indexer setter.
 ''' Add raises nothing.

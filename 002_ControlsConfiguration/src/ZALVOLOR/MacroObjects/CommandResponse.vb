@@ -1,4 +1,4 @@
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 <Serializable()>
 Public Class CommandResponse
 

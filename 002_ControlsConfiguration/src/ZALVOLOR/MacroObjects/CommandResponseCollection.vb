@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On 
 
 Imports System.Collections
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 ''' <summary>
 ''' Typed list of CommandResponse items. Each item serializes as a CommandResponse XML element, and
 ''' no change event is raised.

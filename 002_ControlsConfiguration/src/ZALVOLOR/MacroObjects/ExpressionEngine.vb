@@ -1,4 +1,4 @@
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 ''' <summary>
 ''' Provides methods to evaluate numeric function expressions
 ''' </summary>

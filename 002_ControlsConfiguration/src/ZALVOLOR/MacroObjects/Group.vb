@@ -5,7 +5,7 @@ Imports System.Xml.Serialization
 Imports System.Runtime.Serialization.Formatters.Binary
 #End Region
 
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 #Region "Group"
     ''' <summary>
     ''' Serializable is required because Clone copies through BinaryFormatter; every object

@@ -7,7 +7,7 @@ Imports ECM_Objects
 Imports ECM_Objects.UserMemory
 
 
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 ''' <summary>
 ''' A stored command sequence. Changing its name, its notes or its command list stamps the current
 ''' time and Windows user name on it.
@@ -20,6 +20,7 @@ Namespace ZALVOLOR.MacroObjects
     Public Enum MacroTypes
         Protocol
         Meta
+        UserDefined
     End Enum
     Private _macroType As MacroTypes
 
@@ -257,10 +258,17 @@ Public Class MacroFileManager
         MacroExtension
         ProtocolExtension
         GroupExtension
+        [Default] = MacroExtension
+        tfpf = ProtocolExtension
     End Enum
     Public Enum MacroTypeOptions
         Macro
         Protocol
+        User = Macro
+        AllMacros = Macro
+        All = Macro
+        ProgramMotor = Protocol
+        International = Protocol
     End Enum
 
     ''' <summary>

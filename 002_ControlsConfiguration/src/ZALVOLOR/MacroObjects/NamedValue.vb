@@ -1,4 +1,4 @@
-Namespace ZALVOLOR.MacroObjects
+Namespace Global.ZALVOLOR.MacroObjects
 Public Class NamedValue
     Private _name As String
     Private _value As Double
