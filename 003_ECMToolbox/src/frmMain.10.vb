@@ -176,10 +176,11 @@ Partial Public Class frmMain
     Private Sub SetBackgroundImage()
         Dim qualifiedImage As String = Me.ImageFileName()
         If qualifiedImage <> "" Then
-            If System.IO.File.Exists(Application.StartupPath & "\graphics\" & qualifiedImage) Then
-                m_BackgroundImage = Image.FromFile(Application.StartupPath & "\graphics\" & qualifiedImage)
+            ' Path.Combine: Image.FromFile takes no backslash separators under Mono.
+            If System.IO.File.Exists(System.IO.Path.Combine(Application.StartupPath, "graphics", qualifiedImage)) Then
+                m_BackgroundImage = Image.FromFile(System.IO.Path.Combine(Application.StartupPath, "graphics", qualifiedImage))
             Else
-                m_BackgroundImage = Image.FromFile(Application.StartupPath & "\" & qualifiedImage)
+                m_BackgroundImage = Image.FromFile(System.IO.Path.Combine(Application.StartupPath, qualifiedImage))
             End If
         End If
     End Sub
