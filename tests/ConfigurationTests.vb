@@ -1,0 +1,128 @@
+Imports System.Windows.Forms
+Imports Controls_Configuration
+Imports ECM_Objects
+Imports ECM_Toolbox_Exception_Lib
+
+Public Class ConfigurationTests
+
+    ''' <summary>The program's settings as ECMApplication reads them; the port is never opened here.</summary>
+    Private Class TestSettings
+        Inherits System.Configuration.ApplicationSettingsBase
+        <System.Configuration.UserScopedSetting(), System.Configuration.DefaultSettingValue("1")>
+        Public Property COMMPORT As Integer
+            Get
+                Return CInt(Me("COMMPORT"))
+            End Get
+            Set(value As Integer)
+                Me("COMMPORT") = value
+            End Set
+        End Property
+    End Class
+
+    Private Shared Function Screen(ee As UserMemory, pt As UserMemory.ProductTypes) As CustomerConfigurationBase
+        ECM_Toolbox_Application.ECMApplication.Settings = New TestSettings()
+        ee.MotorProductType = pt
+        Return CustomerConfigurationBase.CreateConfigurationControl(ee, New ECM_Toolbox_Application.ECMApplication(), Nothing)
+    End Function
+
+    <Fact>
+    Public Sub TheFactoryBuildsTheX13ScreenThatWritesTheRotationToEveryTap()
+        Dim ee As New UserMemoryX13("")
+        ee.Rotation(UserMemory.Tap.SpeedSet1) = UserMemory.Rotation_Direction.CW
+        Using ctl = Screen(ee, UserMemory.ProductTypes.Explorer_i13)
+            Assert.IsType(Of Customer_Configuration_X13)(ctl)
+            Dim rot = Find(Of ComboBox)(ctl, "cboRotDir")
+            Assert.Equal("CW", rot.Text)
+            rot.Text = "CCW"
+            For Each tap In {UserMemory.Tap.SpeedSet1, UserMemory.Tap.SpeedSet3, UserMemory.Tap.SpeedSet5}
+                Assert.Equal(UserMemory.Rotation_Direction.CCW, ee.Rotation(tap))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheFactoryBuildsTheCR59IceScreenThatWritesTheHorsepower()
+        Dim ee As New UserMemoryCR59ICE("")
+        ee.Horsepower = UserMemory.HP.UnavHP10
+        Using ctl = Screen(ee, UserMemory.ProductTypes.CR59_ICE)
+            Dim hp = Find(Of ComboBox)(ctl, "cboHP")
+            Assert.Equal("1/10", hp.Text)
+            hp.Text = "1/15"
+            Assert.Equal(UserMemory.HP.CR34_0_045, ee.Horsepower)
+        End Using
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(owner As Control, name As String) As T
+        Return DirectCast(owner.Controls.Find(name, True)(0), T)
+    End Function
+
+    <Fact>
+    Public Sub ThePwmPanelShowsTheImageAndWritesEditsBack()
+        Dim ee As New UserMemory59("")
+        ee.PWMTurnOffPoint = 51
+        ee.PWMTurnOnPoint = 64
+        ee.PWMRotation = UserMemory.Rotation_Direction.CW
+        Using panel As New Ctl_Configure_PWMSignal_59()
+            panel.EE = ee
+            Assert.Same(ee, panel.EE)
+            Assert.Equal("20.00", Find(Of TextBox)(panel, "txtMinDC").Text)
+            Assert.Equal("CW", Find(Of ComboBox)(panel, "cboRotDir1").Text)
+
+            Find(Of TextBox)(panel, "txtOnDC").Text = "40"
+            panel.StoreValues()
+            Assert.Equal(102.0, ee.PWMTurnOnPoint)
+            Find(Of ComboBox)(panel, "cboRotDir1").Text = "CCW"
+            Assert.Equal(UserMemory.Rotation_Direction.CCW, CType(ee.PWMRotation, UserMemory.Rotation_Direction))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMultiplierPanelWritesTheAuxOutputAndRejectsAnUnknownOne()
+        Dim ee As New UserMemory59("")
+        ee.OutputState = UserMemory.Output_Mode.Dual_MODE
+        Using panel As New Ctl_Multiplier_59()
+            panel.EE = ee
+            Dim aux = Find(Of ComboBox)(panel, "_auxOutCmb")
+            Assert.Equal(1, aux.SelectedIndex)
+            aux.SelectedIndex = 0
+            Assert.Equal(UserMemory.Output_Mode.RPM_Mode, ee.OutputState)
+        End Using
+
+        Dim bad As New UserMemory59("")
+        bad.OutputState = UserMemory.Output_Mode.Blink
+        Using panel As New Ctl_Multiplier_59()
+            Dim ex = Assert.Throws(Of CustomerConfigException)(Sub() panel.EE = bad)
+            Assert.IsType(Of ArgumentOutOfRangeException)(ex.InnerException)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub TheDiagnosticControlDecodesTheBlackBoxReadFromTheMotor()
+        Dim device As New EcmDevice.Device()
+        Dim server As New EcmDevice.Server(device)
+        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & server.Start(0)
+        Try
+            Dim box = ECM_Objects.Globals.NewSecondaryMemory(CType(229, UserMemory.ProductTypes), SecondaryUserMemory.ReadType.Diagnostic)
+            box.TotalGoodStarts = 1234
+            box.TotalStallEvents = 7
+            box.Group("") = "G42"
+            box.LastDataPointSlot = 1
+            For i As Integer = 0 To box.UserMemoryBytesToReadWrite - 1
+                device.Image(i) = box.ByteValueAt(i)
+            Next
+            Using diag As New Ctl_Diagnostic()
+                Dim args As Object() = {""}
+                Dim read = GetType(Ctl_Diagnostic).GetMethod("ReadData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Assert.True(CBool(read.Invoke(diag, args)), CStr(args(0)))
+                Assert.Equal(1234.0, diag.EE.TotalGoodStarts)
+                GetType(Ctl_Diagnostic).GetMethod("UpdateUI", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(diag, Nothing)
+                Dim totals = Find(Of C1.Win.C1FlexGrid.C1FlexGrid)(diag, "gTotals")
+                Dim shown = Enumerable.Range(1, totals.Rows.Count - 1).ToDictionary(Function(r) CStr(totals(r, 0)), Function(r) CStr(totals(r, 1)))
+                Assert.Equal("1234", shown("Good Starts"))
+                Assert.Equal("7", shown("Stall Events"))
+            End Using
+        Finally
+            ECM_ComPort_IO_Lib.CommManager.Close()
+            server.Stop()
+        End Try
+    End Sub
+End Class
