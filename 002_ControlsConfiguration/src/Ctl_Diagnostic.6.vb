@@ -117,7 +117,7 @@ Partial Public Class Ctl_Diagnostic
             ' All seven charts use the same "Chart" layout and differ only in their picture. Each
             ' chart is saved under a fixed file name in the startup folder and read back, so each
             ' print overwrites the previous images.
-            Dim chartLocation As String = Application.StartupPath & "\LDP.jpeg"
+            Dim chartLocation As String = Path.Combine(Application.StartupPath, "LDP.jpeg")
             Me.ChartLDPMain.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
             rptLDPChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
             rptLDPChart.Render()
@@ -125,7 +125,7 @@ Partial Public Class Ctl_Diagnostic
             'Watts vs Time Chart
             Dim rptWattsChart As C1Report = New C1Report()
             rptWattsChart.Load(FullOutputPath, "Chart")
-            chartLocation = Application.StartupPath & "\Watts.jpeg"
+            chartLocation = Path.Combine(Application.StartupPath, "Watts.jpeg")
             Me.ChartLDPWatts.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
             rptWattsChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
             rptWattsChart.Render()
@@ -133,7 +133,7 @@ Partial Public Class Ctl_Diagnostic
             'Speed vs Time Chart
             Dim rptSpeedChart As C1Report = New C1Report()
             rptSpeedChart.Load(FullOutputPath, "Chart")
-            chartLocation = Application.StartupPath & "\Speed.jpeg"
+            chartLocation = Path.Combine(Application.StartupPath, "Speed.jpeg")
             Me.ChartLDPSpeed.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
             rptSpeedChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
             rptSpeedChart.Render()
@@ -141,7 +141,7 @@ Partial Public Class Ctl_Diagnostic
             'Volts vs Time Chart
             Dim rptVoltsChart As C1Report = New C1Report()
             rptVoltsChart.Load(FullOutputPath, "Chart")
-            chartLocation = Application.StartupPath & "\Volts.jpeg"
+            chartLocation = Path.Combine(Application.StartupPath, "Volts.jpeg")
             Me.ChartLDPVolts.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
             rptVoltsChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
             rptVoltsChart.Render()
@@ -149,7 +149,7 @@ Partial Public Class Ctl_Diagnostic
             'Temp vs Time Chart
             Dim rptTempChart As C1Report = New C1Report()
             rptTempChart.Load(FullOutputPath, "Chart")
-            chartLocation = Application.StartupPath & "\Temp.jpeg"
+            chartLocation = Path.Combine(Application.StartupPath, "Temp.jpeg")
             Me.ChartLDPTemp.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
             rptTempChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
             rptTempChart.Render()
@@ -157,7 +157,7 @@ Partial Public Class Ctl_Diagnostic
             'Torque vs Time Chart
             Dim rptTorqueChart As C1Report = New C1Report()
             rptTorqueChart.Load(FullOutputPath, "Chart")
-            chartLocation = Application.StartupPath & "\Torque.jpeg"
+            chartLocation = Path.Combine(Application.StartupPath, "Torque.jpeg")
             Me.ChartLDPTorque.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
             rptTorqueChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
             rptTorqueChart.Render()
@@ -165,7 +165,7 @@ Partial Public Class Ctl_Diagnostic
             'Ratios vs Time Chart
             Dim rptRatiosChart As C1Report = New C1Report()
             rptRatiosChart.Load(FullOutputPath, "Chart")
-            chartLocation = Application.StartupPath & "\TRP.jpeg"
+            chartLocation = Path.Combine(Application.StartupPath, "TRP.jpeg")
             Me.ChartRatiosTime.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
             rptRatiosChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
             rptRatiosChart.Render()

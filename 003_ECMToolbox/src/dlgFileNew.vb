@@ -119,7 +119,7 @@ Public Class dlgFileNew
 
         ' Save As keeps the existing motor type and locks the combo.
         If Not String.IsNullOrEmpty(SaveAsoptionvalue) Then
-            Dim SeletecItem As Object = frmMain.MotorTypeDictionary.Item(SaveAsoptionvalue)
+            Dim SeletecItem As Object = Globals.MainForm.MotorTypeDictionary.Item(SaveAsoptionvalue)
 
             cboMotorType.SelectedItem = SeletecItem
 

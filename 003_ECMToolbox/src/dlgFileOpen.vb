@@ -62,6 +62,17 @@ Public Class dlgFileOpen
         End Set
     End Property
 
+    ''' <summary>
+    ''' The callers read tvApps.SelectedNode after the dialog closes; under Mono the tree loses its
+    ''' window, and with it the selection, when the dialog closes, so the selection is put back.
+    ''' </summary>
+    Public Shadows Function ShowDialog(ByVal owner As IWin32Window) As DialogResult
+        Dim selected As TreeNode = Nothing
+        AddHandler FormClosed, Sub() selected = tvApps.SelectedNode
+        ShowDialog = MyBase.ShowDialog(owner)
+        If tvApps.SelectedNode Is Nothing Then tvApps.SelectedNode = selected
+    End Function
+
 #End Region
 
 #Region " Event Handlers "

@@ -549,7 +549,7 @@ Partial Public Class frmMain
 			' application file.
 			FromApp = CType(dlgFileOpenApp.tvApps.SelectedNode.Tag, ECM_Application)
 
-            If FromApp.Info.MotorProductType <> "" Then
+            If CStr(FromApp.Info.MotorProductType) <> "" Then
                 ' A non-empty MotorProductType must hold text that converts to a ProductTypes
                 ' value, or CType throws. An empty value falls back to Hydrofoil.
                 ProductType = CType(FromApp.Info.MotorProductType, ProductTypes)

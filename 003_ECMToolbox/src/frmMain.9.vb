@@ -411,14 +411,7 @@ Partial Public Class frmMain
         Try
             'Application File - New Menu Clicked (Model Editor)
             If (ProductType = UserMemory.ProductTypes.endura_ICM1) OrElse (ProductType = UserMemory.ProductTypes.endura_ICM1_DL) OrElse (ProductType = UserMemory.ProductTypes.GenericPumpMotor) Then
-                Dim newModelEditor As New frmWPFEditor(app, mdl, save)
-                newModelEditor.MdiParent = Me
-                ResetStatusBarProgress()
-                newModelEditor.WindowState = FormWindowState.Maximized
-                AddHandler newModelEditor.CopyEvent, AddressOf WPFCopy
-                AddHandler newModelEditor.PasteEvent, AddressOf WPFPaste
-                newModelEditor.Show()
-                newModelEditor.Location = location
+                OpenWPFEditor(app, mdl, save, location)
             Else
                 Dim newModelEditor As New frmEditor(app, mdl, save)
                 newModelEditor.MdiParent = Me
@@ -431,6 +424,18 @@ Partial Public Class frmMain
         Catch ex As ECM_Toolbox_Exception_Lib.FeatureNotSupportedException
             ResetStatusBarProgress()
         End Try
+    End Sub
+
+    ''' <summary>Kept apart so that the WinForms editor opens without loading the WPF editor's types.</summary>
+    Private Sub OpenWPFEditor(ByVal app As ECM_Objects.ECM_Application, ByVal mdl As ECM_Objects.ECM_Model, ByVal save As Boolean, ByVal location As Point)
+        Dim newModelEditor As New frmWPFEditor(app, mdl, save)
+        newModelEditor.MdiParent = Me
+        ResetStatusBarProgress()
+        newModelEditor.WindowState = FormWindowState.Maximized
+        AddHandler newModelEditor.CopyEvent, AddressOf WPFCopy
+        AddHandler newModelEditor.PasteEvent, AddressOf WPFPaste
+        newModelEditor.Show()
+        newModelEditor.Location = location
     End Sub
 
     Public Sub ShowHideSerialLog(Optional ByVal ForceHide As Boolean = False)

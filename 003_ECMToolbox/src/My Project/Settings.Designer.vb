@@ -245,7 +245,7 @@ Namespace My
             End Set
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("1")>
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("6")>
         Public Property MODEL_COMPILER_VERSION() As String
             Get
                 Return CType(Me("MODEL_COMPILER_VERSION"), String)

@@ -1,0 +1,131 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports ECM_Toolbox
+
+' frmMain's device jobs against the device stand-in, behind the licence checks (see MainFormTests).
+<Collection("EcmDevice")>
+Public Class DeviceJobTests
+    Implements IDisposable
+
+    Private ReadOnly m_Device As New EcmDevice.Device()
+    Private ReadOnly m_Server As New EcmDevice.Server(m_Device)
+
+    Public Sub New()
+        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & m_Server.Start(0)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ECM_ComPort_IO_Lib.CommManager.Close()
+        m_Server.Stop()
+    End Sub
+
+    ''' <summary>Runs the job, answering OK to each modal dialog; returns the message boxes' texts.</summary>
+    Private Shared Function Answering(ByVal job As Action) As List(Of String)
+        Dim messages As New List(Of String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If Not f.Modal OrElse Not f.Visible Then Continue For
+                                   Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                   If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
+                                   If TypeOf f Is PrintPreviewDialog Then
+                                       ' The preview's own print button: the document to the printer.
+                                       Dim doc As Drawing.Printing.PrintDocument = CType(f, PrintPreviewDialog).Document
+                                       doc.PrintController = New Drawing.Printing.StandardPrintController()
+                                       doc.Print()
+                                   End If
+                                   f.DialogResult = DialogResult.OK
+                                   Exit For
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            job()
+        Finally
+            t.Dispose()
+        End Try
+        Return messages
+    End Function
+
+    <Fact>
+    Public Sub TheFirmwareVersionsShownAreTheDevicesOwn()
+        MainFormTests.NewApp()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            Dim shown As List(Of String) = Answering(Sub()
+                                                         MainFormTests.Run(f, "mnuToolsGetPIMFirmwareRev_Click", f, EventArgs.Empty)
+                                                         MainFormTests.Run(f, "mnuToolsGetMotorFirmwareRev_Click", f, EventArgs.Empty)
+                                                     End Sub)
+            Assert.Equal(2, shown.Count)
+            Assert.EndsWith(vbCrLf & "24", shown(0))
+            Assert.EndsWith(vbCrLf & "ECM 2.05", shown(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACommandsSentAndReceivedLinesAppearInTheSerialLog()
+        MainFormTests.NewApp().License.InternalUse = True
+        Using f As frmMain = MainFormTests.NewMainForm()
+            Dim log As ComPortLogControl.ComPortLogControl = ProgramTests.Ctl(Of ComPortLogControl.ComPortLogControl)(Globals.IOLog, "txtLog")
+            Globals.App.LogControl = log
+            MainFormTests.Run(f, "mnuViewSerialLog_Click", f, EventArgs.Empty)
+            Assert.True(Globals.IOLog.Visible)
+            Answering(Sub() MainFormTests.Run(f, "mnuToolsGetPIMFirmwareRev_Click", f, EventArgs.Empty))
+            Assert.Contains("Sent: H", log.Text)
+            Assert.Contains("Received: H 01 18", log.Text)
+            f.ShowHideSerialLog(True)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDiagnosticReportPrintsTheMotorsData()
+        Dim diag As ECM_Objects.SecondaryUserMemory = ECM_Objects.Globals.NewSecondaryMemory(ECM_Objects.UserMemory.ProductTypes.X13, ECM_Objects.SecondaryUserMemory.ReadType.Diagnostic)
+        diag.LastDataPointSlot = 3
+        diag.SerialNumberAsBase36 = "7QX41K2"
+        diag.Group(0) = "AB1234"
+        For i As Integer = 0 To diag.UserMemoryBytesToReadWrite - 1
+            m_Device.Image(i) = diag.ByteValueAt(i)
+        Next
+        ' The control reads its report definition beside the program, here the test host.
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "rptDiagnostic.xml"), Path.Combine(Application.StartupPath, "rptDiagnostic.xml"), True)
+        MainFormTests.NewApp()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            f.Show()
+            Assert.Empty(Answering(Sub() MainFormTests.Run(f, "mnuToolsViewDiagnosticReport_Click", f, EventArgs.Empty)))
+            Dim report As frmDiagnosticReport = f.MdiChildren.OfType(Of frmDiagnosticReport)().Single()
+            Assert.Equal("7QX41K2", ProgramTests.Ctl(Of TextBox)(ProgramTests.Ctl(Of Control)(report, "ucCtl_Diagnostic"), "txtSerialNumber").Text)
+            Dim text As String = PrintingTests.PrintedText(Sub() Assert.Empty(Answering(Sub() MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty))))
+            Assert.Contains("BlaKBox Diagnostic", text)
+            Assert.Contains("7QX41K2", text)
+            Assert.Contains("AB1234", text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheEnduraControllerStartsAndStopsTheMotor()
+        MainFormTests.NewApp()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            Answering(Sub() MainFormTests.Run(f, "mnuToolsControlDiscX13_Click", f, EventArgs.Empty))
+            Dim ctl As frmMotorControlDiscX13 = f.MdiChildren.OfType(Of frmMotorControlDiscX13)().Single()
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "40"
+            Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty)))
+            Assert.True(m_Device.Speed() > 0)
+            Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnStopMotor_Click", ctl, EventArgs.Empty)))
+            Assert.Equal(0.0, m_Device.Speed())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheEnduraControllerStartsNothingWithoutAMotor()
+        m_Device.MotorPresent = False
+        MainFormTests.NewApp()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            Answering(Sub() MainFormTests.Run(f, "mnuToolsControlDiscX13_Click", f, EventArgs.Empty))
+            Dim ctl As frmMotorControlDiscX13 = f.MdiChildren.OfType(Of frmMotorControlDiscX13)().Single()
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "40"
+            Dim shown As List(Of String) = Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty))
+            Assert.StartsWith("Either there isn't a motor connected", shown.Single())
+            Assert.False(Globals.App.MotorIsRunningInX13Controller)
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,158 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports ECM_Objects
+Imports ECM_Toolbox
+Imports vbAccelerator.Components.ListBarControl
+
+' frmMain's application, upload and window jobs, run through its menu handlers behind the licence checks.
+Public Class MainFormJobTests
+
+    ''' <summary>frmMain shown with the application/program licence of the ICE 59 and a data folder of the test's own.</summary>
+    Private Shared Function NewShownMainForm(ByVal dataPath As String) As frmMain
+        MainFormTests.NewApp("AllowApplicationAndProgramFunctions", "AllowApplicationAndProgramFunctions_CR59_ICE")
+        ECM_Toolbox.Globals.dicCustomerLicense.Clear()
+        Directory.CreateDirectory(dataPath)
+        ECM_Toolbox.Globals.Settings.DATA_FILE_PATH = dataPath
+        ECM_Toolbox.Globals.Settings.MODEL_COMPILER_VERSION = New ECM_Application_Info().SchemaVersion
+        Dim f As frmMain = MainFormTests.NewMainForm()
+        MainFormTests.Run(f, "InitializeLicenseOptions")
+        f.MotorTypeDictionary = New MotorProductTypes()
+        f.MotorTypeDictionary.Load("MotorTypeList.xml")
+        f.Show()
+        Return f
+    End Function
+
+    ''' <summary>An ICE 59 application "Fan" with its current program "Pgm1", as File ▸ New leaves it.</summary>
+    Private Shared Function NewFanApp(ByVal dataPath As String) As ECM_Application
+        Dim app As New ECM_Application(Path.Combine(dataPath, "Fan." & ECM_Application.AppFileType))
+        app.Info.AppName = "Fan"
+        app.Info.MotorProductType = UserMemory.ProductTypes.CR59
+        Dim mdl As ECM_Model = ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.CR59, "")
+        mdl.MdlName = "Pgm1"
+        mdl.PublicationStatus = ECM_Model.PubState.Current
+        app.Models.Add(mdl)
+        Return app
+    End Function
+
+    ''' <summary>Answers the modal dialogs as they come, one step each, from a WinForms timer.</summary>
+    Private Shared Sub Answer(ByVal ParamArray steps() As Action(Of Form))
+        Dim t As New Timer With {.Interval = 200}
+        Dim done As New List(Of Form)
+        AddHandler t.Tick, Sub()
+                               Dim dlg As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o.Modal AndAlso o.Visible)
+                               If dlg Is Nothing OrElse done.Contains(dlg) Then Return
+                               done.Add(dlg)
+                               steps(done.Count - 1)(dlg)
+                               If done.Count = steps.Length Then t.Stop()
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function Reply(ByVal result As DialogResult) As Action(Of Form)
+        Return Sub(dlg) dlg.DialogResult = result
+    End Function
+
+    ''' <summary>Picks an application in File ▸ Open's tree and presses OK.</summary>
+    Private Shared Function PickApp(ByVal name As String) As Action(Of Form)
+        Return Sub(dlg)
+                   Dim tree As TreeView = ProgramTests.Ctl(Of TreeView)(dlg, "tvApps")
+                   tree.SelectedNode = tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(r) r.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = name)
+                   ProgramTests.Ctl(Of Button)(dlg, "cmdOK").PerformClick()
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub AProgramIsSavedAndOpensAgainAsSaved()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-save")
+        Using f As frmMain = NewShownMainForm(dataPath)
+            Dim app As ECM_Application = NewFanApp(dataPath)
+            MainFormTests.Run(f, "OpenModel", app, app.Models(0), False)
+            Dim editor As frmEditor = CType(f.ActiveMdiChild, frmEditor)
+            editor.Model.EE.ProgramExpectedVoltage(True, "") = "120 VAC"
+            editor.Model.Notes = "Coil fan"
+            MainFormTests.Run(f, "mnuFileAppPgmSave_Click", f, EventArgs.Empty)
+
+            Dim saved As New ECM_Application("")
+            saved.Load(app.Info.FileSpec, "")
+            MainFormTests.Run(f, "OpenModel", saved, saved.Models(0), False)
+            editor = CType(f.ActiveMdiChild, frmEditor)
+            Assert.Equal("Fan - Pgm1", editor.Text)
+            Assert.Equal("Coil fan", editor.Model.Notes)
+            Assert.Equal("120 VAC", editor.Model.EE.ProgramExpectedVoltage(True, ""))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnApplicationIsCopiedAndTheOriginalDeleted()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-copy")
+        If Directory.Exists(dataPath) Then Directory.Delete(dataPath, True)
+        Using f As frmMain = NewShownMainForm(dataPath)
+            NewFanApp(dataPath).Save(Path.Combine(dataPath, "Fan." & ECM_Application.AppFileType))
+
+            Answer(PickApp("Fan"), Sub(dlg)
+                                       ProgramTests.Ctl(Of TextBox)(dlg, "txtAppName").Text = "Fan Copy"
+                                       ProgramTests.Ctl(Of Button)(dlg, "cmdOK").PerformClick()
+                                   End Sub)
+            MainFormTests.Run(f, "mnuFileAppPgmCopy_Click", f, EventArgs.Empty)
+            Dim copy As New ECM_Application("")
+            copy.Load(Path.Combine(dataPath, "Fan Copy." & ECM_Application.AppFileType), "")
+            Assert.Equal("Pgm1", copy.Models.Single().MdlName)
+
+            Answer(PickApp("Fan"), Reply(DialogResult.Yes), Reply(DialogResult.OK))
+            MainFormTests.Run(f, "mnuFileAppPgmDelete_Click", f, EventArgs.Empty)
+            Assert.False(File.Exists(Path.Combine(dataPath, "Fan." & ECM_Application.AppFileType)))
+            Assert.True(File.Exists(copy.Info.FileSpec))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UploadWithUnsavedWorkAsksToSaveAndStopsOnCancel()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-upload")
+        Using f As frmMain = NewShownMainForm(dataPath)
+            Dim app As ECM_Application = NewFanApp(dataPath)
+            MainFormTests.Run(f, "OpenModel", app, app.Models(0), False)
+            Dim asked As New List(Of String)
+            Answer(Sub(dlg)
+                       asked.Add(dlg.Text)
+                       dlg.DialogResult = DialogResult.Cancel
+                   End Sub)
+            MainFormTests.Run(f, "mnuToolsDTBUpload_Click", f, EventArgs.Empty)
+            Assert.Equal({"Unsaved Changes"}, asked.ToArray())
+            Assert.False(Application.OpenForms.OfType(Of dlgOpenUpload)().Any())
+            Assert.False(File.Exists(app.Info.FileSpec))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WindowsAreTiledAndShortcutsSavedOnClose()
+        Dim shortcuts As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-shortcuts.xml")
+        File.Delete(shortcuts)
+        MainFormTests.NewApp()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            MainFormTests.Run(f, "LoadFeatures")
+            GetType(frmMain).GetField("toolbarShortcutFilePath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, shortcuts)
+            f.Show()
+            Dim a As New Form With {.MdiParent = f}, b As New Form With {.MdiParent = f}
+            a.Show()
+            b.Show()
+            MainFormTests.Run(f, "mnuWindowTileVertical_Click", f, EventArgs.Empty)
+            Assert.Equal(a.Top, b.Top)
+            Assert.Equal(a.Width + b.Width, a.Parent.ClientSize.Width)
+            MainFormTests.Run(f, "mnuWindowCascade_Click", f, EventArgs.Empty)
+            Assert.NotEqual(a.Top, b.Top)
+
+            Dim bar As ListBar = ProgramTests.Ctl(Of ListBar)(f, "vlbMainToolbar")
+            bar.Groups("Shortcuts").Items.Add(New VSNetListBarItem("Open Program", 5, "", "", "OpenAPPgm"))
+            ' The designer's Handles Me.Closing is joined by the constructor the test skips.
+            MainFormTests.Run(f, "frmMain_Closing", f, New System.ComponentModel.CancelEventArgs())
+        End Using
+
+        Using f As frmMain = MainFormTests.NewMainForm()
+            GetType(frmMain).GetField("toolbarShortcutFilePath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, shortcuts)
+            MainFormTests.Run(f, "LoadToolbarShortcuts")
+            Dim item As ListBarItem = ProgramTests.Ctl(Of ListBar)(f, "vlbMainToolbar").Groups("Shortcuts").Items.Cast(Of ListBarItem)().Single()
+            Assert.Equal("Open Program", item.Caption)
+            Assert.Equal("OpenAPPgm", item.Key)
+        End Using
+    End Sub
+End Class
