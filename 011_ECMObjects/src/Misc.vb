@@ -522,33 +522,6 @@ Public Class ECM_2P3_DISTRIBUTOR
     End Sub
 End Class
 
-''' <summary>The demand of one tap of an MPT 2.9 program, for the discrete demand table.</summary>
-Public Class DiscreteDemand_MPT_29
-    Implements INotifyPropertyChanged
-
-    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
-
-    Private ReadOnly m_EE As UserMemory
-    Public ReadOnly Property Name As String
-    Public ReadOnly Property Tap As Integer
-
-    Public Sub New(name As String, ee As UserMemory, tap As Integer)
-        Me.Name = name
-        m_EE = ee
-        Me.Tap = tap
-    End Sub
-
-    Public Property Demand As Double
-        Get
-            Return m_EE.Demand(Tap)
-        End Get
-        Set(value As Double)
-            m_EE.Demand(Tap) = value
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(Demand)))
-        End Set
-    End Property
-End Class
-
 Partial Public Class MemoryChangeInfo
 End Class
 
