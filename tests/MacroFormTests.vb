@@ -1,0 +1,166 @@
+Imports System.Windows.Forms
+Imports ECM_Toolbox
+Imports ZALVOLOR.MacroObjects
+
+' The group/macro editor and the protocol builder in frmMain, as its File ▸ Group/Macro menu opens
+' them, behind the licence checks.
+Public Class MacroFormTests
+    Private Shared Function Folder() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "macros" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ''' <summary>frmMain shown with one group/macro licence flag, its motor types loaded and the macro folder set.</summary>
+    Private Shared Function MainWithMacroFolder(ByVal dir As String) As frmMain
+        For Each file As String In {"rptMacro.xml", Path.Combine("graphics", "Motor.png")}
+            Dim target As String = Path.Combine(Application.StartupPath, file)
+            If Not System.IO.File.Exists(target) Then System.IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), target)
+        Next
+        MainFormTests.NewApp("AllowGroupAndMacroFunctions_3_0")
+        ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = dir
+        Dim f As frmMain = MainFormTests.NewMainForm()
+        f.MotorTypeDictionary = New ECM_Objects.MotorProductTypes()
+        f.MotorTypeDictionary.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MotorTypeList.xml"))
+        f.Show()
+        Return f
+    End Function
+
+    ''' <summary>The editor as mnuFileGroupOpen_Click opens it with one product licensed (its own
+    ''' product-choice dialog holds a WPF host, which Mono cannot load).</summary>
+    Private Shared Function OpenEditor(ByVal f As frmMain) As frmMacros
+        Dim editor As New frmMacros With {.MotorProductType = ECM_Objects.UserMemory.ProductTypes.EcmK, .MdiParent = f}
+        editor.Show()
+        Return editor
+    End Function
+
+    ''' <summary>A macro "Fan Start" of one command and a group "Morning" naming it, as files in the folder.</summary>
+    Private Shared Sub SeedFiles(ByVal dir As String)
+        Dim fm As New MacroFileManager With {.UserFilesPath = dir}
+        Dim m As New Macro With {.Name = "Fan Start", .Notes = "starts the fan"}
+        m.Commands.Add(New Command With {.Name = "SetSpeed", .Length = 1})
+        m.Commands(0).ByteDefinintions.Add(New ZALVOLOR.MacroObjects.ByteDefinition With {.Position = 0, .ByteType = ZALVOLOR.MacroObjects.ByteDefinition.ByteTypes.Constant, .Value = "200"})
+        fm.SaveMacro(m, MacroFileManager.ExtensionOptions.Default)
+        Dim g As New Group With {.Name = "Morning"}
+        g.Items.Add(New GroupMacroName With {.Name = "Fan Start"})
+        fm.SaveGroup(g)
+    End Sub
+
+    ''' <summary>Runs the answer on the next modal dialog the job opens.</summary>
+    Private Shared Sub Answer(ByVal answerDialog As Action(Of Form))
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Modal)
+                               If dlg Is Nothing Then Return
+                               t.Stop()
+                               answerDialog(dlg)
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Fact>
+    Public Sub TheEditorOpensGroupAndMacroFilesAndSavesThemBack()
+        Dim dir As String = Folder()
+        SeedFiles(dir)
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim editor As frmMacros = OpenEditor(f)
+            Assert.Equal("Fan Start", ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").Items.Cast(Of Macro)().Single().Name)
+            For Each file As String In Directory.GetFiles(dir)
+                System.IO.File.Delete(file)
+            Next
+            MainFormTests.Run(f, "mnuFileGroupSave_Click", f, EventArgs.Empty)
+            Dim fm As New MacroFileManager With {.UserFilesPath = dir}
+            Assert.Equal("Fan Start", CType(fm.GetGroups()(0).Items(0), GroupMacroName).Name)
+            Dim m As Macro = fm.GetMacros(MacroFileManager.MacroTypeOptions.User)(0)
+            Assert.Equal(New Byte() {200}, m.Commands(0).CmdToByteArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheProtocolBuilderSavesAProtocolFileThatReadsBack()
+        Dim dir As String = Folder()
+        Using f As frmMain = MainWithMacroFolder(dir)
+            ' As mnuFileGroupProtocol_Click opens it with one product licensed.
+            Dim p As New frmMacroProtocol With {.MotorProductType = ECM_Objects.UserMemory.ProductTypes.Three_Point_Zero, .MdiParent = f}
+            p.Show()
+            ProgramTests.Ctl(Of TextBox)(p, "txtFile").Text = dir
+            ProgramTests.Ctl(Of RadioButton)(p, "rbNewProtocol").Checked = True
+            ProgramTests.Ctl(Of TextBox)(p, "txtNewProtocol").Text = "V9"
+            MainFormTests.Run(p, "btnNewProtocol_Click", p, EventArgs.Empty)
+            ProgramTests.Ctl(Of TextBox)(p, "txtCmdName").Text = "SetSpeed"
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbType").Text = "Protocol"
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbMode").Text = "Send"
+            For Each value As String In {"200", "7"}
+                MainFormTests.Run(p, "Button1_Click", p, EventArgs.Empty)
+                Dim b As Control = ProgramTests.Ctl(Of Panel)(p, "pnlBytes").Controls.Cast(Of Control)().Last()
+                ProgramTests.Ctl(Of TextBox)(b, "txtByteName").Text = "B" & value
+                ProgramTests.Ctl(Of ComboBox)(b, "cmbByteType").Text = "Constant"
+                ProgramTests.Ctl(Of TextBox)(b, "txtByteValue").Text = value
+            Next
+            MainFormTests.Run(p, "btnSaveCmd_Click", p, EventArgs.Empty)
+            Dim saved As Macro = New MacroFileManager With {.ProtocolFilesPath = dir}.GetMacros(MacroFileManager.MacroTypeOptions.Protocol).Cast(Of Macro)().Single()
+            Assert.Equal("V9", saved.Name)
+            Assert.Equal("SetSpeed", saved.Commands(0).Name)
+            Assert.Equal(New Byte() {200, 7}, saved.Commands(0).CmdToByteArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMacroListPrintsWithTheMacroName()
+        Dim dir As String = Folder()
+        SeedFiles(dir)
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim editor As frmMacros = OpenEditor(f)
+            Dim groups As ListBox = ProgramTests.Ctl(Of ListBox)(editor, "listUserGroups")
+            groups.SelectedIndex = groups.Items.Cast(Of Group)().ToList().FindIndex(Function(g) g.Name = "Morning")
+            ProgramTests.Ctl(Of ListBox)(editor, "listUserMacros").SelectedIndex = 0
+            Dim text As String = PrintingTests.PrintedText(Sub()
+                                                               ' The preview's print button: the shown document goes to the printer.
+                                                               Answer(Sub(d)
+                                                                          Dim doc As Drawing.Printing.PrintDocument = CType(d, PrintPreviewDialog).Document
+                                                                          doc.PrintController = New Drawing.Printing.StandardPrintController()
+                                                                          doc.Print()
+                                                                          d.Close()
+                                                                      End Sub)
+                                                               MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
+                                                           End Sub)
+            Assert.Contains("Fan Start", text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenamingAMacroCarriesTheNameIntoItsGroupAndFiles()
+        Dim dir As String = Folder()
+        SeedFiles(dir)
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim editor As frmMacros = OpenEditor(f)
+            ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
+            Answer(Sub(d)
+                       ProgramTests.Ctl(Of TextBox)(d, "txtName").Text = "Fan Go"
+                       MainFormTests.Run(d, "btnOk_Click", d, EventArgs.Empty)
+                   End Sub)
+            MainFormTests.Run(editor, "btnEdit1_Click", editor, EventArgs.Empty)
+            Assert.Equal(New String() {"Fan Go.ECM_Macro", "Morning.ECM_Group"}, Directory.GetFiles(dir).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+            Assert.Equal("Fan Go", CType(New MacroFileManager With {.UserFilesPath = dir}.GetGroups()(0).Items(0), GroupMacroName).Name)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMacroAGroupUsesIsNotDeleted()
+        Dim dir As String = Folder()
+        SeedFiles(dir)
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim editor As frmMacros = OpenEditor(f)
+            ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
+            Dim refusal As String = Nothing
+            Answer(Sub(d)
+                       refusal = d.Text
+                       d.DialogResult = DialogResult.OK
+                   End Sub)
+            MainFormTests.Run(editor, "btnDelete_Click", editor, EventArgs.Empty)
+            Assert.Equal("Macro In Use", refusal)
+            Assert.Equal(1, ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").Items.Count)
+            Assert.True(System.IO.File.Exists(Path.Combine(dir, "Fan Start.ECM_Macro")))
+        End Using
+    End Sub
+End Class
