@@ -26,12 +26,10 @@ Public Class MacroFormTests
         Return f
     End Function
 
-    ''' <summary>The editor as mnuFileGroupOpen_Click opens it with one product licensed (its own
-    ''' product-choice dialog holds a WPF host, which Mono cannot load).</summary>
+    ''' <summary>The editor as the Group/Macro Open menu item opens it, with one product licensed.</summary>
     Private Shared Function OpenEditor(ByVal f As frmMain) As frmMacros
-        Dim editor As New frmMacros With {.MotorProductType = ECM_Objects.UserMemory.ProductTypes.EcmK, .MdiParent = f}
-        editor.Show()
-        Return editor
+        MainFormTests.Run(f, "mnuFileGroupOpen_Click", f, EventArgs.Empty)
+        Return f.MdiChildren.OfType(Of frmMacros)().Single()
     End Function
 
     ''' <summary>A macro "Fan Start" of one command and a group "Morning" naming it, as files in the folder.</summary>

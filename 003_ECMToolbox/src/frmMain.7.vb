@@ -477,19 +477,16 @@ Partial Public Class frmMain
             ) Then
             'Order of checks is as in mnuFileGroupNew_Click in the 
             'X13Editor application
-            Dim dlg As New dlgChooseMPT
             ' The choice list is built from the same flags that passed the two-or-more test.
-            dlg.LoadMPTs(GetAllowGroupAndMacroFunctions(),
-                         NumberOfMotors(GetAllowGroupAndMacroFunctions()))
-            If dlg.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                type = dlg.SelectedProductType
+            Dim chosen As ECM_Objects.UserMemory.ProductTypes? = ChooseProductType(GetAllowGroupAndMacroFunctions())
+            If chosen.HasValue Then
+                type = chosen.Value
             Else
                 ' Cancelling the product choice opens no form, and the wait cursor is reset here
                 ' because the normal reset at the end is skipped.
                 Me.Cursor = Cursors.Default
                 Exit Sub
             End If
-            dlg.Dispose()
         ElseIf App.AllowGroupAndMacroFunctions_3_0 Then
             type = ECM_Objects.UserMemory.ProductTypes.EcmK
         ElseIf App.AllowGroupAndMacroFunctions_59_H Then
@@ -517,6 +514,18 @@ Partial Public Class frmMain
         form.WindowState = FormWindowState.Maximized
         Me.Cursor = Cursors.Default
     End Sub
+
+    ''' <summary>
+    ''' The product type the user picks among the allowed ones, or Nothing when cancelled. Kept apart
+    ''' so that the dialog's WPF host loads only when the choice is offered.
+    ''' </summary>
+    Private Function ChooseProductType(ByVal allowed As Dictionary(Of ECM_Objects.UserMemory.ProductTypes, Boolean)) As ECM_Objects.UserMemory.ProductTypes?
+        Using dlg As New dlgChooseMPT
+            dlg.LoadMPTs(allowed, NumberOfMotors(allowed))
+            If dlg.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then Return dlg.SelectedProductType
+        End Using
+        Return Nothing
+    End Function
 
     Private Sub mnuFileGroupSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileGroupSave.Click
         Me.Cursor = Cursors.WaitCursor
