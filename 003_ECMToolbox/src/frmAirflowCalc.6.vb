@@ -158,10 +158,11 @@ Partial Public Class frmAirflowCalc
             ' The image is taken from the graphics subfolder when it exists there. Otherwise
             ' it is loaded straight from the startup folder, and Image.FromFile throws if it
             ' is in neither place.
-            If Not My.Computer.FileSystem.FileExists(Application.StartupPath & "\graphics\" & Globals.MainForm.MotorTypeDictionary(mpt).ImageName) Then
-                PictureBox1.Image = System.Drawing.Image.FromFile(Application.StartupPath & "\" & Globals.MainForm.MotorTypeDictionary(mpt).ImageName)
+            ' Path.Combine: Image.FromFile takes no backslash separators under Mono.
+            If Not My.Computer.FileSystem.FileExists(System.IO.Path.Combine(Application.StartupPath, "graphics", Globals.MainForm.MotorTypeDictionary(mpt).ImageName)) Then
+                PictureBox1.Image = System.Drawing.Image.FromFile(System.IO.Path.Combine(Application.StartupPath, Globals.MainForm.MotorTypeDictionary(mpt).ImageName))
             Else
-                PictureBox1.Image = System.Drawing.Image.FromFile(Application.StartupPath & "\graphics\" & Globals.MainForm.MotorTypeDictionary(mpt).ImageName)
+                PictureBox1.Image = System.Drawing.Image.FromFile(System.IO.Path.Combine(Application.StartupPath, "graphics", Globals.MainForm.MotorTypeDictionary(mpt).ImageName))
             End If
         Else
             lblMotorType.Text = String.Empty

@@ -42,7 +42,7 @@ Public Class CellStyle
 
     Public Property Font As Font
         Get
-            Return Dgv.Font
+            Return If(Dgv.Font, Control.DefaultFont)
         End Get
         Set(ByVal value As Font)
             Dgv.Font = value

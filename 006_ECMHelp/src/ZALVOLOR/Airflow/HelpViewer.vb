@@ -21,8 +21,8 @@ Partial Public Class HelpViewer
     Private _standardHelpPath As String 'Variable to hold the path of the helptext on the network
     Private _customHelpPath As String 'Variable to hold the path of the helptext on the network
 
-    Private helpTextStandard As HelpStandardCollection
-    Private helpTextCustom As HelpCustomCollection
+    Private helpTextStandard As New HelpStandardCollection
+    Private helpTextCustom As New HelpCustomCollection
     Private helpFM As New HelpFileManager
 
     Public Sub New()

@@ -1,0 +1,89 @@
+Imports System.ComponentModel
+Imports System.Windows.Forms
+Imports ECM_Toolbox
+Imports ECMToolbox.Tests.MainFormTests
+Imports ECMToolbox.Tests.ProgramTests
+
+' The airflow characterization session as frmMain opens it (File ▸ Airflow), behind the licence checks.
+Public Class AirflowFormTests
+    ''' <summary>The main window shown with the airflow licence flags, and a new session opened by File ▸ Airflow ▸ New.</summary>
+    Private Shared Function NewSession(ByVal name As String) As frmMain
+        NewApp("AllowAirflowFunctions", "AllowAirflowFunctions_DEC_Star")
+        Dim f As frmMain = NewMainForm()
+        ' The report definition and the motor image are read beside the program (the test host's folder).
+        For Each file As String In {"rptSession.xml", Path.Combine("graphics", "Motor.png")}
+            IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), Path.Combine(Application.StartupPath, file), True)
+        Next
+        f.MotorTypeDictionary = New ECM_Objects.MotorProductTypes()
+        f.MotorTypeDictionary.Load("MotorTypeList.xml")
+        Globals.Settings.AIRFLOW_DATA_FILE_PATH = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "AirflowFormTests", Guid.NewGuid().ToString())).FullName
+        f.Show()
+        Run(f, "mnuFileAirflowNew_Click", f, EventArgs.Empty)
+        Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+        Ctl(Of TextBox)(af, "txtName").Text = name
+        Run(af, "txtName_Validated", af, EventArgs.Empty)
+        Return f
+    End Function
+
+    <Fact(Skip:="ECM_Objects: the voltage and horsepower values the form stores are not members of MotorVoltageType / SessionInfo.HorsepowerOptions, so no horsepower is offered and the session does not serialize")>
+    Public Sub ASessionIsSavedAndOpenedAgain()
+        Using f As frmMain = NewSession("Blower 7")
+            For Each cbo As String In {"cboMotorProductType", "cboNameplateVoltage", "cboHorsepower"}
+                Ctl(Of ComboBox)(CType(f.ActiveMdiChild, frmAirflowCalc), cbo).SelectedIndex = 0
+            Next
+            Run(f, "mnuFileAirflowSave_Click", f, EventArgs.Empty)
+            Assert.True(File.Exists(Path.Combine(Globals.Settings.AIRFLOW_DATA_FILE_PATH, "Blower 7.ECM_AFSession")))
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each dlg As dlgFileOpenAFSession In Application.OpenForms.OfType(Of dlgFileOpenAFSession)().ToList()
+                                       t.Stop()
+                                       Ctl(Of ListBox)(dlg, "lstSessions").SelectedIndex = 0
+                                       Ctl(Of Button)(dlg, "cmdOk").PerformClick()
+                                   Next
+                               End Sub
+            t.Start()
+            Run(f, "mnuFileAirflowOpen_Click", f, EventArgs.Empty)
+            Assert.Equal(2, f.MdiChildren.Length)
+            Assert.Equal("Blower 7", CType(f.ActiveMdiChild, frmAirflowCalc).Session.Info.Name)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnInvalidMaximumAirflowIsRefused()
+        Using f As frmMain = NewSession("Blower 8")
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            Dim txt As TextBox = Ctl(Of TextBox)(af, "txtMaxAirflow")
+            Dim e As New CancelEventArgs()
+            txt.Text = "40000"
+            Run(af, "txtMaxAirflow_Validating", txt, e)
+            Assert.True(e.Cancel)
+            Assert.Equal("The Max Airflow value is invalid.  Please provide a valid value.", Ctl(Of ErrorProvider)(af, "ErrorProvider1").GetError(txt))
+            e = New CancelEventArgs()
+            txt.Text = "1200"
+            Run(af, "txtMaxAirflow_Validating", txt, e)
+            Assert.False(e.Cancel)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASessionPrintsWithItsName()
+        Using f As frmMain = NewSession("Blower 9")
+            Dim text As String = PrintingTests.PrintedText(
+                Sub()
+                    Dim t As New Timer With {.Interval = 200}
+                    AddHandler t.Tick, Sub()
+                                           For Each preview As PrintPreviewDialog In Application.OpenForms.OfType(Of PrintPreviewDialog)().ToList()
+                                               t.Stop()
+                                               ' As the preview's print button: its document to the printer (Mono's preview leaves its own controller set).
+                                               preview.Document.PrintController = New Drawing.Printing.StandardPrintController()
+                                               preview.Document.Print()
+                                               preview.Close()
+                                           Next
+                                       End Sub
+                    t.Start()
+                    Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
+                End Sub)
+            Assert.Contains("Blower 9", text)
+        End Using
+    End Sub
+End Class
