@@ -25,7 +25,7 @@ Public Class AirflowFormTests
         Return f
     End Function
 
-    <Fact(Skip:="ECM_Objects: the voltage and horsepower values the form stores are not members of MotorVoltageType / SessionInfo.HorsepowerOptions, so no horsepower is offered and the session does not serialize")>
+    <Fact>
     Public Sub ASessionIsSavedAndOpenedAgain()
         Using f As frmMain = NewSession("Blower 7")
             For Each cbo As String In {"cboMotorProductType", "cboNameplateVoltage", "cboHorsepower"}

@@ -600,13 +600,14 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum MotorVoltageType
+        ' v120 to v460 follow the nameplate voltage list, which the airflow form stores as its index + 1.
         Voltage230Unknown = 0
-        _460 = 1
-        _575 = 2
-        v120 = 3
-        v240 = 4
-        v277 = 5
-        v460 = 6
+        v120 = 1
+        v240 = 2
+        v277 = 3
+        v460 = 4
+        _460 = 5
+        _575 = 6
     End Enum
 
     Public Enum Multiplier_K_Factor

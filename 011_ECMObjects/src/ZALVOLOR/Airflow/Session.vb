@@ -123,7 +123,16 @@ Namespace ZALVOLOR.Airflow
         Public Property EditedBy As String = ""
         Public Property Workstation As String = ""
         Public Property AlgorithmVersion As Integer = 1
-        Public Property Horsepower As HorsepowerOptions
+        ' Kept in the file as its number: the airflow form stores a motor HP rating here as well as these options.
+        <XmlIgnore()> Public Property Horsepower As HorsepowerOptions
+        <XmlElement("Horsepower")> Public Property HorsepowerValue As Integer
+            Get
+                Return CInt(Horsepower)
+            End Get
+            Set(value As Integer)
+                Horsepower = CType(value, HorsepowerOptions)
+            End Set
+        End Property
         Public Property NameplateVoltage As VoltageOptions
         Public Property DirectionOfRotation As DirectionOfRotationOptions
         Public Property CutbackSlope As CutbackSlopeOptions
@@ -176,7 +185,7 @@ Namespace ZALVOLOR.Airflow
 
     ''' <summary>Reads and writes session files (XML, one file a session, named after the session) and imports K-fix files.</summary>
     Public Class SessionFileManager
-        Public Const SessionFileType As String = ".afs"
+        Public Const SessionFileType As String = ".ECM_AFSession"
 
         Public Sub Save(session As Session, path As String)
             Dim fileName As String = IO.Path.Combine(path, session.Info.Name & SessionFileType)
