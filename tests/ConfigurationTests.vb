@@ -89,7 +89,7 @@ Public Class ConfigurationTests
         End Using
 
         Dim bad As New UserMemory59("")
-        bad.OutputState = UserMemory.Output_Mode.Blink
+        bad.OutputState = UserMemory.Output_Mode.Legacy_Blink
         Using panel As New Ctl_Multiplier_59()
             Dim ex = Assert.Throws(Of CustomerConfigException)(Sub() panel.EE = bad)
             Assert.IsType(Of ArgumentOutOfRangeException)(ex.InnerException)

@@ -773,6 +773,7 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Output_Mode
+        ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink, the 59's RPM_Mode and Dual_MODE.
         Blink = 0
         Blink_Code = 1
         Blink_Mode = 2
@@ -781,19 +782,19 @@ Partial Public Class UserMemory
         Constant = 5
         Control_Mode = 6
         [Default] = 7
-        Dis = 8
+        Dis = 0
         Disabled = 9
         Discrete = 10
-        Dual_MODE = 11
-        EON_Blink = 12
+        Dual_MODE = 1
+        EON_Blink = 6
         Flow_Mode = 13
-        Legacy_Blink = 14
-        Limit_OverSpeed = 15
-        Limit_over_Speed = 15
-        Limit_OverUnderSpeed = 16
-        Limit_over_under_Speed = 16
-        Limit_UnderSpeed = 17
-        Limit_under_Speed = 17
+        Legacy_Blink = 5
+        Limit_OverSpeed = 1
+        Limit_over_Speed = 1
+        Limit_OverUnderSpeed = 3
+        Limit_over_under_Speed = 3
+        Limit_UnderSpeed = 2
+        Limit_under_Speed = 2
         LoadModulationSpeed = 18
         LocalPower = 19
         M0_to_5V = 20
@@ -812,8 +813,8 @@ Partial Public Class UserMemory
         Pulse_Disabled = 33
         Pulse_Enabled_Active = 34
         Pulse_Enabled_NonActive = 35
-        RPM = 36
-        RPM_MODE = 37
+        RPM = 4
+        RPM_MODE = 0
         RPM_Out = 38
         Report_Speed = 39
         Serial_TX_Only = 40
@@ -1212,6 +1213,7 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum RegulationMode
+        ' eTorque, ePower and eSpeed are the FENVOVEL's regulation codes, in the order its screen reads them.
         AirFlowSensing = 0
         Airflow = 1
         Airflow_CFM = 2
@@ -1236,9 +1238,9 @@ Partial Public Class UserMemory
         OZFT = 21
         Standard = 22
         VSpd = 23
-        ePower = 24
-        eSpeed = 25
-        eTorque = 26
+        ePower = 1
+        eSpeed = 2
+        eTorque = 0
         Direct = 27
         ExternalInput = 28
         Power = 29
