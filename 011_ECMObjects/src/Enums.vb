@@ -1273,7 +1273,7 @@ Partial Public Class UserMemory
 
     Public Enum Slew_Rate
         ' The sixteen rates of the motor's four-bit slew code, 3.8 s to 191.7 s, under each product's names:
-        ' Slew_3_8s…Slew_191_7s, SR_3_8…SR_191_7, Slow/Sr1…Sr14/Fast and S0…S15.
+        ' Slew_3_8s…Slew_191_7s, SR_3_8…SR_191_7, Slow/Sr1…Sr14/Fast and S0…S15. Same (the off slew as the on slew) is 0.
         EighthGear_83_5ms = 0
         EleventhGear_113_2ms = 1
         Fast = 15
@@ -1522,7 +1522,7 @@ Partial Public Class UserMemory
         None = 245
         Off = 246
         One_second = 247
-        Same = 248
+        Same = 0
         Same_as_On = 249
         Thirty_seconds = 250
         s60 = 251
