@@ -44,18 +44,6 @@ Public Class MacroFormTests
         fm.SaveGroup(g)
     End Sub
 
-    ''' <summary>Runs the answer on the next modal dialog the job opens.</summary>
-    Private Shared Sub Answer(ByVal answerDialog As Action(Of Form))
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Modal)
-                               If dlg Is Nothing Then Return
-                               t.Stop()
-                               answerDialog(dlg)
-                           End Sub
-        t.Start()
-    End Sub
-
     <Fact>
     Public Sub TheEditorOpensGroupAndMacroFilesAndSavesThemBack()
         Dim dir As String = Folder()
@@ -114,7 +102,7 @@ Public Class MacroFormTests
             ProgramTests.Ctl(Of ListBox)(editor, "listUserMacros").SelectedIndex = 0
             Dim text As String = PrintingTests.PrintedText(Sub()
                                                                ' The preview's print button: the shown document goes to the printer.
-                                                               Answer(Sub(d)
+                                                               MainFormJobTests.Answer(Sub(d)
                                                                           Dim doc As Drawing.Printing.PrintDocument = CType(d, PrintPreviewDialog).Document
                                                                           doc.PrintController = New Drawing.Printing.StandardPrintController()
                                                                           doc.Print()
@@ -133,7 +121,7 @@ Public Class MacroFormTests
         Using f As frmMain = MainWithMacroFolder(dir)
             Dim editor As frmMacros = OpenEditor(f)
             ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
-            Answer(Sub(d)
+            MainFormJobTests.Answer(Sub(d)
                        ProgramTests.Ctl(Of TextBox)(d, "txtName").Text = "Fan Go"
                        MainFormTests.Run(d, "btnOk_Click", d, EventArgs.Empty)
                    End Sub)
@@ -151,7 +139,7 @@ Public Class MacroFormTests
             Dim editor As frmMacros = OpenEditor(f)
             ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
             Dim refusal As String = Nothing
-            Answer(Sub(d)
+            MainFormJobTests.Answer(Sub(d)
                        refusal = d.Text
                        d.DialogResult = DialogResult.OK
                    End Sub)

@@ -35,7 +35,7 @@ Public Class MainFormJobTests
     End Function
 
     ''' <summary>Answers the modal dialogs as they come, one step each, from a WinForms timer.</summary>
-    Private Shared Sub Answer(ByVal ParamArray steps() As Action(Of Form))
+    Friend Shared Sub Answer(ByVal ParamArray steps() As Action(Of Form))
         Dim t As New Timer With {.Interval = 200}
         Dim done As New List(Of Form)
         AddHandler t.Tick, Sub()

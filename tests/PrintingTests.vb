@@ -31,26 +31,11 @@ Public Class PrintingTests
         Loop
     End Function
 
-    ''' <summary>Answers OK to the next dialog the job opens.</summary>
-    Friend Shared Sub AcceptNextDialog()
-        Dim t As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Modal Then
-                                       t.Stop()
-                                       f.DialogResult = DialogResult.OK
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
     <Fact>
     Public Sub AGraphPrintsWithItsTitle()
         Using graph As New AirflowGraph With {.Title = "Blower 42 Characterization", .Size = New Drawing.Size(600, 400)}
             Dim text As String = PrintedText(Sub()
-                                                 AcceptNextDialog()
+                                                 MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
                                                  graph.PrintDocument(False)
                                              End Sub)
             Assert.Contains("Blower 42 Characterization", text)
