@@ -109,6 +109,23 @@ Public Class ECMObjectsTests
     End Sub
 
     <Fact>
+    Public Sub ProfileEditorWritesTheOffSlewAndKeepsTheEmergencyProfileOfANew5P0Program()
+        Dim ee As New UserMemory5P0("")
+        Using ed As New Controls_Configuration.Ctl_Profile_Editor_5P0()
+            ed.EE = ee
+            Dim sel = DirectCast(ed.Controls.Find("_selProfileCmb", True)(0), System.Windows.Forms.ComboBox)
+            Dim off = DirectCast(ed.Controls.Find("_srOffCmb", True)(0), System.Windows.Forms.ComboBox)
+            sel.SelectedIndex = sel.Items.Count - 1
+            off.SelectedIndex = 1
+            Assert.Equal(UserMemory.Slew_Rate.s60, ee.SlewRate(Profile.Profile_Slew_Rate_Mode.Induced))
+            ed.EE = ee
+            Assert.Equal("Emergency Profile(F)", sel.Text)
+            Assert.Equal("60 Seconds", off.Text)
+            Assert.NotNull(ed.GetProfileChartImage())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MotorTypeListIsLoaded()
         Dim types As New MotorProductTypes
         types.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_ECMToolbox", "src", "MotorTypeList.xml"))

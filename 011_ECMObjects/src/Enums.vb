@@ -115,47 +115,50 @@ Partial Public Class Profile
     End Enum
 
     Public Enum Profile_Run
+        ' First is the pre-run and Second the short run, under either name.
         First = 0
         OffDelay = 1
         Off_Delay = 1
-        PreRun = 2
-        Pre_Run = 2
+        PreRun = 0
+        Pre_Run = 0
         Second = 3
-        ShortRun = 4
-        Short_Run = 4
+        ShortRun = 3
+        Short_Run = 3
     End Enum
 
     Public Enum Profile_Slew_Rate_Mode
-        COOL_MODE = 0
+        ' One slot per slew setting under each screen's name: Cool (COOL_MODE, Cool_Slew_Rate), Emergency, Heat, HeatPump (HP_Slew_Rate), Induced (Off_Slew_Rate).
+        COOL_MODE = 1
         Cool = 1
-        Cool_Slew_Rate = 2
+        Cool_Slew_Rate = 1
         EM = 3
         Emergency = 4
-        Emergency_Slew_Rate = 5
+        Emergency_Slew_Rate = 4
         HP = 6
-        HP_Slew_Rate = 7
+        HP_Slew_Rate = 9
         Heat = 8
         HeatPump = 9
-        Heat_Slew_Rate = 10
+        Heat_Slew_Rate = 8
         Induced = 11
         Off = 12
-        Off_Slew_Rate = 13
+        Off_Slew_Rate = 11
         [On] = 14
     End Enum
 
     Public Enum Profile_Type
+        ' A to F are the six profiles at indexes 0 to 5, as the 5P0 profile list and grid use them; the analyzer's Selectable_A to Emergency_Heat are the same six.
         A = 0
         B = 1
         C = 2
         Cool = 3
-        D = 4
-        E = 5
+        D = 3
+        E = 4
         EM = 6
         Emer = 7
-        Emergency_Heat = 8
-        F = 9
+        Emergency_Heat = 5
+        F = 5
         Heat = 10
-        Heatpump = 11
+        Heatpump = 4
         Op_B = 12
         Op_C = 13
         Op_D = 14
@@ -163,10 +166,10 @@ Partial Public Class Profile
         Profile_B = 16
         Profile_C = 17
         Profile_D = 18
-        Remote = 19
-        Selectable_A = 20
-        Selectable_B = 21
-        Selectable_C = 22
+        Remote = 3
+        Selectable_A = 0
+        Selectable_B = 1
+        Selectable_C = 2
     End Enum
 
 End Class
@@ -368,16 +371,17 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Demand_Mode
+        ' The 5P0 table columns (Min_AltK2SpdLo, Max_KEm, Cool, HP, BU) and the analyzer's names of the same entries share a value.
         All_Cooling_Demand = 0
         All_Heat_Demand = 1
-        BU = 2
+        BU = 3
         Backup_Demand = 3
-        Cool = 4
+        Cool = 0
         Emergency_Demand = 5
-        HP = 6
+        HP = 7
         Low_Speed_1_Cooling_Demand = 7
-        Max_KEm = 8
-        Min_AltK2SpdLo = 9
+        Max_KEm = 5
+        Min_AltK2SpdLo = 1
         OZ_BACKUP = 10
         OZ_COOL = 11
         OZ_HEATPUMP = 12
@@ -415,16 +419,17 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Function_Mode
+        ' Profile field select: 0 sends Y calls to profile E (Cool_HP, Cooling), 1 sends W calls to it (Heat, Heating).
         COOL = 0
         CoolFnc = 1
-        Cool_HP = 2
-        Cooling = 3
+        Cool_HP = 0
+        Cooling = 0
         Cooling_Mode = 4
         HEAT_PUMP = 5
-        Heat = 6
+        Heat = 1
         HeatFnc = 7
         Heat_Pump_Mode = 8
-        Heating = 9
+        Heating = 1
         NonStandard = 10
         Standard = 11
     End Enum
@@ -1274,11 +1279,12 @@ Partial Public Class UserMemory
     Public Enum Slew_Rate
         ' The sixteen rates of the motor's four-bit slew code, 3.8 s to 191.7 s, under each product's names:
         ' Slew_3_8s…Slew_191_7s, SR_3_8…SR_191_7, Slow/Sr1…Sr14/Fast and S0…S15. Same (the off slew as the on slew) is 0.
+        ' The profile slews are indexes of their lists: Off, Fifteen_seconds, Thirty_seconds, One_second (0, 15, 30, 60) and Same_as_On, s60.
         EighthGear_83_5ms = 0
         EleventhGear_113_2ms = 1
         Fast = 15
         Fastest_8_4ms = 3
-        Fifteen_seconds = 4
+        Fifteen_seconds = 1
         FifthGear_56_5ms = 5
         FirstGear_19_5ms = 6
         FourteenthGear_175_7ms = 7
@@ -1520,12 +1526,12 @@ Partial Public Class UserMemory
         Full = 243
         Half = 244
         None = 245
-        Off = 246
-        One_second = 247
+        Off = 0
+        One_second = 3
         Same = 0
-        Same_as_On = 249
-        Thirty_seconds = 250
-        s60 = 251
+        Same_as_On = 0
+        Thirty_seconds = 2
+        s60 = 1
     End Enum
 
     Public Enum Speed_Range
@@ -1624,9 +1630,10 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum TapState
+        ' An active tap is 0, as the X13 and Endura Pro screens test it.
         Activated = 0
-        Active = 1
-        ActiveTap = 2
+        Active = 0
+        ActiveTap = 0
         ActiveWithoutSignal = 3
         Configurable = 4
         Deleted = 5
@@ -1645,11 +1652,12 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Test_Mode
-        Blink = 0
-        No_test_mode_selected = 1
+        ' Codes follow the test-mode list: unused, 70% torque, AuxOut=Blink, freeze.
+        Blink = 2
+        No_test_mode_selected = 0
         Normal = 2
         Freeze_in_place = 3
-        Seventy_Percent_allowed_Torque = 4
+        Seventy_Percent_allowed_Torque = 1
         Torque68 = 5
         Torque70 = 6
     End Enum
