@@ -678,6 +678,7 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum OperatingMode
+        ' The MPT 2.8 screen writes 0 (PWM_Eff) for variable speed, 1 (Variable_Speed) for discrete speeds and 5 for no run.
         AUTO_SWITCH = 0
         AutoSwitch = 0
         Analog = 1
@@ -736,7 +737,7 @@ Partial Public Class UserMemory
         POT = 38
         POT_DS = 39
         PWMEnable = 40
-        PWM_Eff = 41
+        PWM_Eff = 0
         PulseWidthModulated = 42
         Serial = 43
         SpecPWM = 44
@@ -757,8 +758,8 @@ Partial Public Class UserMemory
         VSPD_NO_EN_3P0 = 59
         VSpd = 60
         VarSpeed = 61
-        VariableSpeed = 62
-        Variable_Speed = 62
+        VariableSpeed = 1
+        Variable_Speed = 1
         VariableSpeedRegulation = 63
         Variable_With_Enable = 64
         Variable_Without_Enable = 65
