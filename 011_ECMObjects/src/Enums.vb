@@ -144,21 +144,22 @@ Partial Public Class Profile
     End Enum
 
     Public Enum Profile_Type
+        ' The six profile columns of the 5P0 and DEC Star editors, 0 to 5: A…F and Cool, Op_B…Op_D, Heat, Emer.
         A = 0
         B = 1
         C = 2
-        Cool = 3
-        D = 4
-        E = 5
+        Cool = 0
+        D = 3
+        E = 4
         EM = 6
-        Emer = 7
+        Emer = 5
         Emergency_Heat = 8
-        F = 9
-        Heat = 10
+        F = 5
+        Heat = 4
         Heatpump = 11
-        Op_B = 12
-        Op_C = 13
-        Op_D = 14
+        Op_B = 1
+        Op_C = 2
+        Op_D = 3
         Profile_A = 15
         Profile_B = 16
         Profile_C = 17
