@@ -774,7 +774,7 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Output_Mode
-        ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink, the 59's RPM_Mode and Dual_MODE.
+        ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink, the 59's RPM_Mode and Dual_MODE; the 5P0's Off and 2.3 blink take DEC Star's codes.
         Blink = 0
         Blink_Code = 1
         Blink_Mode = 2
@@ -800,10 +800,10 @@ Partial Public Class UserMemory
         LocalPower = 19
         M0_to_5V = 20
         M0_to_75mV = 21
-        Mode_2p3_Blink = 22
+        Mode_2p3_Blink = 5
         MotorSpeed = 23
         None = 24
-        Off = 25
+        Off = 0
         On_During_Adjust = 26
         Open_Collector_Output = 27
         OutputMode_Disabled = 28
@@ -884,16 +884,17 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum PWM_Frequency_Range
+        ' Every product's frequency list has the low range at index 0 and the high range at 1.
         HZ_UP_TO_100 = 0
         HZ_UP_TO_110 = 1
-        Hertz_50_Hz = 2
-        Hertz_60_Hz = 3
-        High = 4
-        Low = 5
-        Range_66_58_107_7HZ = 6
-        Range_66_58_93_2HZ = 7
-        high_70_110 = 8
-        low_70_93 = 9
+        Hertz_50_Hz = 1
+        Hertz_60_Hz = 0
+        High = 1
+        Low = 0
+        Range_66_58_107_7HZ = 1
+        Range_66_58_93_2HZ = 0
+        high_70_110 = 1
+        low_70_93 = 0
     End Enum
 
     Public Enum ProductType
@@ -1274,7 +1275,7 @@ Partial Public Class UserMemory
 
     Public Enum Slew_Rate
         ' The sixteen rates of the motor's four-bit slew code, 3.8 s to 191.7 s, under each product's names:
-        ' Slew_3_8s…Slew_191_7s, SR_3_8…SR_191_7, Slow/Sr1…Sr14/Fast and S0…S15. Same (the off slew as the on slew) is 0.
+        ' Slew_3_8s…Slew_191_7s, SR_3_8…SR_191_7, Slow/Sr1…Sr14/Fast and S0…S15. Same and Same_as_On (the off slew as the on slew) are 0, s60 is 1.
         EighthGear_83_5ms = 0
         EleventhGear_113_2ms = 1
         Fast = 15
@@ -1524,9 +1525,9 @@ Partial Public Class UserMemory
         Off = 246
         One_second = 247
         Same = 0
-        Same_as_On = 249
+        Same_as_On = 0
         Thirty_seconds = 250
-        s60 = 251
+        s60 = 1
     End Enum
 
     Public Enum Speed_Range
