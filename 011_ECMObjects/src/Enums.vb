@@ -146,26 +146,26 @@ Partial Public Class Profile
     End Enum
 
     Public Enum Profile_Type
-        ' A to F are the six profiles at indexes 0 to 5, as the 5P0 profile list and grid use them; the analyzer's Selectable_A to Emergency_Heat are the same six.
+        ' A to F are the six profiles at indexes 0 to 5, as the 5P0 and DEC Star profile lists and grids use them, under each screen's and analyzer's names.
         A = 0
         B = 1
         C = 2
-        Cool = 3
+        Cool = 0
         D = 3
         E = 4
-        EM = 6
-        Emer = 7
+        EM = 5
+        Emer = 5
         Emergency_Heat = 5
         F = 5
-        Heat = 10
+        Heat = 4
         Heatpump = 4
-        Op_B = 12
-        Op_C = 13
-        Op_D = 14
-        Profile_A = 15
-        Profile_B = 16
-        Profile_C = 17
-        Profile_D = 18
+        Op_B = 1
+        Op_C = 2
+        Op_D = 3
+        Profile_A = 0
+        Profile_B = 1
+        Profile_C = 2
+        Profile_D = 3
         Remote = 3
         Selectable_A = 0
         Selectable_B = 1
@@ -779,7 +779,7 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Output_Mode
-        ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink, the 59's RPM_Mode and Dual_MODE.
+        ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink, the 59's RPM_Mode and Dual_MODE; the 5P0's Off and 2.3 blink take DEC Star's codes.
         Blink = 0
         Blink_Code = 1
         Blink_Mode = 2
@@ -805,10 +805,10 @@ Partial Public Class UserMemory
         LocalPower = 19
         M0_to_5V = 20
         M0_to_75mV = 21
-        Mode_2p3_Blink = 22
+        Mode_2p3_Blink = 5
         MotorSpeed = 23
         None = 24
-        Off = 25
+        Off = 0
         On_During_Adjust = 26
         Open_Collector_Output = 27
         OutputMode_Disabled = 28
@@ -889,16 +889,17 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum PWM_Frequency_Range
+        ' Every product's frequency list has the low range at index 0 and the high range at 1.
         HZ_UP_TO_100 = 0
         HZ_UP_TO_110 = 1
-        Hertz_50_Hz = 2
-        Hertz_60_Hz = 3
-        High = 4
-        Low = 5
-        Range_66_58_107_7HZ = 6
-        Range_66_58_93_2HZ = 7
-        high_70_110 = 8
-        low_70_93 = 9
+        Hertz_50_Hz = 1
+        Hertz_60_Hz = 0
+        High = 1
+        Low = 0
+        Range_66_58_107_7HZ = 1
+        Range_66_58_93_2HZ = 0
+        high_70_110 = 1
+        low_70_93 = 0
     End Enum
 
     Public Enum ProductType
