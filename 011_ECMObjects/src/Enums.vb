@@ -1583,6 +1583,9 @@ Partial Public Class UserMemory
         T3 = 3
         T4 = 4
         T5 = 5
+        T6 = 6
+        T7 = 7
+        T8 = 8
         TA = 1
         TAP_1 = 1
         Tap1 = 1
