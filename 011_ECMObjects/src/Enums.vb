@@ -461,7 +461,7 @@ Partial Public Class UserMemory
         HP_1_OVER_2_1800 = 27
         HP_1_OVER_3_1200 = 28
         HP_1_OVER_3_1800 = 29
-        HP_1_OVER_5_1200 = 30
+        HP_1_OVER_5_1200 = 0
         HP_1_OVER_5_1800 = 31
         HP_34 = 32
         HP_3_4 = 32
@@ -800,7 +800,7 @@ Partial Public Class UserMemory
         M0_to_5V = 20
         M0_to_75mV = 21
         Mode_2p3_Blink = 22
-        MotorSpeed = 23
+        MotorSpeed = 0
         None = 24
         Off = 25
         On_During_Adjust = 26
