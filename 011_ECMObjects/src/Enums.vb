@@ -885,14 +885,14 @@ Partial Public Class UserMemory
     Public Enum PWM_Frequency_Range
         HZ_UP_TO_100 = 0
         HZ_UP_TO_110 = 1
-        Hertz_50_Hz = 2
-        Hertz_60_Hz = 3
-        High = 4
-        Low = 5
-        Range_66_58_107_7HZ = 6
-        Range_66_58_93_2HZ = 7
-        high_70_110 = 8
-        low_70_93 = 9
+        Hertz_50_Hz = 1
+        Hertz_60_Hz = 0
+        High = 1
+        Low = 0
+        Range_66_58_107_7HZ = 1
+        Range_66_58_93_2HZ = 0
+        high_70_110 = 1
+        low_70_93 = 0
     End Enum
 
     Public Enum ProductType
@@ -1257,17 +1257,17 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Rotation_Direction
-        CCW = 0
-        CW = 1
+        CCW = 1
+        CW = 0
         CW_Lo = 2
-        ClockWise = 3
-        CounterClockWise = 4
-        CounterClowkwise = 5
-        Direction_CCW = 6
-        Direction_CW = 7
+        ClockWise = 0
+        CounterClockWise = 1
+        CounterClowkwise = 1
+        Direction_CCW = 1
+        Direction_CW = 0
         ReverseRotation = 8
-        eClockwise = 9
-        eCounterClockwise = 10
+        eClockwise = 0
+        eCounterClockwise = 1
         NormalRotation = 11
     End Enum
 
@@ -1660,30 +1660,30 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum UnitsType
-        CFM = 0
-        CFM_uS = 1
-        CMH = 2
+        CFM = 20
+        CFM_uS = 8
+        CMH = 16
         CMH_uS = 3
         CurrentUnits = 4
         DISPLACEMENT = 5
         DegF = 6
         Disp = 7
-        ENGLISH = 8
-        Eng_Units = 9
+        ENGLISH = 1
+        Eng_Units = 1
         EnglishMetric = 10
         Float = 11
         Foot_lb = 12
         Hz = 13
         Imperial = 14
         Internal = 15
-        METRIC = 16
+        METRIC = 2
         NativeUnits = 17
         Normal = 18
         OZ_FT = 19
-        PERCENT = 20
+        PERCENT = 0
         PWM = 21
         Pct_Full_Scale = 22
-        Percentage = 23
+        Percentage = 0
         RPM_100 = 24
         SAE = 25
         SI = 26
@@ -1695,11 +1695,11 @@ Partial Public Class UserMemory
         TorqueInOzIn = 32
         TorqueOrAirflow = 33
         count = 34
-        englishUnits = 35
+        englishUnits = 1
         inNewton = 36
         inOzFT = 37
-        metricUnits = 38
-        Metric_Units = 38
+        metricUnits = 2
+        Metric_Units = 2
         ptScale = 39
         NewtonMeter = 40
         NewtonMeters = 41
