@@ -1131,6 +1131,12 @@ Public Class Eon42frViewModel
             If EE.OutputState = ECM_Objects.UserMemory.Output_Mode.Blink Then Return Windows.Visibility.Visible Else Return Windows.Visibility.Collapsed
         End Get
     End Property
+    ''' <summary>The tap chart's points: tap name (Item1) and demand (Item2) of each row.</summary>
+    Public ReadOnly Property DemandChartData As List(Of Tuple(Of String, Double))
+        Get
+            Return DiscreteDemandCollection.Select(Function(d) Tuple.Create(d.DisplayName, d.Demand)).ToList()
+        End Get
+    End Property
     Public Property DiscreteDemandCollection As ObservableCollection(Of DiscreteDemand)
         Get
             Return _DiscreteDemandCollection
@@ -1791,6 +1797,7 @@ Public Class Eon42frViewModel
                 Throw New InvalidEnumArgumentException
         End Select
         RaisePropertyChanged("DiscreteDemandCollection")
+        RaisePropertyChanged("DemandChartData")
     End Sub
     ''' <summary>
     ''' Used only for the clipboard. It stays Nothing after the parameterless constructor.

@@ -56,7 +56,16 @@ End Class
 Public Class LinearAxis
     Inherits Axis
     Public Property Minimum As Double?
+    Public Shared ReadOnly MaximumProperty As DependencyProperty =
+        DependencyProperty.Register("Maximum", GetType(Double?), GetType(LinearAxis))
     Public Property Maximum As Double?
+        Get
+            Return CType(GetValue(MaximumProperty), Double?)
+        End Get
+        Set(value As Double?)
+            SetValue(MaximumProperty, value)
+        End Set
+    End Property
 End Class
 
 Public Class CategoryAxis
