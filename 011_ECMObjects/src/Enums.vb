@@ -1264,17 +1264,17 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Rotation_Direction
-        CCW = 0
-        CW = 1
+        CCW = 1
+        CW = 0
         CW_Lo = 2
-        ClockWise = 3
-        CounterClockWise = 4
-        CounterClowkwise = 5
-        Direction_CCW = 6
-        Direction_CW = 7
+        ClockWise = 0
+        CounterClockWise = 1
+        CounterClowkwise = 1
+        Direction_CCW = 1
+        Direction_CW = 0
         ReverseRotation = 8
-        eClockwise = 9
-        eCounterClockwise = 10
+        eClockwise = 0
+        eCounterClockwise = 1
         NormalRotation = 11
     End Enum
 
@@ -1673,30 +1673,30 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum UnitsType
-        CFM = 0
-        CFM_uS = 1
-        CMH = 2
+        CFM = 20
+        CFM_uS = 8
+        CMH = 16
         CMH_uS = 3
         CurrentUnits = 4
         DISPLACEMENT = 5
         DegF = 6
         Disp = 7
-        ENGLISH = 8
-        Eng_Units = 9
+        ENGLISH = 1
+        Eng_Units = 1
         EnglishMetric = 10
         Float = 11
         Foot_lb = 12
         Hz = 13
         Imperial = 14
         Internal = 15
-        METRIC = 16
+        METRIC = 2
         NativeUnits = 17
         Normal = 18
         OZ_FT = 19
-        PERCENT = 20
+        PERCENT = 0
         PWM = 21
         Pct_Full_Scale = 22
-        Percentage = 23
+        Percentage = 0
         RPM_100 = 24
         SAE = 25
         SI = 26
@@ -1708,11 +1708,11 @@ Partial Public Class UserMemory
         TorqueInOzIn = 32
         TorqueOrAirflow = 33
         count = 34
-        englishUnits = 35
+        englishUnits = 1
         inNewton = 36
         inOzFT = 37
-        metricUnits = 38
-        Metric_Units = 38
+        metricUnits = 2
+        Metric_Units = 2
         ptScale = 39
         NewtonMeter = 40
         NewtonMeters = 41
