@@ -779,9 +779,10 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Output_Mode
-        ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink, the 59's RPM_Mode and Dual_MODE; the 5P0's Off and 2.3 blink take DEC Star's codes.
-        Blink = 0
-        Blink_Code = 1
+        ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink (the 5P0's Off and 2.3 blink take its codes),
+        ' the 3P0's Off, RPM_MODE, Blink_Code; the 59 and the 42fr/MPT 2.9 editors name the same codes.
+        Blink = 2
+        Blink_Code = 2
         Blink_Mode = 2
         CS1042 = 3
         Configured = 4
@@ -791,7 +792,7 @@ Partial Public Class UserMemory
         Dis = 0
         Disabled = 9
         Discrete = 10
-        Dual_MODE = 1
+        Dual_MODE = 0
         EON_Blink = 6
         Flow_Mode = 13
         Legacy_Blink = 5
@@ -820,7 +821,7 @@ Partial Public Class UserMemory
         Pulse_Enabled_Active = 34
         Pulse_Enabled_NonActive = 35
         RPM = 4
-        RPM_MODE = 0
+        RPM_MODE = 1
         RPM_Out = 38
         Report_Speed = 39
         Serial_TX_Only = 40
