@@ -68,7 +68,9 @@ Public Class ECM_Application
         Info.FileSpec = fileSpec
     End Sub
 
+    ''' <summary>An empty path (File ▸ Open cancelled) leaves the application empty.</summary>
     Public Sub Load(fileSpec As String, Optional password As String = "")
+        If fileSpec = "" Then Return
         FromXml(XElement.Load(fileSpec))
         Info.FileSpec = fileSpec
     End Sub
