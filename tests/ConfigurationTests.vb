@@ -52,6 +52,20 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheEnduraProScreenReadsBackTheSlewTimesTypedIntoIt()
+        Dim ee As New UserMemoryEnduraPro("")
+        Using ctl = Screen(ee, UserMemory.ProductTypes.EndurA_Pro)
+            Find(Of TextBox)(ctl, "txtOnSlew").Text = "45.60"
+            Find(Of TextBox)(ctl, "txtOffSlew").Text = "191.70"
+            Find(Of ComboBox)(ctl, "cboNumTaps").SelectedIndex = 2
+        End Using
+        Using ctl = Screen(ee, UserMemory.ProductTypes.EndurA_Pro)
+            Assert.Equal("45.60", Find(Of TextBox)(ctl, "txtOnSlew").Text)
+            Assert.Equal("191.70", Find(Of TextBox)(ctl, "txtOffSlew").Text)
+        End Using
+    End Sub
+
     Private Shared Function Find(Of T As Control)(owner As Control, name As String) As T
         Return DirectCast(owner.Controls.Find(name, True)(0), T)
     End Function
