@@ -286,9 +286,9 @@ Partial Public Class UserMemory
         Return HiLimRates
     End Function
 
-    ''' <summary>Slew rate names, "|"-separated.</summary>
+    ''' <summary>The slew times in seconds of codes 0 to 15 (S0…S15), "|"-separated: the screen picks a code by its position.</summary>
     Public Function GetSlewRates() As String
-        Return String.Join("|", [Enum].GetNames(GetType(Slew_Rate)))
+        Return String.Join("|", {3.2F, 11.1F, 22.1F, 30.3F, 39.0F, 45.5F, 51.2F, 58.5F, 68.3F, 74.5F, 81.9F, 91.0F, 102.4F, 117.0F, 136.5F, 163.8F}.Select(Function(t) CStr(t)))
     End Function
 
     Public Function GetOffDelays() As String
