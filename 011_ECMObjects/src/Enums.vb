@@ -127,22 +127,22 @@ Partial Public Class Profile
     End Enum
 
     Public Enum Profile_Slew_Rate_Mode
-        ' One slot per slew setting under each screen's name: Cool (COOL_MODE, Cool_Slew_Rate), Emergency, Heat, HeatPump (HP_Slew_Rate), Induced (Off_Slew_Rate).
+        ' One slot per slew setting under each screen's name: Cool (COOL_MODE, Cool_Slew_Rate, DEC Star's On), Emergency (EM), Heat, HeatPump (HP, HP_Slew_Rate), Induced (Off, Off_Slew_Rate).
         COOL_MODE = 1
         Cool = 1
         Cool_Slew_Rate = 1
-        EM = 3
+        EM = 4
         Emergency = 4
         Emergency_Slew_Rate = 4
-        HP = 6
+        HP = 9
         HP_Slew_Rate = 9
         Heat = 8
         HeatPump = 9
         Heat_Slew_Rate = 8
         Induced = 11
-        Off = 12
+        Off = 11
         Off_Slew_Rate = 11
-        [On] = 14
+        [On] = 1
     End Enum
 
     Public Enum Profile_Type
@@ -371,7 +371,7 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Demand_Mode
-        ' The 5P0 table columns (Min_AltK2SpdLo, Max_KEm, Cool, HP, BU) and the analyzer's names of the same entries share a value.
+        ' The 5P0 and DEC Star table columns (Min_AltK2SpdLo, Max_KEm, Cool, HP, BU; OZ_*) and the analyzers' names of the same entries share a value.
         All_Cooling_Demand = 0
         All_Heat_Demand = 1
         BU = 3
@@ -382,21 +382,21 @@ Partial Public Class UserMemory
         Low_Speed_1_Cooling_Demand = 7
         Max_KEm = 5
         Min_AltK2SpdLo = 1
-        OZ_BACKUP = 10
-        OZ_COOL = 11
-        OZ_HEATPUMP = 12
-        OZ_MAX_KEM = 13
-        OZ_MIN_ALTK2SPDLO = 14
-        TstatBackup = 15
-        TstatCool = 16
-        TstatHeatpump = 17
-        TstatKEM = 18
-        TstatKLow = 19
-        VSpdComb = 20
-        VSpdHPCoolMax = 21
-        VSpdHPCoolMin = 22
-        VSpdMax = 23
-        VSpdMin = 24
+        OZ_BACKUP = 3
+        OZ_COOL = 0
+        OZ_HEATPUMP = 7
+        OZ_MAX_KEM = 5
+        OZ_MIN_ALTK2SPDLO = 1
+        TstatBackup = 3
+        TstatCool = 0
+        TstatHeatpump = 7
+        TstatKEM = 5
+        TstatKLow = 1
+        VSpdComb = 3
+        VSpdHPCoolMax = 7
+        VSpdHPCoolMin = 0
+        VSpdMax = 5
+        VSpdMin = 1
     End Enum
 
     Public Enum FeedbackConstantLetter
@@ -419,19 +419,20 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Function_Mode
-        ' Profile field select: 0 sends Y calls to profile E (Cool_HP, Cooling), 1 sends W calls to it (Heat, Heating).
+        ' Profile field select: 0 sends Y calls to profile E (Cool_HP, Cooling, CoolFnc, Standard), 1 sends W calls to it (Heat, Heating, HeatFnc, NonStandard).
+        ' O line: the screens' Cool (COOL, Cooling_Mode) is 0 and Heat Pump (HEAT_PUMP, Heat_Pump_Mode) is 1.
         COOL = 0
-        CoolFnc = 1
+        CoolFnc = 0
         Cool_HP = 0
         Cooling = 0
-        Cooling_Mode = 4
-        HEAT_PUMP = 5
+        Cooling_Mode = 0
+        HEAT_PUMP = 1
         Heat = 1
-        HeatFnc = 7
-        Heat_Pump_Mode = 8
+        HeatFnc = 1
+        Heat_Pump_Mode = 1
         Heating = 1
-        NonStandard = 10
-        Standard = 11
+        NonStandard = 1
+        Standard = 0
     End Enum
 
     Public Enum HP
@@ -595,13 +596,14 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Line_Master_Mode
+        ' Master and Non-Master as the G line lists give them; G used for zone control is Module_Selectable (Zoning).
         MASTER_MODE = 0
-        Master = 1
+        Master = 0
         Module_Selectable = 2
-        NON_MASTER_MODE = 3
-        NonMaster = 4
-        Non_Master = 4
-        Zoning = 5
+        NON_MASTER_MODE = 1
+        NonMaster = 1
+        Non_Master = 1
+        Zoning = 2
     End Enum
 
     Public Enum MotorVoltageType
@@ -1658,14 +1660,14 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Test_Mode
-        ' Codes follow the test-mode list: unused, 70% torque, AuxOut=Blink, freeze.
+        ' Codes follow the test-mode list: unused (Normal), 70% torque (Torque70), AuxOut=Blink, freeze (Torque68).
         Blink = 2
         No_test_mode_selected = 0
-        Normal = 2
+        Normal = 0
         Freeze_in_place = 3
         Seventy_Percent_allowed_Torque = 1
-        Torque68 = 5
-        Torque70 = 6
+        Torque68 = 3
+        Torque70 = 1
     End Enum
 
     Public Enum Timeout_Mode
