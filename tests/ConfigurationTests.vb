@@ -125,4 +125,19 @@ Public Class ConfigurationTests
             server.Stop()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheDecStarScreenWritesTheFieldAndTestModesItsAnalyzerReads()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.DEC_Star)
+            Dim ee = DirectCast(f.Model.EE, UserMemoryDECStar)
+            Dim field = Find(Of ComboBox)(f, "_fieldSelectProfileCmb")
+            Assert.Equal("Heat", field.Text)
+            field.Text = "Cool"
+            ' AnalyzerDECStar sends W calls to the heat profile on field mode 1.
+            Assert.Equal(1, CInt(ee.ProfileSelectFieldMode))
+            Find(Of ComboBox)(f, "_testModeCmb").Text = "Freeze"
+            Assert.Equal(UserMemory.Test_Mode.Torque68, ee.TestMode)
+        End Using
+    End Sub
 End Class
