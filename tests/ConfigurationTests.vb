@@ -154,4 +154,19 @@ Public Class ConfigurationTests
             Assert.Equal(UserMemory.Test_Mode.Torque68, ee.TestMode)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheEditorOpensTheScreenOfEveryProductOnANewProgram()
+        MainFormTests.NewApp()
+        For Each pt In {UserMemory.ProductTypes.Explorer_i13, UserMemory.ProductTypes.Explorer_i13_HV, UserMemory.ProductTypes.CR59_ICE,
+                        UserMemory.ProductTypes.CR59_Lorrovex, UserMemory.ProductTypes.CRD3, UserMemory.ProductTypes.CRD, UserMemory.ProductTypes.Commander,
+                        UserMemory.ProductTypes.DEC_Star, UserMemory.ProductTypes.Explorer_i10, UserMemory.ProductTypes.CR142_GAS,
+                        UserMemory.ProductTypes.CR142_Arctic, UserMemory.ProductTypes.Explorer_i20, UserMemory.ProductTypes.SPa,
+                        UserMemory.ProductTypes.Endura, UserMemory.ProductTypes.EndurA_Pro, UserMemory.ProductTypes.MPT_28,
+                        UserMemory.ProductTypes.SyMAX_i56, UserMemory.ProductTypes.DEC_Star_EVRALIX, UserMemory.ProductTypes.MPT_35}
+            Using editor As New ECM_Toolbox.frmEditor(pt)
+                Assert.True(ProgramTests.Ctl(Of TabPage)(editor, "tabConfigure").Controls.OfType(Of CustomerConfigurationBase)().Any(), pt.ToString())
+            End Using
+        Next
+    End Sub
 End Class
