@@ -435,11 +435,13 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum HP
+        ' The Explorer i10's 1200 RPM horsepowers are 0 to 4 (1/5, 1/3, 1/2, 3/4, 1 as its list orders them) and its
+        ' 1800 RPM ones above 6, as its PWM panel takes Horsepower > 6 for an 1800 RPM motor.
         CR34_0_045 = 0
-        Def_HP = 1
-        Def_HP_Hi_Spd = 2
-        Def_OneHP = 3
-        Def_One_Third = 4
+        Def_HP = 149
+        Def_HP_Hi_Spd = 150
+        Def_OneHP = 151
+        Def_One_Third = 152
         Def_One_Third_Hi_Spd = 5
         Def_Three_Fourth = 6
         EPA = 7
@@ -460,18 +462,18 @@ Partial Public Class UserMemory
         HP1 = 21
         HP_100_SP_NM = 22
         HP_1_2 = 23
-        HP_1_OVER_1_1200 = 24
+        HP_1_OVER_1_1200 = 4
         HP_1_OVER_1_1800 = 25
-        HP_1_OVER_2_1200 = 26
+        HP_1_OVER_2_1200 = 2
         HP_1_OVER_2_1800 = 27
-        HP_1_OVER_3_1200 = 28
+        HP_1_OVER_3_1200 = 1
         HP_1_OVER_3_1800 = 29
         HP_1_OVER_5_1200 = 0
         HP_1_OVER_5_1800 = 31
         HP_34 = 32
         HP_3_4 = 32
         HP3_4 = 32
-        HP_3_OVER_4_1200 = 33
+        HP_3_OVER_4_1200 = 3
         HP_3_OVER_4_1800 = 34
         HP_NotSet = 35
         HP_OneHalf_High = 36
@@ -781,10 +783,11 @@ Partial Public Class UserMemory
     Public Enum Output_Mode
         ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink (the 5P0's Off and 2.3 blink take its codes),
         ' the 3P0's Off, RPM_MODE, Blink_Code; the 59 and the 42fr/MPT 2.9 editors name the same codes.
+        ' The Explorer i10's report speed No/Yes are its aux output Off/RPM Mode; the SyMAX i56's Off/RPM are its list's 0/1.
         Blink = 2
         Blink_Code = 2
         Blink_Mode = 2
-        CS1042 = 3
+        CS1042 = 1
         Configured = 4
         Constant = 5
         Control_Mode = 6
@@ -811,7 +814,7 @@ Partial Public Class UserMemory
         None = 24
         Off = 0
         On_During_Adjust = 26
-        Open_Collector_Output = 27
+        Open_Collector_Output = 0
         OutputMode_Disabled = 28
         OutputMode_Tach = 29
         Output_TAP4 = 30
@@ -824,11 +827,11 @@ Partial Public Class UserMemory
         RPM_MODE = 1
         RPM_Out = 38
         Report_Speed = 39
-        Serial_TX_Only = 40
-        Speed_Output = 41
+        Serial_TX_Only = 4
+        Speed_Output = 1
         SystemMaxMode = 42
         Tach_Out = 43
-        Tachometer_Input = 44
+        Tachometer_Input = 0
         Voltage_Out = 45
         eHall = 46
         eOFF = 47
@@ -1636,14 +1639,14 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum TapState
-        ' An active tap is 0, as the X13 and Endura Pro screens test it.
+        ' An active tap is 0, as the X13 and Endura Pro screens test it; the SyMAX i56 fills as enabled the taps it writes as Active.
         Activated = 0
         Active = 0
         ActiveTap = 0
         ActiveWithoutSignal = 3
         Configurable = 4
         Deleted = 5
-        Enabled = 6
+        Enabled = 0
         Inactive = 7
         Locked = 8
         MotorControl = 9
