@@ -125,4 +125,15 @@ Public Class ConfigurationTests
             server.Stop()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheSyMAXi56ScreenShowsAgainTheSpeedReportItWrote()
+        Dim ee As New UserMemorySyMAXi56("")
+        Using ctl = Screen(ee, UserMemory.ProductTypes.SyMAX_i56)
+            Dim report = ProgramTests.Ctl(Of ComboBox)(ctl, "cboReportSpeedOutput")
+            report.SelectedIndex = 1
+            ctl.EE = ee
+            Assert.Equal("RPM", report.Text)
+        End Using
+    End Sub
 End Class
