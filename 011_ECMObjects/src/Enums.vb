@@ -683,6 +683,7 @@ Partial Public Class UserMemory
 
     Public Enum OperatingMode
         ' The MPT 2.8 screen writes 0 (PWM_Eff) for variable speed, 1 (Variable_Speed) for discrete speeds and 5 for no run.
+        ' The SyMAX i56 screen writes DiscreteTap and Default_Curve for the modes it reads back as DiscreteSpeed and NoRun.
         AUTO_SWITCH = 0
         AutoSwitch = 0
         Analog = 1
@@ -697,7 +698,7 @@ Partial Public Class UserMemory
         Current = 5
         CustomerDefined = 5
         DTH = 10
-        Default_Curve = 11
+        Default_Curve = 5
         DigitalSerialInterface = 12
         DisSpeeds = 13
         Discrete = 14
@@ -706,7 +707,7 @@ Partial Public Class UserMemory
         DiscreteSpeedMode = 16
         DiscreteSpeeds = 17
         Discrete_Speeds = 17
-        DiscreteTap = 18
+        DiscreteTap = 15
         Discrete_Speed_Mode_Active = 19
         DontCare = 5
         EP = 20
@@ -1899,6 +1900,7 @@ Namespace ZALVOLOR.Airflow
     Partial Public Class SessionStep
         Public Enum OperatingModeOptions
             ConstantTorque = 0
+        ' The SyMAX i56 screen writes DiscreteTap and Default_Curve for the modes it reads back as DiscreteSpeed and NoRun.
             Torque = 0
             Torque_Setpoint = 0
             Airflow = 1
