@@ -1900,7 +1900,6 @@ Namespace ZALVOLOR.Airflow
     Partial Public Class SessionStep
         Public Enum OperatingModeOptions
             ConstantTorque = 0
-        ' The SyMAX i56 screen writes DiscreteTap and Default_Curve for the modes it reads back as DiscreteSpeed and NoRun.
             Torque = 0
             Torque_Setpoint = 0
             Airflow = 1
