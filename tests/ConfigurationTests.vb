@@ -152,6 +152,8 @@ Public Class ConfigurationTests
             Assert.Equal(1, CInt(ee.ProfileSelectFieldMode))
             Find(Of ComboBox)(f, "_testModeCmb").Text = "Freeze"
             Assert.Equal(UserMemory.Test_Mode.Torque68, ee.TestMode)
+            Find(Of ComboBox)(f, "_srOffCmb").Text = "60 Seconds"
+            Assert.Equal(UserMemory.Slew_Rate.s60, ee.SlewRate(Profile.Profile_Slew_Rate_Mode.Off))
         End Using
     End Sub
 

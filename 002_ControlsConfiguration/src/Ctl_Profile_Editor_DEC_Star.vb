@@ -581,10 +581,10 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
     ''' Return the off slew rate
     ''' </summary>
     Private Function GetOffSlewRate(ByVal onSlewRate As Double) As Double
-        ' Only Same and Fast are handled; any other stored code throws and stops the chart update.
+        ' Only Same and s60 (the "60 Seconds" item) are handled; any other stored code throws and stops the chart update.
         Select Case EE.SlewRate(Profile.Profile_Slew_Rate_Mode.Off)
             Case UserMemory.Slew_Rate.Same : Return onSlewRate
-            Case UserMemory.Slew_Rate.Fast : Return 1
+            Case UserMemory.Slew_Rate.s60 : Return 1
             Case Else
                 Throw New System.ComponentModel.InvalidEnumArgumentException
         End Select
@@ -667,7 +667,7 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
     Private Sub SetChartData(ByVal stageData As List(Of PointF))
 
         ' Slew seconds are converted to minutes so they share the X axis with ProfileTimes; for
-        ' example, 30 s gives 0.5. The "Fast" off rate of 1 returned by GetOffSlewRate is
+        ' example, 30 s gives 0.5. The s60 off rate of 1 returned by GetOffSlewRate is
         ' therefore one minute, matching the "60 Seconds" combo item.
         Dim slewRateOn As Double = GetProfileSlewRate(SelectedProfile) / 60.0
         Dim slewRateOff As Double = GetOffSlewRate(slewRateOn)
@@ -1532,7 +1532,7 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
     Private Sub OnSROffChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _srOffCmb.SelectedIndexChanged
         If Not EEIsSet OrElse _readingFromEE Then Exit Sub
         ' The combo index is stored as the Slew_Rate code. GetOffSlewRate accepts only Same and
-        ' Fast.
+        ' s60.
         EE.SlewRate(Profile.Profile_Slew_Rate_Mode.Off) = CType(_srOffCmb.SelectedIndex, UserMemory.Slew_Rate)
         ReadFromEE()
         UpdateUserInterface()
