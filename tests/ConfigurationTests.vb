@@ -182,4 +182,19 @@ Public Class ConfigurationTests
             Assert.Equal("RPM", report.Text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheSyMAXi56ScreenShowsAgainTheModeAndSignalItWrote()
+        MainFormTests.NewApp("AllowApplicationAndProgramFunctions_SyMAX_i56", "AllowProgramVSpd_SyMAX_i56")
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.SyMAX_i56)
+            For Each choice In {({"Discrete Speed", ""}), ({"Variable Speed", "0-10Vdc"}), ({"Variable Speed", "4-20mA (0-5V)"})}
+                Find(Of ComboBox)(f, "cboMode").Text = choice(0)
+                If choice(1) <> "" Then Find(Of ComboBox)(f, "cboSignalType").Text = choice(1)
+                Using again As New ECM_Toolbox.frmEditor(New ECM_Application(""), f.Model, False)
+                    Assert.Equal(choice(0), Find(Of ComboBox)(again, "cboMode").Text)
+                    If choice(1) <> "" Then Assert.Equal(choice(1), Find(Of ComboBox)(again, "cboSignalType").Text)
+                End Using
+            Next
+        End Using
+    End Sub
 End Class

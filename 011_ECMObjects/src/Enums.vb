@@ -684,6 +684,8 @@ Partial Public Class UserMemory
     Public Enum OperatingMode
         ' The MPT 2.8 screen writes 0 (PWM_Eff) for variable speed, 1 (Variable_Speed) for discrete speeds and 5 for no run.
         ' The SyMAX i56 screen writes DiscreteTap and Default_Curve for the modes it reads back as DiscreteSpeed and NoRun.
+        ' Its signal types PWM, 0-10Vdc, 4-20mA are written as UserSpecified_Curve, _PWM, _Freq and read back as PWM, ANALOG,
+        ' FrequencyDemand, each one of the variable-speed modes (PID_Follower, variableSpeed, PID_Leader) it shows as such.
         AUTO_SWITCH = 0
         AutoSwitch = 0
         Analog = 1
@@ -755,9 +757,9 @@ Partial Public Class UserMemory
         Tstat = 51
         TstatManual = 52
         Undefined = 53
-        UserSpecified_Curve = 54
-        UserSpecified_Freq = 55
-        UserSpecified_PWM = 56
+        UserSpecified_Curve = 69
+        UserSpecified_Freq = 70
+        UserSpecified_PWM = 1
         VRelay = 57
         VSPD_EN_3P0 = 58
         VSPD_NO_EN_3P0 = 59
@@ -773,10 +775,10 @@ Partial Public Class UserMemory
         zero = 5
         DiscreteInput = 67
         Discrete_Input = 67
-        FrequencyDemand = 68
+        FrequencyDemand = 70
         PID_Follower = 69
         PID_Leader = 70
-        PWM = 71
+        PWM = 69
         SerialInput = 72
         Serial_Input = 72
         Speed = 73
