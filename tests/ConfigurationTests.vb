@@ -66,7 +66,7 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
-    Private Shared Function Find(Of T As Control)(owner As Control, name As String) As T
+    Friend Shared Function Find(Of T As Control)(owner As Control, name As String) As T
         Return DirectCast(owner.Controls.Find(name, True)(0), T)
     End Function
 

@@ -113,8 +113,8 @@ Public Class ECMObjectsTests
         Dim ee As New UserMemory5P0("")
         Using ed As New Controls_Configuration.Ctl_Profile_Editor_5P0()
             ed.EE = ee
-            Dim sel = DirectCast(ed.Controls.Find("_selProfileCmb", True)(0), System.Windows.Forms.ComboBox)
-            Dim off = DirectCast(ed.Controls.Find("_srOffCmb", True)(0), System.Windows.Forms.ComboBox)
+            Dim sel = ConfigurationTests.Find(Of System.Windows.Forms.ComboBox)(ed, "_selProfileCmb")
+            Dim off = ConfigurationTests.Find(Of System.Windows.Forms.ComboBox)(ed, "_srOffCmb")
             sel.SelectedIndex = sel.Items.Count - 1
             off.SelectedIndex = 1
             Assert.Equal(UserMemory.Slew_Rate.s60, ee.SlewRate(Profile.Profile_Slew_Rate_Mode.Induced))

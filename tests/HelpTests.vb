@@ -47,7 +47,7 @@ Public Class HelpTests
             Application.DoEvents()
             field.Focus()
             Application.DoEvents()
-            Dim shown As RichTextBox = CType(hv.Controls.Find("rtfHelp", True)(0), RichTextBox)
+            Dim shown As RichTextBox = ConfigurationTests.Find(Of RichTextBox)(hv, "rtfHelp")
             Assert.Contains("Name of the session", shown.Text)
         End Using
     End Sub
