@@ -19,6 +19,19 @@ Partial Friend NotInheritable Class MySettings
         End Get
     End Property
 
+    ''' <summary>
+    ''' Every setting is the program's own (ECMApplication.Settings), so what Options > Settings saves
+    ''' is what 010 reads and writes.
+    ''' </summary>
+    Default Public Overrides Property Item(ByVal propertyName As String) As Object
+        Get
+            Return CType(Global.ECM_Toolbox_Application.ECMApplication.Settings, Global.System.Configuration.SettingsBase)(propertyName)
+        End Get
+        Set(ByVal value As Object)
+            CType(Global.ECM_Toolbox_Application.ECMApplication.Settings, Global.System.Configuration.SettingsBase)(propertyName) = value
+        End Set
+    End Property
+
     <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("1")>
     Public Property COMMPORT() As Integer
         Get

@@ -335,6 +335,16 @@ Namespace My
             End Set
         End Property
 
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("*.ECM_Program")>
+        Public Property PROGRAMS_FILTER() As String
+            Get
+                Return CType(Me("PROGRAMS_FILTER"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("PROGRAMS_FILTER") = value
+            End Set
+        End Property
+
         <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("True")>
         Public Property UpgradeRequired() As Boolean
             Get
