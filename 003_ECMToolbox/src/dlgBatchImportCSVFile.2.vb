@@ -108,6 +108,32 @@ Public Class dlgBatchImport
     End Sub
 
     ''' <summary>
+    ''' Resets only the width the control found invalid, to the longer paper side as above, or 5.5.
+    ''' </summary>
+    Private Sub _newAppPgm_WidthNeeded() Handles _newAppPgm.WidthNeeded
+        Try
+            Dim p As New PrintDocument()
+            p.DefaultPageSettings.PrinterSettings.PrinterName = Settings.PRINTER
+            _newAppPgm.LabelWidth = Math.Max(p.DefaultPageSettings.PaperSize.Height, p.DefaultPageSettings.PaperSize.Width) / 100
+        Catch ex As Exception
+            _newAppPgm.LabelWidth = "5.5"
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Resets only the height, to the shorter paper side, or 1.5.
+    ''' </summary>
+    Private Sub _newAppPgm_HeightNeeded() Handles _newAppPgm.HeightNeeded
+        Try
+            Dim p As New PrintDocument()
+            p.DefaultPageSettings.PrinterSettings.PrinterName = Settings.PRINTER
+            _newAppPgm.LabelHeight = Math.Min(p.DefaultPageSettings.PaperSize.Height, p.DefaultPageSettings.PaperSize.Width) / 100
+        Catch ex As Exception
+            _newAppPgm.LabelHeight = "1.5"
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The CSV dialog starts from the grid's current data, and its data is written back only when
     ''' it returns OK.
     ''' </summary>
