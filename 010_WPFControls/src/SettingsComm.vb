@@ -65,6 +65,7 @@ Partial Public Class SettingsComm
         End Get
         Set(value As Integer)
             m_LogSerialTraffic = Convert.ToBoolean(value)
+            RaisePropertyChanged("LogSerialTraffic")
         End Set
     End Property
 
