@@ -53,7 +53,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
             ' The memory object is swapped only when none is held yet or the types match.
             ' Otherwise values are copied into the held object, so m_EE keeps its
             ' UserMemoryEnduraPro type.
-            If IsNothing(m_EE) OrElse value.GetType.Equals(m_EE.GetType) Then
+            If CommonFunctions.IsNothing(m_EE) OrElse value.GetType.Equals(m_EE.GetType) Then
                 ' When no memory is held yet, value must be a UserMemoryEnduraPro or this cast
                 ' throws.
                 m_EE = CType(value, ECM_Objects.UserMemoryEnduraPro)
@@ -72,7 +72,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
         Set(ByVal Value As ECM_Objects.UserMemoryEnduraPro)
 
             ' A Nothing value is ignored and the current memory image stays in place.
-            If Not IsNothing(Value) Then
+            If Not CommonFunctions.IsNothing(Value) Then
                 ' _IsLoading is true only while the controls are refreshed. This path skips
                 ' ReadFromEE, unlike the EE setter.
                 _IsLoading = True

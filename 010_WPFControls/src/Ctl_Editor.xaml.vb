@@ -133,7 +133,7 @@ Partial Public Class Ctl_Editor
                 End If
                 Me.LabelEditor1.Label_Info.ReportDefinition = Text
                 Me.LabelEditor1.LoadLabelDesign()
-                Me.LabelEditor1.reportDesignerCtl.ReportEditor1.RefreshDrawing()
+                Me.LabelEditor1.reportDesignerCtl.ReportEditor1.RefreshCanvas()
             Else
                 If Me.LabelEditorDist.Label_Info Is Nothing Then
                     Me.LabelEditorDist.Label_Info = New LabelInfo(True)
@@ -291,7 +291,7 @@ Partial Public Class Ctl_Editor
                     End If
                     Me.LabelEditor1.Label_Info.ReportDefinition = report
                     Me.LabelEditor1.LoadLabelDesign()
-                    Me.LabelEditor1.reportDesignerCtl.ReportEditor1.RefreshDrawing()
+                    Me.LabelEditor1.reportDesignerCtl.ReportEditor1.RefreshCanvas()
                 Else
                     If Me.LabelEditorDist.Label_Info Is Nothing Then
                         Me.LabelEditorDist.Label_Info = New LabelInfo(False)

@@ -441,13 +441,13 @@ Public Class Report
                     End Using
                 End Using
             Else
-                ' A new file gets the result of UserMemory.Encode instead. CreateDirectory does
+                ' A new file gets the result of Utility.Encode instead. CreateDirectory does
                 ' nothing for a folder that already exists. A bare file name gives an empty
                 ' directory name, which makes it throw, so Save returns False.
                 System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(filePath))
                 Using fs As New System.IO.FileStream(filePath, System.IO.FileMode.Create)
                     Using sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Unicode)
-                        sw.Write(ECM_Objects.UserMemory.Encode(Me.Definition))
+                        sw.Write(Utility.Encode(Me.Definition))
                     End Using
                 End Using
             End If

@@ -287,6 +287,11 @@ Public Class ReportEditor
         Invalidate()
     End Sub
 
+    ''' <summary>The label editor's name for RefreshDrawing.</summary>
+    Public Sub RefreshCanvas()
+        RefreshDrawing()
+    End Sub
+
     Private ReadOnly Property Origin As Gdi.Point
         Get
             Return New Gdi.Point(AutoScrollPosition.X + RulerWidth, AutoScrollPosition.Y + RulerWidth)

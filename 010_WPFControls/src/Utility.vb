@@ -2,9 +2,14 @@ Imports System.IO
 Imports System.Windows.Media.Imaging
 
 ''' <summary>
-''' Images of a label kept as base64 text of PNG data, so they travel inside its XML.
+''' Images of a label kept as base64 text of PNG data, so they travel inside its XML; a new
+''' label file's text encoded as the label export encodes it.
 ''' </summary>
 Public Class Utility
+
+    Public Shared Function Encode(ByVal text As String) As String
+        Return ECM_Objects.UserMemory.Encode(text)
+    End Function
 
     Public Shared Function ImageToBase64(ByVal image As BitmapSource) As String
         If image Is Nothing Then Return String.Empty
