@@ -78,7 +78,6 @@ Public Module Globals
         Else
             m = New SecondaryUserMemory()
         End If
-        m.MemoryReadType = readType
         Return m
     End Function
 

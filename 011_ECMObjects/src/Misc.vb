@@ -126,12 +126,10 @@ End Class
 
 ''' <summary>Converts airflow and torque between units; RefUnits is the unit values are kept in.</summary>
 Public Class UnitConverter
-    Public ReadOnly Property Measurement As MeasurementType
     Public ReadOnly Property RefUnits As UnitOfMeasure
     Public Property MaxValue As Double
 
     Public Sub New(measurement As MeasurementType, refUnits As UnitOfMeasure)
-        Me.Measurement = measurement
         Me.RefUnits = refUnits
     End Sub
 

@@ -254,9 +254,6 @@ End Class
 ''' <summary>The diagnostic ("BlaKBox") memory of a motor.</summary>
 Partial Public Class SecondaryUserMemory
 
-    ''' <summary>What is read from the motor into this image.</summary>
-    Public Property MemoryReadType As ReadType
-
     Public Sub New()
     End Sub
 

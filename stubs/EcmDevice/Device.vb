@@ -30,8 +30,7 @@ Public Class Device
     ' module / test box
     Private m_Vac24 As Boolean
     Private m_Frequency As Byte = 60
-    Private m_Amplitude As Byte
-    Private m_Group1, m_Group2, m_Group3 As Byte
+    Private m_Group1, m_Group2 As Byte
     Private m_PwmTenths As Integer
     Private m_Pulses As Integer
     ' motor
@@ -39,8 +38,6 @@ Public Class Device
     Private m_Mode As Char = "T"c        ' T torque, A airflow, S speed
     Private m_TorqueTenths As Integer
     Private m_Airflow, m_MaxAirflow, m_SpeedDemand, m_CutbackSpeed As Integer
-    Private m_Rotation, m_Slope, m_Slew As Byte
-    Private m_TestMode As Boolean
     Private ReadOnly m_Lock As New Object
 
     Public Sub New()
@@ -140,18 +137,18 @@ Public Class Device
             Select Case cmd
                 Case "H"c : Return {Image(ModuleVersionOffset)}
                 Case "A"c
-                    m_Vac24 = False : m_PwmTenths = 0 : m_Group1 = 0 : m_Group2 = 0 : m_Group3 = 0
+                    m_Vac24 = False : m_PwmTenths = 0 : m_Group1 = 0 : m_Group2 = 0
                     Return {}
                 Case "t"c
                     m_Pulses = 0
                     Return {}
                 Case "G"c : m_Vac24 = args(0) <> 0 : Return {}
-                Case "N"c : m_Frequency = args(0) : m_Amplitude = args(1) : Return {}
+                Case "N"c : m_Frequency = args(0) : Return {}
                 Case "T"c : m_Group1 = args(0) : m_Group2 = args(1) : Return {}
                 Case "X"c : m_PwmTenths = Word(args, 0) : Return {}
                 Case "Y"c : m_PwmTenths = args(0) * 10 : Return {}
                 Case "e"c
-                    m_Frequency = args(0) : m_Group1 = args(1) : m_Group2 = args(2) : m_Group3 = args(3)
+                    m_Frequency = args(0) : m_Group1 = args(1) : m_Group2 = args(2)
                     Return {}
                 Case "c"c
                     ' The motor echoes the lines it sees while it has power.
@@ -211,14 +208,10 @@ Public Class Device
                 Case "K"c : m_SpeedDemand = Word(data, 0) : m_Mode = "S"c
                 Case "M"c : m_MaxAirflow = Word(data, 0)
                 Case "L"c : m_CutbackSpeed = data(0) * 256 \ 22
-                Case "P"c : m_Slope = data(0)
-                Case "F"c : m_Slew = data(0)
-                Case "R"c : m_Rotation = data(0)
-                Case "A"c, "a"c, "k"c
+                Case "A"c, "a"c, "k"c, "P"c, "F"c, "R"c, "X"c
                 Case "G"c : m_Running = True
                 Case "Q"c : m_Running = False
                 Case "O"c : m_Running = data(0) <> 0
-                Case "X"c : m_TestMode = data(0) <> 0
                 Case "W"c : Image(Word(data, 0) Mod ImageSize) = 0
                 Case Else : Return Nothing
             End Select
