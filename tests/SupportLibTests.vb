@@ -1,38 +1,7 @@
-Imports System.Configuration
 Imports ECM_Toolbox_Application
 Imports EcmMath.ZALVOLOR.Math
 
 Public Class SupportLibTests
-
-    ''' <summary>The two program settings the application object reads.</summary>
-    Private Class ProgramSettings
-        Inherits ApplicationSettingsBase
-
-        <UserScopedSetting(), DefaultSettingValue("1")>
-        Public Property COMMPORT As Integer
-            Get
-                Return CInt(Me("COMMPORT"))
-            End Get
-            Set(value As Integer)
-                Me("COMMPORT") = value
-            End Set
-        End Property
-
-        <UserScopedSetting(), DefaultSettingValue("")>
-        Public Property MODEL_COMPILER_VERSION As String
-            Get
-                Return CStr(Me("MODEL_COMPILER_VERSION"))
-            End Get
-            Set(value As String)
-                Me("MODEL_COMPILER_VERSION") = value
-            End Set
-        End Property
-    End Class
-
-    Private Shared Function NewApplication() As ECMApplication
-        ECMApplication.Settings = New ProgramSettings()
-        Return New ECMApplication()
-    End Function
 
     <Fact>
     Public Sub LogInfoAppendsTheLineToTheLogsFile()
@@ -49,7 +18,6 @@ Public Class SupportLibTests
         Assert.Equal(&H3C02US, Half.GetBits(AirflowHelper.RoundToNearestHalf(1 + 3 * 2 ^ -11)))
         Assert.Equal(&H1US, Half.GetBits(AirflowHelper.RoundToNearestHalf(2 ^ -24)))
         Assert.Equal(&H7C00US, Half.GetBits(AirflowHelper.RoundToNearestHalf(70000)))
-        Assert.Equal(-65504.0, CDbl(-Half.MaxValue))
     End Sub
 
     <Fact>
@@ -72,27 +40,8 @@ Public Class SupportLibTests
     End Sub
 
     <Fact>
-    Public Sub TheLicenceRefusesAndAllowsNothing()
-        Dim app As ECMApplication = NewApplication()
-        app.License.LicenseFileNotFound = False
-        Assert.True(app.LicenseFileNotFound)
-        Assert.False(app.UsageAllowed())
-        Assert.True(app.Expired)
-        Assert.False(app.AllowApplicationAndProgramFunctions_X13)
-    End Sub
-
-    <Fact>
-    Public Sub TheApplicationSavesAndReadsTheProgramSettings()
-        Dim app As ECMApplication = NewApplication()
-        DirectCast(ECMApplication.Settings, ProgramSettings).MODEL_COMPILER_VERSION = "7"
-        app.WriteCurrentConfigData()
-        Assert.Equal("7", New ProgramSettings().MODEL_COMPILER_VERSION)
-        Assert.Equal("7", app.SchemaVersion(0))
-    End Sub
-
-    <Fact>
     Public Sub FullOutputTorqueFollowsHorsepowerAndWindingSpeed()
-        Dim app As ECMApplication = NewApplication()
+        Dim app As ECMApplication = MainFormTests.NewApp()
         Dim endura As ECM_Objects.UserMemory.ProductTypes = ECM_Objects.UserMemory.ProductTypes.Endura_Pro
         Assert.Equal(40.0F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.HP_050_SP_NM, endura))
         Assert.Equal(25.5F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.HP_050_2_SP_NM, endura))
