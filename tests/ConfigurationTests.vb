@@ -165,7 +165,8 @@ Public Class ConfigurationTests
                         UserMemory.ProductTypes.DEC_Star, UserMemory.ProductTypes.Explorer_i10, UserMemory.ProductTypes.CR142_GAS,
                         UserMemory.ProductTypes.CR142_Arctic, UserMemory.ProductTypes.Explorer_i20, UserMemory.ProductTypes.SPa,
                         UserMemory.ProductTypes.Endura, UserMemory.ProductTypes.EndurA_Pro, UserMemory.ProductTypes.MPT_28,
-                        UserMemory.ProductTypes.SyMAX_i56, UserMemory.ProductTypes.DEC_Star_EVRALIX, UserMemory.ProductTypes.MPT_35}
+                        UserMemory.ProductTypes.SyMAX_i56, UserMemory.ProductTypes.DEC_Star_EVRALIX, UserMemory.ProductTypes.MPT_35,
+                        UserMemory.ProductTypes.CR59, UserMemory.ProductTypes.Edge}
             Using editor As New ECM_Toolbox.frmEditor(pt)
                 Assert.True(ProgramTests.Ctl(Of TabPage)(editor, "tabConfigure").Controls.OfType(Of CustomerConfigurationBase)().Any(), pt.ToString())
             End Using

@@ -22,11 +22,11 @@ Public Class MainFormJobTests
         Return f
     End Function
 
-    ''' <summary>An ICE 59 application "Fan" with its current program "Pgm1", as File ▸ New leaves it.</summary>
+    ''' <summary>An ICE 59 application "Fan" with its current program "Pgm1", as File ▸ New leaves it (the product set on the compiler).</summary>
     Private Shared Function NewFanApp(ByVal dataPath As String) As ECM_Application
         Dim app As New ECM_Application(Path.Combine(dataPath, "Fan." & ECM_Application.AppFileType))
         app.Info.AppName = "Fan"
-        app.Info.MotorProductType = UserMemory.ProductTypes.CR59
+        ECM_ModelFileCompiler.MotorProductType = UserMemory.ProductTypes.CR59
         Dim mdl As ECM_Model = ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.CR59, "")
         mdl.MdlName = "Pgm1"
         mdl.PublicationStatus = ECM_Model.PubState.Current
@@ -72,10 +72,10 @@ Public Class MainFormJobTests
             editor.Model.Notes = "Coil fan"
             MainFormTests.Run(f, "mnuFileAppPgmSave_Click", f, EventArgs.Empty)
 
-            Dim saved As New ECM_Application("")
-            saved.Load(app.Info.FileSpec, "")
-            MainFormTests.Run(f, "OpenModel", saved, saved.Models(0), False)
+            ' File ▸ Open after its (WPF) dialog: the program's mode is mapped, then its editor opens.
+            MainFormTests.Run(f, "OpenProgram", app.Info.FileSpec, "Pgm1")
             editor = CType(f.ActiveMdiChild, frmEditor)
+            Assert.IsType(Of Controls_Configuration.Customer_Configuration_CR59_ICE)(ProgramTests.Ctl(Of TabPage)(editor, "tabConfigure").Controls(0))
             Assert.Equal("Fan - Pgm1", editor.Text)
             Assert.Equal("Coil fan", editor.Model.Notes)
             Assert.Equal("120 VAC", editor.Model.EE.ProgramExpectedVoltage(True, ""))
@@ -87,7 +87,9 @@ Public Class MainFormJobTests
         Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-copy")
         If Directory.Exists(dataPath) Then Directory.Delete(dataPath, True)
         Using f As frmMain = NewShownMainForm(dataPath)
-            NewFanApp(dataPath).Save(Path.Combine(dataPath, "Fan." & ECM_Application.AppFileType))
+            Dim fan As ECM_Application = NewFanApp(dataPath)
+            fan.Models(0).EE.ProgramExpectedVoltage(True, "") = "120 VAC"
+            Call New ECM_ModelFileCompiler().SaveModel(fan, fan.Models(0))
 
             Answer(PickApp("Fan"), Sub(dlg)
                                        ProgramTests.Ctl(Of TextBox)(dlg, "txtAppName").Text = "Fan Copy"
@@ -120,6 +122,20 @@ Public Class MainFormJobTests
             Assert.Equal({"Unsaved Changes"}, asked.ToArray())
             Assert.False(Application.OpenForms.OfType(Of dlgOpenUpload)().Any())
             Assert.False(File.Exists(app.Info.FileSpec))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheReportOfAProgramShowsItsTextSettings()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-print")
+        Using f As frmMain = NewShownMainForm(dataPath)
+            Dim app As ECM_Application = NewFanApp(dataPath)
+            app.Models(0).EE.ProgramExpectedVoltage(True, "") = "120 VAC"
+            MainFormTests.Run(f, "OpenModel", app, app.Models(0), False)
+            MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
+            Dim viewer As frmCrystalRptViewer = f.MdiChildren.OfType(Of frmCrystalRptViewer)().Single()
+            Dim info As DataTable = CType(CType(ProgramTests.Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(viewer, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource, DataTable)
+            Assert.Equal("120 VAC", info.Select("Parameter = 'ProgramExpectedVoltage'").Single()("Value"))
         End Using
     End Sub
 

@@ -32,6 +32,9 @@ Public Class MainFormTests
         GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(f, Nothing)
         GetType(frmMain).GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
         Globals.MainForm = f
+        ' As the startup form it is also the My.Forms instance (the report viewer opens in it).
+        Dim forms As Object = GetType(frmMain).Assembly.GetType("ECM_Toolbox.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        forms.GetType().GetField("m_frmMain").SetValue(forms, f)
         Return f
     End Function
 

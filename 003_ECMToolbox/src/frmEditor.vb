@@ -286,6 +286,8 @@ Public Class frmEditor
                         value = ee.WordValueAt(offset)
                     Case "L"
                         value = ee.LongWordValueAt(offset)
+                    Case "A"
+                        value = System.Text.Encoding.ASCII.GetString(ee.vEE, offset, ee.EEMap(CStr(dr("Parameter"))).Width).TrimEnd(Chr(0))
                     Case Else
                         value = ee.ByteValueAt(offset)
                 End Select

@@ -275,9 +275,6 @@ Partial Public Class frmMain
 
 		' Open the application to work on
 		Dim dlg As dlgAppPgmFilter
-		Dim app As ECM_Application
-		Dim model As ECM_Model = Nothing
-		Dim UpdateGuid As Boolean = True
 
 		' Use the wait cursor for a while.
 		Cursor = Cursors.WaitCursor
@@ -323,15 +320,29 @@ Partial Public Class frmMain
 		' True only when the user confirms a selection.
 		If dlg.ShowDialogFromWinFormHost(Me) Then
 
+			OpenProgram(dlg.FilePath, dlg.ModelName)
+
+        End If
+
+		' Cleanup
+		Cursor = Cursors.Default
+
+	End Sub
+	''' <summary>Opens the program of the application file chosen in File ▸ Open (kept apart from the WPF dialog).</summary>
+	Private Sub OpenProgram(ByVal filePath As String, ByVal modelName As String)
+		Dim app As ECM_Application
+		Dim model As ECM_Model = Nothing
+		Dim UpdateGuid As Boolean = True
+
 			' Open the application to work with.
 			app = New ECM_Application("")
-			app.Load(dlg.FilePath, "")
+			app.Load(filePath, "")
 
 			' Find the model to work with.
 			For Each tempModel As ECM_Model In app.Models
 				' The first model whose name matches wins. If no name matches, model stays Nothing
 				' and no editor opens.
-				If tempModel.MdlName = dlg.ModelName Then
+				If tempModel.MdlName = modelName Then
 					model = tempModel
 					Exit For
 				End If
@@ -430,11 +441,6 @@ Partial Public Class frmMain
             End If
 
             UpdateGuid = False
-
-        End If
-
-		' Cleanup
-		Cursor = Cursors.Default
 
 	End Sub
 	Private Sub mnuFileAppPgmSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileAppPgmSave.Click
@@ -549,7 +555,7 @@ Partial Public Class frmMain
 			' application file.
 			FromApp = CType(dlgFileOpenApp.tvApps.SelectedNode.Tag, ECM_Application)
 
-            If CStr(FromApp.Info.MotorProductType) <> "" Then
+            If FromApp.Info.MotorProductType <> "" Then
                 ' A non-empty MotorProductType must hold text that converts to a ProductTypes
                 ' value, or CType throws. An empty value falls back to Hydrofoil.
                 ProductType = CType(FromApp.Info.MotorProductType, ProductTypes)

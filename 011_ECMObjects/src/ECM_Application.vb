@@ -35,7 +35,8 @@ Public Class ECM_Application_Info
     Public Property PlantFilter As String = ""
     Public Property CustomerID As String = ""
     Public Property SchemaVersion As String = ECM_Application.CurrentSchemaVersion.ToString()
-    Public Property MotorProductType As UserMemory.ProductTypes
+    ''' <summary>The product type's number as text; empty where none was given.</summary>
+    Public Property MotorProductType As String = ""
     Public ReadOnly Property ModelInfos As New List(Of ECM_Model_Info)
 
     Public Overrides Function ToString() As String
@@ -88,7 +89,7 @@ Public Class ECM_Application
         Dim x As New XElement("Application",
             New XAttribute("AppName", Info.AppName), New XAttribute("Customer", Info.Customer), New XAttribute("Notes", Info.Notes),
             New XAttribute("PlantFilter", Info.PlantFilter), New XAttribute("SchemaVersion", Info.SchemaVersion),
-            New XAttribute("MotorProductType", CInt(Info.MotorProductType)))
+            New XAttribute("MotorProductType", Info.MotorProductType))
         For Each m As ECM_Model In Models
             x.Add(m.ToXml())
         Next
@@ -106,7 +107,7 @@ Public Class ECM_Application
     Friend Shared Function ReadInfo(x As XElement, fileSpec As String) As ECM_Application_Info
         Dim i As New ECM_Application_Info With {.FileSpec = fileSpec, .AppName = CStr(x.@AppName), .Customer = CStr(x.@Customer),
             .Notes = CStr(x.@Notes), .PlantFilter = CStr(x.@PlantFilter), .SchemaVersion = CStr(x.@SchemaVersion),
-            .MotorProductType = CType(CInt(x.@MotorProductType), UserMemory.ProductTypes)}
+            .MotorProductType = If(x.@MotorProductType, "")}
         For Each mx As XElement In x.Elements("Model")
             i.ModelInfos.Add(New ECM_Model_Info With {.MdlName = mx.@MdlName, .Notes = mx.@Notes, .LastEdited = If(String.IsNullOrEmpty(mx.@LastEdited), Date.MinValue, Date.Parse(mx.@LastEdited, Globalization.CultureInfo.InvariantCulture)),
                 .EditedBy = mx.@Editor, .OEMPartNumber = mx.@OEMPartNumber, .RPartNumber = mx.@RPartNumber,
@@ -154,8 +155,12 @@ Public Class ECM_ModelFileCompiler
         app.Save(app.Info.FileSpec, password, editor)
     End Sub
 
-    ''' <summary>Puts the model into the application (replacing the one of the same name) and saves the application.</summary>
+    ''' <summary>
+    ''' Puts the model into the application (replacing the one of the same name) and saves the application; an
+    ''' application without a product type takes the one the compiler was set to (File ▸ New sets it).
+    ''' </summary>
     Public Sub SaveModel(app As ECM_Application, model As ECM_Model, Optional password As String = "")
+        If app.Info.MotorProductType = "" Then app.Info.MotorProductType = CStr(MotorProductType)
         Dim i As Integer = app.Models.FindIndex(Function(m) m Is model OrElse m.MdlName = model.MdlName)
         If i < 0 Then app.Models.Add(model) Else app.Models(i) = model
         app.Save(app.Info.FileSpec, password)
@@ -175,7 +180,7 @@ Public Class ECM_ModelFileCompiler
         For Each f As IO.FileInfo In files
             Try
                 Dim info As ECM_Application_Info = ECM_Application.ReadInfo(XElement.Load(f.FullName), f.FullName)
-                If (productTypes Is Nothing OrElse productTypes.Contains(info.MotorProductType)) AndAlso
+                If (productTypes Is Nothing OrElse productTypes.Select(Function(t) CStr(t)).Contains(info.MotorProductType)) AndAlso
                    (String.IsNullOrEmpty(filter) OrElse info.AppName.IndexOf(filter, StringComparison.OrdinalIgnoreCase) >= 0) Then result.Add(info)
             Catch ex As Xml.XmlException
                 If failed IsNot Nothing Then failed.Add(f.Name)

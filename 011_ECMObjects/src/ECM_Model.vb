@@ -47,9 +47,10 @@ Partial Public Class ECM_Model
         End Get
     End Property
 
-    Public ReadOnly Property OpMode As UserMemory.OperatingMode
+    ''' <summary>The operating mode of the program, by name in capitals (as File ▸ Open's remap reads it).</summary>
+    Public ReadOnly Property OpMode As String
         Get
-            Return EE.OpMode
+            Return EE.OpMode.ToString().ToUpperInvariant()
         End Get
     End Property
 

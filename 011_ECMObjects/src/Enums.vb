@@ -942,13 +942,13 @@ Partial Public Class UserMemory
         CR_142_ICE = 22
         CR142_LORROVEX = 23
         CR_142_Lorrovex = 23
-        CR59 = 24
+        CR59 = 26
         CR_59 = 24
         CR59_3_0 = 25
         CR59_ICE = 26
         CR59_LORROVEX = 27
         CR_59_Arctic = 28
-        CR_59_HRV_ICE = 29
+        CR_59_HRV_ICE = 26
         CTKOBX = 30
         ComfortNXT = 31
         DC3Phase = 32
@@ -1019,7 +1019,7 @@ Partial Public Class UserMemory
         EcmK = 94
         EcmP_adv_1 = 95
         EcmX = 96
-        Edge = 97
+        Edge = 0
         Endura = 98
         EnduraOne = 99
         EnduraPro = 100
@@ -1030,7 +1030,7 @@ Partial Public Class UserMemory
         FENVOVEL = 104
         FENVOVEL_GE = 105
         FENVOVEL_Unconfigured = 106
-        FH_16_Turtle = 107
+        FH_16_Turtle = 0
         FH_16_Xterior = 108
         FH_18 = 109
         FURNACE = 110
@@ -1191,7 +1191,7 @@ Partial Public Class UserMemory
         CR142_GAS = 262
         CRD = 263
         CRD3 = 264
-        Commander = 265
+        Commander = 0
         ECM_3P0 = 266
         ECM_59 = 267
         ECM_5P0 = 268

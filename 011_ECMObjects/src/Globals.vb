@@ -57,7 +57,7 @@ Public Module Globals
             Case PT.CR142_LORROVEX, PT.CR_142_Lorrovex, PT.CR142_Arctic : Return New UserMemoryCR142Lorrovex("")
             Case PT.CR59_ICE, PT.EcmC59ICE, PT.CR_59_HRV_ICE : Return New UserMemoryCR59ICE("")
             Case PT.CR59_LORROVEX : Return New UserMemoryCR59Lorrovex("")
-            Case PT.CR59, PT.CR_59, PT.CR_59_Arctic, PT.Decimal59_H, PT.EcmC59H, PT.LabTest59, PT.CRD : Return New UserMemory59("")
+            Case PT.CR_59, PT.CR_59_Arctic, PT.Decimal59_H, PT.EcmC59H, PT.LabTest59, PT.CRD : Return New UserMemory59("")
             Case PT.Three_Point_Zero, PT.CR59_3_0, PT.DC3Phase, PT.CRD3 : Return New UserMemory3P0("")
             Case PT.FENVOVEL, PT.FENVOVEL_GE, PT.FENVOVEL_Unconfigured, PT.PSC_FENVOVEL, PT.Explorer_i20 : Return New UserMemoryFENVOVEL("")
             Case PT.SyMAX_i56, PT.SyMaxI56 : Return New UserMemorySyMAXi56("")

@@ -347,10 +347,11 @@ Partial Public Class UserMemory
 
     Public Property ProgramExpectedVoltage(Optional p1 As Object = Nothing, Optional p2 As Object = Nothing) As String
         Get
-            Return GetText("ProgramExpectedVoltage", p1, p2)
+            ' The arguments the screens pass choose no element: a program has one expected voltage, read and printed as one.
+            Return GetText("ProgramExpectedVoltage")
         End Get
         Set(value As String)
-            SetText("ProgramExpectedVoltage", value, p1, p2)
+            SetText("ProgramExpectedVoltage", value)
         End Set
     End Property
 
