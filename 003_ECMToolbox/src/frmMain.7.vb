@@ -67,25 +67,7 @@ Partial Public Class frmMain
             X130Model.ImportedFrom2P3 = True
 
             'Add a label
-            Dim LabelPrint As New dlgLabelPrinting
-            ' The size dialog is shown once at most, and only when the standard or distributor
-            ' label has at least one non-empty code. The same dlgLabelPrinting instance then
-            ' builds the report definitions below.
-            If ContainsLabel(X23Model) OrElse ContainsLabelDistributor(X23Model) Then
-                LabelPrint.ShowDialog()
-                Dim LabelHeight As Decimal = LabelPrint.LabelHeight
-                Dim LabelWidth As Decimal = LabelPrint.LabelWidth
-            End If
-            If ContainsLabel(X23Model) Then
-                X130Model.EE.Label = New LabelInfo(False)
-
-                X130Model.EE.Label.ReportDefinition = LabelPrint.Create2P3Label(X23Model, fname)
-            End If
-
-            If ContainsLabelDistributor(X23Model) Then
-                X130Model.EE.LabelDistributor = New LabelInfo(True)
-                X130Model.EE.LabelDistributor.ReportDefinition = LabelPrint.Create2P3LabelDistributor(X23Model, fname)
-            End If
+            If ContainsLabel(X23Model) OrElse ContainsLabelDistributor(X23Model) Then Add2P3Labels(X23Model, X130Model, fname)
 
             Dim App As New ECM_Objects.ECM_Application("")
             App.Info.AppName = X130Model.MdlName
@@ -121,6 +103,26 @@ Partial Public Class frmMain
             MessageBox.Show("Import of ECM 2.3 Program is complete", "Import ECM 2.3 Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
 
+    End Sub
+
+    ''' <summary>The imported program's labels, made with the (WPF) label dialog, kept apart so that an import without labels runs without it.</summary>
+    Private Sub Add2P3Labels(ByVal X23Model As ECM_Objects.ECM_Model_2P3, ByVal X130Model As ECM_Objects.ECM_Model_5P0, ByVal fname As String)
+        Dim LabelPrint As New dlgLabelPrinting
+        ' The size dialog is shown once, and the same dlgLabelPrinting instance then builds the
+        ' report definitions below.
+        LabelPrint.ShowDialog()
+        Dim LabelHeight As Decimal = LabelPrint.LabelHeight
+        Dim LabelWidth As Decimal = LabelPrint.LabelWidth
+        If ContainsLabel(X23Model) Then
+            X130Model.EE.Label = New LabelInfo(False)
+
+            X130Model.EE.Label.ReportDefinition = LabelPrint.Create2P3Label(X23Model, fname)
+        End If
+
+        If ContainsLabelDistributor(X23Model) Then
+            X130Model.EE.LabelDistributor = New LabelInfo(True)
+            X130Model.EE.LabelDistributor.ReportDefinition = LabelPrint.Create2P3LabelDistributor(X23Model, fname)
+        End If
     End Sub
 
     ''' <summary>

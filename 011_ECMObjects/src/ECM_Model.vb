@@ -210,12 +210,12 @@ Public Class ECM_Model_2P3
             Label = valuesOf(";LABEL=")
             LabelDistributor = valuesOf(";LABELDIST=")
             LabelReplacement = valuesOf(";LABELREPL=")
-            Notes = String.Join(vbCrLf, valuesOf(";NOTES="))
+            Notes = String.Join(" ", valuesOf(";NOTES="))
             MdlName = IO.Path.GetFileNameWithoutExtension(fileName)
             LastEdited = IO.File.GetLastWriteTime(fileName).ToString(Globalization.CultureInfo.InvariantCulture)
             Editor = Environment.UserName
             Return True
-        Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is UnauthorizedAccessException
+        Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is IO.InvalidDataException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is UnauthorizedAccessException
             ImportErrorMsg = "The file " & fileName & " could not be imported: " & ex.Message
             Return False
         End Try
