@@ -104,11 +104,17 @@ Public Class DeviceJobTests
     Public Sub TheEnduraControllerStartsAndStopsTheMotor()
         MainFormTests.NewApp()
         Using f As frmMain = MainFormTests.NewMainForm()
+            Dim log As ComPortLogControl.ComPortLogControl = ProgramTests.Ctl(Of ComPortLogControl.ComPortLogControl)(Globals.IOLog, "txtLog")
+            Globals.App.LogControl = log
+            f.Show()
             Answering(Sub() MainFormTests.Run(f, "mnuToolsControlDiscX13_Click", f, EventArgs.Empty))
             Dim ctl As frmMotorControlDiscX13 = f.MdiChildren.OfType(Of frmMotorControlDiscX13)().Single()
+            Assert.True(ProgramTests.Ctl(Of RadioButton)(ctl, "rbCCW").Checked)
             ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "40"
             Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty)))
             Assert.True(m_Device.Speed() > 0)
+            ' The set-rotation frame ("R", one byte) carries the direction ticked.
+            Assert.Contains("Sent: 01 52 01 " & CInt(ECM_ComPort_IO_Lib.CommManager.RotDirs.CCW).ToString("X2"), log.Text)
             Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnStopMotor_Click", ctl, EventArgs.Empty)))
             Assert.Equal(0.0, m_Device.Speed())
         End Using

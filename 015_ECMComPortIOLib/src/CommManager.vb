@@ -19,8 +19,8 @@ Partial Public Class CommManager
     Public Event OnErrorStatus(ByVal sender As CommManager, ByVal errorstatus As String, ByVal outbuf() As Byte)
 
     Public Enum RotDirs
-        CW = 0
-        CCW = 1
+        CCW = 0
+        CW = 1
         Clockwise = CW
         Counterclockwise = CCW
     End Enum
