@@ -763,9 +763,9 @@ Partial Public Class CommManager
         Return PICommand("T"c, group1, group2) IsNot Nothing
     End Function
 
-    ''' <summary>PWM duty cycle in tenths of a percent (module version 20 and later).</summary>
+    ''' <summary>PWM duty cycle in whole percent (module version 20 and later); the module takes it in tenths.</summary>
     Public Function TIB_Uppercase_X_Command(ByVal dutyCycle As Int16) As Boolean
-        Return PICommand("X"c, WordBytes(dutyCycle)) IsNot Nothing
+        Return PICommand("X"c, WordBytes(dutyCycle * 10)) IsNot Nothing
     End Function
 
     ''' <summary>PWM duty cycle in whole percent (modules before version 20).</summary>

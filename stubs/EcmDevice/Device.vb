@@ -96,7 +96,8 @@ Public Class Device
                 Case Else : Return Math.Min(MaxSpeed, m_SpeedDemand)
             End Select
         End If
-        If m_Vac24 AndAlso m_PwmTenths > 0 Then Return MaxSpeed * Math.Min(1000, m_PwmTenths) / 1000.0
+        ' A PWM motor runs on line voltage: its speed follows the duty alone.
+        If m_PwmTenths > 0 Then Return MaxSpeed * Math.Min(1000, m_PwmTenths) / 1000.0
         Return 0
     End Function
 
