@@ -121,6 +121,42 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub ThePWMControllerRunsTheMotorAtTheDutyCycleSent()
+        MainFormTests.NewApp("AllowPWMFunctions_142R", "AllowPWMFunctions_X13")
+        Globals.dicCustomerLicense.Clear()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            MainFormTests.Run(f, "InitializeLicenseOptions")
+            f.Show()
+            Answering(Sub() MainFormTests.Run(f, "mnuToolsControlPWM_Click", f, EventArgs.Empty))
+            Dim ctl As frmMotorControlPWM = f.MdiChildren.OfType(Of frmMotorControlPWM)().Single()
+            Assert.Equal({ECM_Objects.UserMemory.ProductTypes.CR142R, ECM_Objects.UserMemory.ProductTypes.X13}, ProgramTests.Ctl(Of ComboBox)(ctl, "cboMotorType").Items.Cast(Of ECM_Objects.UserMemory.ProductTypes)().ToArray())
+            ProgramTests.Ctl(Of ZALVOLOR.Graphing.MotorPerformanceGraph)(ctl, "mtrperfgraph").Graph.Running = True
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "40"
+            Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty)))
+            Dim speed As Label = ProgramTests.Ctl(Of Label)(ctl, "lblSpeed")
+            Dim until As Date = Now.AddSeconds(10)
+            While speed.Text <> "Speed: 520 RPM" AndAlso Now < until
+                Application.DoEvents()
+            End While
+            ' 40 % of the stand-in's 1300 rpm.
+            Assert.Equal("Speed: 520 RPM", speed.Text)
+            MainFormTests.Run(ctl, "btnStopMotor_Click", ctl, EventArgs.Empty)
+            Assert.Equal(0.0, m_Device.Speed())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDevelopmentUnitIsOfferedTheLicensedProducts()
+        MainFormTests.NewApp("AllowVirtualDevelopmentFunctions_142R", "AllowVirtualDevelopmentFunctions_X13")
+        Globals.dicCustomerLicense.Clear()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            MainFormTests.Run(f, "InitializeLicenseOptions")
+            Dim allowed As Dictionary(Of ECM_Objects.UserMemory.ProductTypes, Boolean) = Globals.GetAllowVirtualDevUnit()
+            Assert.Equal({ECM_Objects.UserMemory.ProductTypes.CR142R, ECM_Objects.UserMemory.ProductTypes.X13}, allowed.Keys.Where(Function(k) allowed(k)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheEnduraControllerStartsNothingWithoutAMotor()
         m_Device.MotorPresent = False
         MainFormTests.NewApp()

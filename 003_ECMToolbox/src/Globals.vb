@@ -79,8 +79,8 @@ Public Module Globals
 
 
     ''' <summary>
-    ''' Both All_OutdoorPremium and LCDiagnostics must be keys, or the Item lookups below throw
-    ''' KeyNotFoundException.
+    ''' All_OutdoorPremium and LCDiagnostics both name the ECM 142R key, so the override below
+    ''' leaves its licence value as it was.
     ''' </summary>
     Public Function GetAllowPWMFunctions() As Dictionary(Of ProductTypes, Boolean)
         Dim dicTemp As New Dictionary(Of ProductTypes, Boolean)
@@ -89,8 +89,6 @@ Public Module Globals
         Next
         'temp overrides below
         If dicTemp.Item(ProductTypes.All_OutdoorPremium) = True Then
-            ' A licensed outdoor product loses this permission and LCDiagnostics gains it. If the
-            ' outdoor product is not licensed, both keep their licence values.
             dicTemp.Item(ProductTypes.All_OutdoorPremium) = False
             If dicTemp.Item(ProductTypes.LCDiagnostics) = False Then
                 dicTemp.Item(ProductTypes.LCDiagnostics) = True

@@ -917,7 +917,7 @@ Partial Public Class UserMemory
 
     Public Enum ProductTypes
         All = 0
-        All_OutdoorPremium = 1
+        All_OutdoorPremium = CR142R
         Aux1 = 2
         AuxX13 = 3
         BC034 = 4
@@ -1063,7 +1063,7 @@ Partial Public Class UserMemory
         Interrogations2 = 137
         Intruder = 138
         Invertor = 139
-        LCDiagnostics = 140
+        LCDiagnostics = CR142R
         LECM = 141
         LabTest59 = 142
         LeapFrog_Select = 143
