@@ -97,6 +97,9 @@ Public Class DeviceJobTests
             Assert.Contains("BlaKBox Diagnostic", text)
             Assert.Contains("7QX41K2", text)
             Assert.Contains("AB1234", text)
+            ' A customer's report shows and prints the motor's totals.
+            Assert.Contains("Powered Time", text)
+            Assert.Contains("Max Bus Voltage Seen", text)
         End Using
     End Sub
 

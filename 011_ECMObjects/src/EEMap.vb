@@ -60,7 +60,41 @@ Partial Public Class EEMap
             m_Table.Rows.Add(p.ID, p.Name, p.Offset, p.Size, "Y", f(0).Replace("_", " "))
         Next
         _Size = offset
+        For Each entry As String In DiagnosticNames.Split(";"c)
+            Dim f() As String = entry.Split("="c)
+            If m_Params.ContainsKey(f(1)) Then
+                For Each name As String In f(0).Split(","c)
+                    m_Params(name) = m_Params(f(1))
+                Next
+            End If
+        Next
     End Sub
+
+    ''' <summary>The diagnostic screen's names (names=parameter), each with the ID of the parameter whose value its row shows.</summary>
+    Private Const DiagnosticNames As String = "eeTime_pwrd_L=TotalTimePowered;eeTime_run_L=TotalRunTime;eeTiminband1_L=TotalTimeOver100PctPower;" &
+        "eeTime_p80_L=TotalTimeOver80PctPower;eeTiminband2_L=TotalTimeOver60PctPower;eeTime_cutb_L=TotalTimeInCutbackRegion;" &
+        "eeTime_tcutb_L=TotalTimeInCutbackTemperature;eeRun_Cycles_L=TotalGoodStarts;eeOOP_count,eeOOP_count_L=TotalOutOfPositionEvents;" &
+        "eeReset_count_L=TotalTimesThruInitialization;eeStall_count_L=TotalStallEvents;eeOsc_count=TotalOscillatorStopEvents;" &
+        "eeLockout_count=TotalULLockouts;eeNak_count_L=TotalBadSerialPackets;eeWwdg_count_L=TotalWindowWatchdogShutdownEvents;" &
+        "eeThm_shock_L=ThermalShockCount;eeOpenP_count=OpenPhaseDetectCount;eeRev_count=ReverseStartAttemptCount;" &
+        "eeMax_temp=TemperatureMaxRecorded;eeTime_mxtmp_L=TemperatureMaxRecordedTime;eeMin_temp=TemperatureMinRecorded;" &
+        "eeTime_mntmp_L=TemperatureMinRecordedTime;eeMax_busV=BusVoltageMaxRecorded;eeTime_mxbusv_L=BusVoltageMaxRecordedTime;" &
+        "eeProgBy=LastProgrammedBy;eeMfrDate0=ControlManufacturedDate;eeMotrFixt=TestCellNumberMotor;eeContFixt=TestCellNumberControl;" &
+        "eeICT_Fixt=TestCellNumberICT;eeTestCount=TestCountMotor;eePassmarks,eePassmarksNew=PassMarks;eePassmarksNew_0=PassedBurnIn;" &
+        "eePassmarksNew_1=PassedControlTestInitialRead;eePassmarksNew_2=PassedControlTestHipot;eePassmarksNew_3=PassedMotorTestInitialRead;" &
+        "eePassmarksNew_4=PassedMotorTestAfterBurnIn;eePassmarksNew_5=PassedCustomerInitialRead;eePassmarksNew_6=BurnedIn;" &
+        "eePassmarksNew_7=PassedMotorTestHipot;eeUL_fault=ULFault;" &
+        "eeLast_pout_0,eeLast_pout_1,eeLast_pout_2,eeLast_pout_3=ShaftWattsLastDataPoint;" &
+        "eeLast_busV_0,eeLast_busV_1,eeLast_busV_2,eeLast_busV_3=BusVoltageLastDataPoint;" &
+        "eeLast_temp_0,eeLast_temp_1,eeLast_temp_2,eeLast_temp_3=TemperatureLastDataPoint;" &
+        "eeLast_torque_0,eeLast_torque_1,eeLast_torque_2,eeLast_torque_3=DemandLastDataPoint;" &
+        "eeLast_time0_L,eeLast_time1_L,eeLast_time2_L,eeLast_time3_L=TimestampLastDataPoint"
+
+    ''' <summary>ID of the parameter of that name, 0 when the map has none.</summary>
+    Public Function IDOf(name As String) As Integer
+        Dim p As Parameter = Nothing
+        Return If(name IsNot Nothing AndAlso m_Params.TryGetValue(name, p), p.ID, 0)
+    End Function
 
     Default Public ReadOnly Property Item(name As String) As Parameter
         Get

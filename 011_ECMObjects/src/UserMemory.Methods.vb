@@ -352,11 +352,7 @@ Partial Public Class SecondaryUserMemory
 
     ''' <summary>ID of a diagnostic parameter in the map, 0 if the image has no such parameter.</summary>
     Public Function GetIDForParameter(name As String) As Integer
-        Dim p As Global.ECM_Objects.EEMap.Parameter = Nothing
-        For Each r As DataRow In EEMap.EETable.Rows
-            If String.Equals(CStr(r("Parameter")), name, StringComparison.OrdinalIgnoreCase) Then Return CInt(r("ID"))
-        Next
-        Return 0
+        Return EEMap.IDOf(name)
     End Function
 
     ''' <summary>Internal users see every value; others only those the image holds.</summary>

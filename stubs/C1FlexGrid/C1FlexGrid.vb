@@ -210,6 +210,8 @@ Public Class C1FlexGrid
         Try
             If row < 0 OrElse col < 0 Then
                 CurrentCell = Nothing
+            ElseIf CurrentCellAddress = New Point(col, row) Then
+                ' already there (Mono's view fails to scroll to it when no row fits its height)
             ElseIf MyBase.Rows(row).Visible AndAlso Columns(col).Visible Then
                 CurrentCell = MyBase.Rows(row).Cells(col)
             End If
