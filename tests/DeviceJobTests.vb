@@ -97,6 +97,9 @@ Public Class DeviceJobTests
             Assert.Contains("BlaKBox Diagnostic", text)
             Assert.Contains("7QX41K2", text)
             Assert.Contains("AB1234", text)
+            ' A customer's report shows and prints the motor's totals.
+            Assert.Contains("Powered Time", text)
+            Assert.Contains("Max Bus Voltage Seen", text)
         End Using
     End Sub
 
@@ -104,13 +107,55 @@ Public Class DeviceJobTests
     Public Sub TheEnduraControllerStartsAndStopsTheMotor()
         MainFormTests.NewApp()
         Using f As frmMain = MainFormTests.NewMainForm()
+            Dim log As ComPortLogControl.ComPortLogControl = ProgramTests.Ctl(Of ComPortLogControl.ComPortLogControl)(Globals.IOLog, "txtLog")
+            Globals.App.LogControl = log
+            f.Show()
             Answering(Sub() MainFormTests.Run(f, "mnuToolsControlDiscX13_Click", f, EventArgs.Empty))
             Dim ctl As frmMotorControlDiscX13 = f.MdiChildren.OfType(Of frmMotorControlDiscX13)().Single()
+            Assert.True(ProgramTests.Ctl(Of RadioButton)(ctl, "rbCCW").Checked)
             ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "40"
             Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty)))
             Assert.True(m_Device.Speed() > 0)
+            ' The set-rotation frame ("R", one byte) carries the direction ticked.
+            Assert.Contains("Sent: 01 52 01 " & CInt(ECM_ComPort_IO_Lib.CommManager.RotDirs.CCW).ToString("X2"), log.Text)
             Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnStopMotor_Click", ctl, EventArgs.Empty)))
             Assert.Equal(0.0, m_Device.Speed())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePWMControllerRunsTheMotorAtTheDutyCycleSent()
+        MainFormTests.NewApp("AllowPWMFunctions_142R", "AllowPWMFunctions_X13")
+        Globals.dicCustomerLicense.Clear()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            MainFormTests.Run(f, "InitializeLicenseOptions")
+            f.Show()
+            Answering(Sub() MainFormTests.Run(f, "mnuToolsControlPWM_Click", f, EventArgs.Empty))
+            Dim ctl As frmMotorControlPWM = f.MdiChildren.OfType(Of frmMotorControlPWM)().Single()
+            Assert.Equal({ECM_Objects.UserMemory.ProductTypes.CR142R, ECM_Objects.UserMemory.ProductTypes.X13}, ProgramTests.Ctl(Of ComboBox)(ctl, "cboMotorType").Items.Cast(Of ECM_Objects.UserMemory.ProductTypes)().ToArray())
+            ProgramTests.Ctl(Of ZALVOLOR.Graphing.MotorPerformanceGraph)(ctl, "mtrperfgraph").Graph.Running = True
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "40"
+            Assert.Empty(Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty)))
+            Dim speed As Label = ProgramTests.Ctl(Of Label)(ctl, "lblSpeed")
+            Dim until As Date = Now.AddSeconds(10)
+            While speed.Text <> "Speed: 520 RPM" AndAlso Now < until
+                Application.DoEvents()
+            End While
+            ' 40 % of the stand-in's 1300 rpm.
+            Assert.Equal("Speed: 520 RPM", speed.Text)
+            MainFormTests.Run(ctl, "btnStopMotor_Click", ctl, EventArgs.Empty)
+            Assert.Equal(0.0, m_Device.Speed())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDevelopmentUnitIsOfferedTheLicensedProducts()
+        MainFormTests.NewApp("AllowVirtualDevelopmentFunctions_142R", "AllowVirtualDevelopmentFunctions_X13")
+        Globals.dicCustomerLicense.Clear()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            MainFormTests.Run(f, "InitializeLicenseOptions")
+            Dim allowed As Dictionary(Of ECM_Objects.UserMemory.ProductTypes, Boolean) = Globals.GetAllowVirtualDevUnit()
+            Assert.Equal({ECM_Objects.UserMemory.ProductTypes.CR142R, ECM_Objects.UserMemory.ProductTypes.X13}, allowed.Keys.Where(Function(k) allowed(k)).ToArray())
         End Using
     End Sub
 
