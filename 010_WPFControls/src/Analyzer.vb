@@ -792,6 +792,8 @@ Public Class Analyzer
                     newAnalyzer = New AnalyzerDECStarEVRALIX(pgm, appInfo, pgmInfo)
                 Case UserMemory.ProductTypes.MPT_3_5
                     newAnalyzer = New AnalyzerMPT35(pgm, appInfo, pgmInfo)
+                Case UserMemory.ProductTypes.X13
+                    newAnalyzer = New AnalyzerX13(pgm, appInfo, pgmInfo)
                 ' Unlisted product types get the base analyzer, whose analysis text is "Analysis
                 ' Not Supported".
                 Case Else

@@ -1414,6 +1414,7 @@ Public Class VirtualDevBox
             End If
 
             Me.Programs = items
+            Me.cmbPgmSelect.ItemsSource = Me.Programs
 
             If Me.cmbPgmSelect.Items.Count > 0 Then
                 Me.cmbPgmSelect.SelectedIndex = 0

@@ -1185,8 +1185,8 @@ Partial Public Class UserMemory
         stdX13_5_9_CR_ICE = 256
         tX1_ECM = 257
         thinkTank = 258
-        BG1_DECSTAR = 259
-        CMC_DECSTAR_Lite = 260
+        BG1_DECSTAR = 33
+        CMC_DECSTAR_Lite = 35
         CR142_Arctic = 261
         CR142_GAS = 262
         CRD = 263
