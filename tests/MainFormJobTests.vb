@@ -140,6 +140,24 @@ Public Class MainFormJobTests
     End Sub
 
     <Fact>
+    Public Sub TheReportOfAnEnduraProProgramShowsItsFiveTaps()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-print")
+        Using f As frmMain = NewShownMainForm(dataPath)
+            Dim app As New ECM_Application(Path.Combine(dataPath, "Pump." & ECM_Application.AppFileType))
+            Dim mdl As ECM_Model = ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.EndurA_Pro, "")
+            app.Models.Add(mdl)
+            CType(mdl.EE, UserMemoryX13).RptOffDelay(UserMemory.Tap.SpeedSet5) = 30
+            MainFormTests.Run(f, "OpenModel", app, mdl, False)
+            PrintingTests.RunAsAProgram()
+            MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
+            Dim viewer As frmCrystalRptViewer = f.MdiChildren.OfType(Of frmCrystalRptViewer)().Single()
+            Dim rpt = CType(ProgramTests.Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(viewer, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+            Assert.IsType(Of rptEnduraPro_Config)(rpt)
+            Assert.Equal("30", CType(rpt.DataSource, DataSet).Tables("ConfigFields").Rows(0)("txtDelay5"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WindowsAreTiledAndShortcutsSavedOnClose()
         Dim shortcuts As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-shortcuts.xml")
         File.Delete(shortcuts)

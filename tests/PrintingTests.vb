@@ -31,6 +31,22 @@ Public Class PrintingTests
         Loop
     End Function
 
+    ''' <summary>
+    ''' The reports look up their images under the entry assembly's name, which the program has and the test host
+    ''' has not: an empty program is run once in the test domain to be its entry assembly.
+    ''' </summary>
+    Friend Shared Sub RunAsAProgram()
+        If Reflection.Assembly.GetEntryAssembly() IsNot Nothing Then Return
+        Dim name As New Reflection.AssemblyName("ECMToolbox.Tests.Entry")
+        Dim asm = AppDomain.CurrentDomain.DefineDynamicAssembly(name, Reflection.Emit.AssemblyBuilderAccess.Save, Path.GetTempPath())
+        Dim main = asm.DefineDynamicModule(name.Name, name.Name & ".exe").DefineType("Entry").DefineMethod("Main", Reflection.MethodAttributes.Static Or Reflection.MethodAttributes.Public)
+        main.GetILGenerator().Emit(Reflection.Emit.OpCodes.Ret)
+        CType(main.DeclaringType, Reflection.Emit.TypeBuilder).CreateType()
+        asm.SetEntryPoint(main)
+        asm.Save(name.Name & ".exe")
+        AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(Path.GetTempPath(), name.Name & ".exe"))
+    End Sub
+
     <Fact>
     Public Sub AGraphPrintsWithItsTitle()
         Using graph As New AirflowGraph With {.Title = "Blower 42 Characterization", .Size = New Drawing.Size(600, 400)}
