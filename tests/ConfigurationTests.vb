@@ -158,6 +158,17 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub TheProfileEditorsKeepTheirProfileWhenShown()
+        MainFormTests.NewApp()
+        For Each pt In {UserMemory.ProductTypes.DEC_Star, UserMemory.ProductTypes.Commander}
+            Using f As New ECM_Toolbox.frmEditor(pt)
+                f.Show()
+                Assert.NotEqual(-1, Find(Of ComboBox)(f, "_selProfileCmb").SelectedIndex)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TheEditorOpensTheScreenOfEveryProductOnANewProgram()
         MainFormTests.NewApp()
         For Each pt In {UserMemory.ProductTypes.Explorer_i13, UserMemory.ProductTypes.Explorer_i13_HV, UserMemory.ProductTypes.CR59_ICE,

@@ -76,8 +76,8 @@ Public Class DeviceJobTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub TheDiagnosticReportPrintsTheMotorsData()
+    ''' <summary>The device holds an X13 motor's BlaKBox data, serial number 7QX41K2, group AB1234.</summary>
+    Private Sub LoadBlackBox()
         Dim diag As ECM_Objects.SecondaryUserMemory = ECM_Objects.Globals.NewSecondaryMemory(ECM_Objects.UserMemory.ProductTypes.X13, ECM_Objects.SecondaryUserMemory.ReadType.Diagnostic)
         diag.LastDataPointSlot = 3
         diag.SerialNumberAsBase36 = "7QX41K2"
@@ -85,6 +85,11 @@ Public Class DeviceJobTests
         For i As Integer = 0 To diag.UserMemoryBytesToReadWrite - 1
             m_Device.Image(i) = diag.ByteValueAt(i)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub TheDiagnosticReportPrintsTheMotorsData()
+        LoadBlackBox()
         ' The control reads its report definition beside the program, here the test host.
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "rptDiagnostic.xml"), Path.Combine(Application.StartupPath, "rptDiagnostic.xml"), True)
         MainFormTests.NewApp()
@@ -97,6 +102,16 @@ Public Class DeviceJobTests
             Assert.Contains("BlaKBox Diagnostic", text)
             Assert.Contains("7QX41K2", text)
             Assert.Contains("AB1234", text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDiagnosticReportReadsTheMotorForAnInternalUser()
+        LoadBlackBox()
+        MainFormTests.NewApp().License.InternalUse = True
+        Using f As frmMain = MainFormTests.NewMainForm()
+            f.Show()
+            Assert.Empty(Answering(Sub() MainFormTests.Run(f, "mnuToolsViewDiagnosticReport_Click", f, EventArgs.Empty)))
         End Using
     End Sub
 

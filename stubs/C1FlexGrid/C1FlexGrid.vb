@@ -213,8 +213,8 @@ Public Class C1FlexGrid
             ElseIf MyBase.Rows(row).Visible AndAlso Columns(col).Visible Then
                 CurrentCell = MyBase.Rows(row).Cells(col)
             End If
-        Catch ex As InvalidOperationException
-            ' the grid is inside its own cell change; the move is dropped as the view cannot take it now
+        Catch ex As Exception When TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is ArgumentOutOfRangeException
+            ' the grid is inside its own cell change (Mono's view may still count rows just removed); the move is dropped as the view cannot take it now
         End Try
     End Sub
 
@@ -578,7 +578,9 @@ Public Class C1FlexGrid
     Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
         MyBase.OnSelectionChanged(e)
         RaiseEvent SelChange(Me, EventArgs.Empty)
-        RaiseEvent AfterSelChange(Me, New RangeEventArgs(Selection, Selection))
+        ' A flex grid's selection never starts in a fixed cell; the view's own move to (0, 0) while it binds is not reported.
+        Dim s As CellRange = Selection
+        If s.r1 >= _rows.Fixed AndAlso s.c1 >= _cols.Fixed Then RaiseEvent AfterSelChange(Me, New RangeEventArgs(s, s))
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
