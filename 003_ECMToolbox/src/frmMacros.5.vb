@@ -132,7 +132,7 @@ Partial Public Class frmMacros
 		ImportPath = ICM2FileDialogOpen.FileName
 		ICM2FileDialogOpen = Nothing
 		'store path for reuse
-		ImportDirectory = ImportPath.Substring(0, ImportPath.LastIndexOf("\"))
+		ImportDirectory = Path.GetDirectoryName(ImportPath)
 
 
 		' Inspect_data runs only after the file has been read without an exception. Only result 0

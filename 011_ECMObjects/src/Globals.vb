@@ -11,11 +11,11 @@ Public Module Globals
         End Get
     End Property
 
-    ''' <summary>Creates (if needed) and returns a folder under the user's "ECM Toolbox" documents folder.</summary>
+    ''' <summary>Creates (if needed) and returns a folder under the user's "ECM Toolbox" documents folder, ending in a separator, as its callers add file names to it.</summary>
     Public Function InitFolder(folderName As String) As String
         Dim path As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "ECM Toolbox", folderName)
         IO.Directory.CreateDirectory(path)
-        Return path
+        Return path & IO.Path.DirectorySeparatorChar
     End Function
 
     Public Function GetApplicationVersion() As Version

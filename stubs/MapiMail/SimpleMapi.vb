@@ -23,17 +23,22 @@ Public NotInheritable Class SimpleMapi
 
     ''' <summary>Writes the message and its attachments into a new folder of the outbox.</summary>
     Public Shared Function MAPISendMail(ByVal subject As String, ByVal body As String, ByVal recipients As IEnumerable(Of String), ByVal files As IEnumerable(Of String)) As Integer
-        Dim folder As String = Path.Combine(OutboxFolder, Now.ToString("yyyyMMdd-HHmmss-") & Guid.NewGuid().ToString("N").Substring(0, 8))
-        Directory.CreateDirectory(folder)
         Dim text As New Text.StringBuilder()
         For Each recipient As String In recipients
             text.AppendLine("To: " & recipient)
         Next
+        ' The attachments are read before the message's folder is made, so a missing file leaves no folder.
+        Dim attachments As New Dictionary(Of String, Byte())
         For Each file As String In files
-            IO.File.Copy(file, Path.Combine(folder, Path.GetFileName(file)))
+            attachments(Path.GetFileName(file)) = IO.File.ReadAllBytes(file)
             text.AppendLine("Attachment: " & Path.GetFileName(file))
         Next
         text.AppendLine("Subject: " & subject).AppendLine().Append(body)
+        Dim folder As String = Path.Combine(OutboxFolder, Now.ToString("yyyyMMdd-HHmmss-") & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(folder)
+        For Each attachment As KeyValuePair(Of String, Byte()) In attachments
+            IO.File.WriteAllBytes(Path.Combine(folder, attachment.Key), attachment.Value)
+        Next
         IO.File.WriteAllText(Path.Combine(folder, "message.txt"), text.ToString())
         Return SUCCESS_SUCCESS
     End Function
