@@ -44,6 +44,13 @@ Public Class MacroFormTests
         fm.SaveGroup(g)
     End Sub
 
+    ''' <summary>The protocol files shipped beside the program, in the documents folder the program reads them from.</summary>
+    Friend Shared Sub InstallProtocols()
+        For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.ECM_Protocol")
+            System.IO.File.Copy(file, ECM_Objects.Globals.DocumentPath & Path.GetFileName(file), True)
+        Next
+    End Sub
+
     <Fact>
     Public Sub TheEditorOpensGroupAndMacroFilesAndSavesThemBack()
         Dim dir As String = Folder()
@@ -148,5 +155,80 @@ Public Class MacroFormTests
             Assert.Equal(1, ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").Items.Count)
             Assert.True(System.IO.File.Exists(Path.Combine(dir, "Fan Start.ECM_Macro")))
         End Using
+    End Sub
+    <Fact>
+    Public Sub AGroupMailedWithTheDefaultFolderReachesTheOutbox()
+        Dim outbox As String = Folder()
+        MapiMail.My.MySettings.Default.OUTBOX_FOLDER = outbox
+        Dim name As String = "Mail" & Guid.NewGuid.ToString("N")
+        ' As frmMain's constructor sets an empty macro folder.
+        ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = ECM_Objects.Globals.InitFolder("GroupsAndMacros")
+        Dim fm As New MacroFileManager With {.UserFilesPath = ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH}
+        fm.SaveMacro(New Macro With {.Name = name}, MacroFileManager.ExtensionOptions.Default)
+        Dim g As New Group With {.Name = name}
+        g.Items.Add(New GroupMacroName With {.Name = name})
+        fm.SaveGroup(g)
+        MainFormTests.NewApp("AllowGroupAndMacroFunctions_3_0")
+        Using f As frmMain = MainFormTests.NewMainForm()
+            MainFormJobTests.Answer(Sub(d)
+                                        Dim items As ListBox = ProgramTests.Ctl(Of ListBox)(d, "lstItems")
+                                        items.SelectedItem = items.Items.Cast(Of Group)().Single(Function(x) x.Name = name)
+                                        MainFormTests.Run(d, "cmdOk_Click", d, EventArgs.Empty)
+                                    End Sub)
+            MainFormTests.Run(f, "mnuFileGroupMail_Click", f, EventArgs.Empty)
+        End Using
+        Dim message As String = Directory.GetDirectories(outbox).Single()
+        Assert.Equal({name & ".ECM_Group", name & ".ECM_Macro", "message.txt"}, Directory.GetFiles(message).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+    End Sub
+    <Fact>
+    Public Sub AMacroOfTheShippedProtocolRunsTheMotorAtTheTorqueTypedInTheGrid()
+        Dim device As New EcmDevice.Device()
+        Dim server As New EcmDevice.Server(device)
+        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & server.Start(0)
+        InstallProtocols()
+        Dim dir As String = Folder()
+        Call New MacroFileManager With {.UserFilesPath = dir}.SaveMacro(New Macro With {.Name = "Run"}, MacroFileManager.ExtensionOptions.Default)
+        Try
+            Using f As frmMain = MainWithMacroFolder(dir)
+                Dim editor As frmMacros = OpenEditor(f)
+                ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
+                Dim protocols As ComboBox = ProgramTests.Ctl(Of ComboBox)(editor, "cboProtocol")
+                protocols.SelectedItem = protocols.Items.Cast(Of Macro)().Single(Function(m) m.Name = "V2")
+                Dim commands As ListBox = ProgramTests.Ctl(Of ListBox)(editor, "ListBox3")
+                Dim grid As DataGridView = ProgramTests.Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(editor, "dbGridArgs")
+                For Each name As String In {"SetTorque", "Start"}
+                    commands.SelectedItem = commands.Items.Cast(Of Command)().Single(Function(c) c.Name = name)
+                    If name = "SetTorque" Then
+                        ' 40.0 % typed over the default in the argument's cell.
+                        grid.CurrentCell = grid.Rows(1).Cells(1)
+                        grid.BeginEdit(True)
+                        grid.EditingControl.Text = "400"
+                        grid.EndEdit()
+                    End If
+                    MainFormTests.Run(editor, "btnAdd_Click", editor, EventArgs.Empty)
+                Next
+
+                ' On the monitor tab: all macros, "Run", polling shown in the log, the graph running.
+                ProgramTests.Ctl(Of TabControl)(editor, "tabMacros").SelectedIndex = 1
+                Dim groups As ListBox = ProgramTests.Ctl(Of ListBox)(editor, "listUserGroups")
+                groups.SelectedItem = groups.Items.Cast(Of Group)().Single(Function(g) g.Name = "[N/A]")
+                ProgramTests.Ctl(Of ListBox)(editor, "listUserMacros").SelectedIndex = 0
+                MainFormTests.Run(editor, "mnuInfoCommAndPolling_Click", editor, EventArgs.Empty)
+                Dim graph As ZALVOLOR.Graphing.MotorPerformanceGraph = ProgramTests.Ctl(Of ZALVOLOR.Graphing.MotorPerformanceGraph)(editor, "mtrperfgraph")
+                graph.Graph.Running = True
+                MainFormTests.Run(editor, "btnSend_Click", editor, EventArgs.Empty)
+                Dim until As Date = Now.AddSeconds(20)
+                While Now < until AndAlso Not graph.GraphLineSpeed.Value > 0
+                    Application.DoEvents()
+                End While
+                Assert.Equal(40.0, device.TorquePercent())
+                Assert.Equal(CSng(device.Speed()), graph.GraphLineSpeed.Value, 0)
+                Assert.Equal(40.0F, graph.GraphLineTorque.Value)
+                MainFormTests.Run(editor, "btnStopMotor_Click", editor, EventArgs.Empty)
+            End Using
+        Finally
+            ECM_ComPort_IO_Lib.CommManager.Close()
+            server.Stop()
+        End Try
     End Sub
 End Class

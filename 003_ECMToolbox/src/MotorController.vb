@@ -387,7 +387,7 @@ Public Class MotorController
                     End Select
 
                     Select Case MotorProductType
-                        Case ProductTypes.ESP
+                        Case ProductTypes.ESP, ProductTypes.EcmK
                             lastSpeedPolled = mrs.Speed
                         Case ProductTypes.ECMSupply
                             lastSpeedPolled = mrs.Speed
@@ -415,7 +415,7 @@ Public Class MotorController
                     End If
 
                     Select Case MotorProductType
-                        Case ProductTypes.ESP
+                        Case ProductTypes.ESP, ProductTypes.EcmK
                             lastTorquePolled = mrs.Torque
                             statusMsg = "Torque is "
                         Case ProductTypes.ECMSupply
@@ -456,7 +456,7 @@ Public Class MotorController
                     End If
 
                     Select Case MotorProductType
-                        Case ProductTypes.ESP
+                        Case ProductTypes.ESP, ProductTypes.EcmK
                             tempTqOzFt = effLookup.LookupTqOzFt(lastTorquePolled, lastSpeedPolled)
                             tempWatts = CalcMotorWattsIn(tempTqOzFt, lastSpeedPolled, tempEff)
                             tempValue = "Watts In is "
@@ -492,7 +492,7 @@ Public Class MotorController
                     End If
 
                     Select Case MotorProductType
-                        Case ProductTypes.ESP
+                        Case ProductTypes.ESP, ProductTypes.EcmK
                             tempTemp = mrs.Temperature
                             temperatureMsg = "Temperature is " & tempTemp & "."
                         Case ProductTypes.ECMSupply
@@ -521,7 +521,7 @@ Public Class MotorController
                     End If
 
                     Select Case MotorProductType
-                        Case ProductTypes.ESP
+                        Case ProductTypes.ESP, ProductTypes.EcmK
                             tempVolts = mrs.Volts
                             voltageMsg = "Voltage is " & tempVolts & "."
                         Case ProductTypes.ECMSupply
@@ -566,7 +566,7 @@ Public Class MotorController
                             End Select
 
                             Select Case MotorProductType
-                                Case ProductTypes.ESP
+                                Case ProductTypes.ESP, ProductTypes.EcmK
                                     lastSpeedPolled = lastSpeedPolled
                                 Case ProductTypes.ECMSupply
                                     lastSpeedPolled = lastSpeedPolled
@@ -589,7 +589,7 @@ Public Class MotorController
                             End If
                         Case "torque"
                             Select Case MotorProductType
-                                Case ProductTypes.ESP
+                                Case ProductTypes.ESP, ProductTypes.EcmK
                                     Select Case MotorVersion
                                         Case 1
                                             lastTorquePolled = .RequestTorqueV1

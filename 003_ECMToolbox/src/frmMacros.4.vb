@@ -273,6 +273,19 @@ Partial Public Class frmMacros
         End Try
     End Sub
 
+    Private Sub dbGridArgs_AfterEdit(ByVal sender As Object, ByVal e As RowColEventArgs) Handles dbGridArgs.AfterEdit
+        ' The edited cell goes back into its argument; an enum's name is stored as its value.
+        For Each arg As Argument In SelectedCommand.Arguments
+            If arg.Name = dbGridArgs(e.Row, 0) Then
+                arg.Value = dbGridArgs(e.Row, 1)
+                For Each item As ArgumentEnum In arg.ArgumentEnums
+                    If item.Name = arg.Value Then arg.Value = item.Value
+                Next
+            End If
+        Next
+        UpdateControls(False)
+    End Sub
+
     Private Sub dbGridArgs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dbGridArgs.KeyDown
         ' Enter in the grid acts as Add, but only while the Add button is enabled.
         If e.KeyCode = Keys.Enter Then
