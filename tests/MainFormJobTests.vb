@@ -158,6 +158,31 @@ Public Class MainFormJobTests
     End Sub
 
     <Fact>
+    Public Sub A2P3ProgramIsImportedFromItsICM2FileAndSavedAsOne()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-import")
+        If Directory.Exists(dataPath) Then Directory.Delete(dataPath, True)
+        Using f As frmMain = NewShownMainForm(dataPath)
+            ' The first commit's ICM2 format (frmMacros Import_Data): text lines 1-6 and 32-38, the others cells of rows A to H.
+            Dim cells As New Dictionary(Of String, String) From {{"F42", "1"}, {"F31", "4"}, {"B26", "0.5"}, {"G53", "1200"}, {"G63", "1400"}, {"G66", "0.000234"}}
+            Dim icm2 As String = Path.Combine(dataPath, "Coil.ICM")
+            File.WriteAllLines(icm2, Enumerable.Range(1, 98).Select(Function(row) If(row <= 6 OrElse (row >= 32 AndAlso row <= 38), "ECM 2.3 program",
+                String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & "   ")))))
+            Answer(Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK))
+            MainFormTests.Run(f, "Import2P3Pgm", icm2)
+            Dim editor As frmEditor = CType(f.ActiveMdiChild, frmEditor)
+            Dim read = Function(ee As UserMemory) New Object() {ee.Rotation, ee.RegMode, ee.Horsepower, ee.MultHiLimitSpeed, ee.AirflowDemandMax, ee.DemandConstant_Airflow(UserMemory.ConstantLetter.Const_C)}
+            Assert.Equal("Coil", editor.Model.MdlName)
+            Assert.Equal(New Object() {UserMemory.Rotation_Direction.CW, UserMemory.RegulationMode.Airflow, UserMemory.HP.OneHalf, 1200.0, 1400.0, CDbl(0.000234F)}, read(editor.Model.EE))
+
+            ' File > Save legacy writes the ICM2 file the import reads.
+            MainFormTests.Run(f, "mnuFileAppPgmSaveLegacy2P3_Click", f, EventArgs.Empty)
+            Dim legacy As New ECM_Model_2P3("")
+            Assert.True(legacy.ImportModel(editor.ECMApplication.Info.FileSpec & "LEGACY"), legacy.ImportErrorMsg)
+            Assert.Equal(read(editor.Model.EE), read(legacy.EE))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WindowsAreTiledAndShortcutsSavedOnClose()
         Dim shortcuts As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-shortcuts.xml")
         File.Delete(shortcuts)

@@ -524,9 +524,7 @@ Partial Public Class frmMain
 	            '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 	            ' Write Model File LEGACY For 2.3 and less
 	            '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-	            '   Looks weird, but this file MUST be written with the binary
-	            '   representation of the file data, otherwise the conversion
-	            '   to an .sre file fails.
+	            '   Written as the ICM2 file that File > Import 2.3 reads.
 	            Mmap2cfg.WriteModelFile(app.Info.FileSpec & "LEGACY", mdl.EE.vEE)
 			End If
 		End With

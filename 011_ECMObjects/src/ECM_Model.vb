@@ -176,7 +176,7 @@ Partial Public Class ECM_Model
 
 End Class
 
-''' <summary>An ECM 2.3 program, imported from its hex file into a 5.0 image.</summary>
+''' <summary>An ECM 2.3 program, imported from its ICM2 file into a 5.0 image.</summary>
 Public Class ECM_Model_2P3
     Inherits ECM_Model
 
@@ -185,6 +185,11 @@ Public Class ECM_Model_2P3
     Public Property Label As String() = {}
     Public Property LabelDistributor As String() = {}
     Public Property LabelReplacement As String() = {}
+
+    Private Shared ReadOnly HorsepowerCells As New Dictionary(Of String, UserMemory.HP) From {
+        {"0.33", UserMemory.HP.OneThird}, {"0.5", UserMemory.HP.OneHalf}, {"0.75", UserMemory.HP.ThreeQuarter}, {"1", UserMemory.HP.One}}
+    Private Shared ReadOnly ConstantCells As New Dictionary(Of String, UserMemory.ConstantLetter) From {
+        {"G64", UserMemory.ConstantLetter.Const_A}, {"G65", UserMemory.ConstantLetter.Const_B}, {"G66", UserMemory.ConstantLetter.Const_C}, {"G67", UserMemory.ConstantLetter.Const_D}}
 
     Public Sub New(firmware As String)
         MyBase.New(firmware)
@@ -199,18 +204,21 @@ Public Class ECM_Model_2P3
     End Function
 
     ''' <summary>
-    ''' Loads the image from the 2.3 program's Motorola hex file; lines ";LABEL=", ";LABELDIST=" and ";LABELREPL=" give the
-    ''' label lines, ";NOTES=" the notes.
+    ''' Loads the image from the 2.3 program's ICM2 file, whose cells mean what the 2.3 macro wizard (frmMacros) reads in
+    ''' them: rotation F42 (0 CCW, 1 CW), regulation F31 (4 airflow, 5 torque), horsepower B26, cutback speed G53, maximum
+    ''' airflow G63 and the blower constants A1 to A4 in G64 to G67. The file has no label lines.
     ''' </summary>
     Public Function ImportModel(fileName As String) As Boolean
         Try
-            EE.LoadFromMotorolaHexFile(fileName)
-            Dim lines() As String = IO.File.ReadAllLines(fileName)
-            Dim valuesOf = Function(key As String) lines.Where(Function(l) l.StartsWith(key)).Select(Function(l) l.Substring(key.Length)).ToArray()
-            Label = valuesOf(";LABEL=")
-            LabelDistributor = valuesOf(";LABELDIST=")
-            LabelReplacement = valuesOf(";LABELREPL=")
-            Notes = String.Join(" ", valuesOf(";NOTES="))
+            Dim cells As Dictionary(Of String, String) = ReadCells(fileName)
+            EE.Rotation = If(cells("F42") = "1", UserMemory.Rotation_Direction.CW, UserMemory.Rotation_Direction.CCW)
+            EE.RegMode = If(cells("F31") = "5", UserMemory.RegulationMode.Torque, UserMemory.RegulationMode.Airflow)
+            If HorsepowerCells.ContainsKey(cells("B26")) Then EE.Horsepower = HorsepowerCells(cells("B26"))
+            EE.MultHiLimitSpeed = Val(cells("G53"))
+            EE.AirflowDemandMax = Val(cells("G63"))
+            For Each c As KeyValuePair(Of String, UserMemory.ConstantLetter) In ConstantCells
+                EE.DemandConstant_Airflow(c.Value) = Val(cells(c.Key))
+            Next
             MdlName = IO.Path.GetFileNameWithoutExtension(fileName)
             LastEdited = IO.File.GetLastWriteTime(fileName).ToString(Globalization.CultureInfo.InvariantCulture)
             Editor = Environment.UserName
@@ -219,6 +227,46 @@ Public Class ECM_Model_2P3
             ImportErrorMsg = "The file " & fileName & " could not be imported: " & ex.Message
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The cells of an ICM2 file by name ("F42"), as the macro wizard's Import_Data reads them: lines 1 to 6 and 32 to 38
+    ''' are text, every other line holds the eight cells (A to H) of its row, a cell being text that a space follows.
+    ''' </summary>
+    Private Shared Function ReadCells(fileName As String) As Dictionary(Of String, String)
+        Dim lines() As String = IO.File.ReadAllLines(fileName)
+        If lines.Length < 98 Then Throw New IO.InvalidDataException("an ICM2 file has 98 lines, this one " & lines.Length & ".")
+        Dim cells As New Dictionary(Of String, String)
+        For i As Integer = 0 To lines.Length - 1
+            If i <= 5 OrElse (i >= 31 AndAlso i <= 37) Then Continue For
+            Dim parts() As String = lines(i).Split(" "c)
+            Dim row() As String = parts.Take(parts.Length - 1).Where(Function(c) c <> "").ToArray()
+            If row.Length <> 8 Then Throw New IO.InvalidDataException("line " & (i + 1) & " does not hold eight cells.")
+            For col As Integer = 0 To 7
+                cells("ABCDEFGH"(col) & (i + 1)) = row(col)
+            Next
+        Next
+        Return cells
+    End Function
+
+    ''' <summary>The ICM2 file of a 5.0 image: the cells ImportModel reads, 0 in the others, the text lines empty.</summary>
+    Friend Shared Function ICM2Lines(ee As UserMemory) As String()
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Dim cells As New Dictionary(Of String, String) From {
+            {"F42", If(ee.Rotation = UserMemory.Rotation_Direction.CW, "1", "0")},
+            {"F31", If(ee.RegMode = UserMemory.RegulationMode.Torque, "5", "4")},
+            {"B26", If(HorsepowerCells.FirstOrDefault(Function(h) h.Value = ee.Horsepower).Key, "0")},
+            {"G53", CSng(ee.MultHiLimitSpeed).ToString(inv)}, {"G63", CSng(ee.AirflowDemandMax).ToString(inv)}}
+        For Each c As KeyValuePair(Of String, UserMemory.ConstantLetter) In ConstantCells
+            cells(c.Key) = CSng(ee.DemandConstant_Airflow(c.Value)).ToString(inv)
+        Next
+        Dim lines(97) As String
+        For i As Integer = 0 To 97
+            Dim row As Integer = i + 1
+            lines(i) = If(i <= 5 OrElse (i >= 31 AndAlso i <= 37), "",
+                          String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & " ")))
+        Next
+        Return lines
     End Function
 End Class
 

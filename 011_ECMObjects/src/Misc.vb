@@ -7,9 +7,11 @@ Public Class Mmap2cfg
     Public Shared Property MaxAF As Double
     Public Shared Property Qty As Integer = 1
 
-    ''' <summary>Writes the image in binary, as the 2.3 model file conversion needs it.</summary>
+    ''' <summary>Writes a 5.0 image as the ICM2 file the 2.3 import reads.</summary>
     Public Shared Sub WriteModelFile(fileName As String, image As Byte())
-        IO.File.WriteAllBytes(fileName, image)
+        Dim ee As New UserMemory5P0("")
+        ee.vEE = image
+        IO.File.WriteAllLines(fileName, ECM_Model_2P3.ICM2Lines(ee))
     End Sub
 End Class
 
