@@ -70,6 +70,65 @@ Public Class ConfigurationTests
         Return DirectCast(owner.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>Types into a control of a shown form as a user does: it takes the focus, gets the text, and the focus leaves it.</summary>
+    Private Shared Sub TypeInto(ctl As Control, text As String, leaveTo As Control)
+        ctl.Focus()
+        Application.DoEvents()
+        ctl.Text = text
+        leaveTo.Focus()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The program's editor again, on the program as it comes back from its saved application file.</summary>
+    Private Shared Function Reopened(mdl As ECM_Model) As ECM_Toolbox.frmEditor
+        Dim app As New ECM_Application
+        app.Models.Add(mdl)
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & ECM_Application.AppFileType)
+        app.Save(file, "", "")
+        Dim info As ECM_Application_Info = New ECM_ModelFileCompiler().LoadApplicationInfo(Path.GetDirectoryName(file), Path.GetFileName(file), "")
+        Dim back As ECM_Application = New ECM_ModelFileCompiler().LoadApplication(info, "")
+        Dim f As New ECM_Toolbox.frmEditor(back, back.Models.Single(), False)
+        f.Show()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub TheCR59IceUpperSpeedAndRotationTypedComeBackFromTheSavedFile()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.CR59_ICE)
+            f.Show()
+            Find(Of ComboBox)(f, "cboMode").Text = "Variable Speed"
+            TypeInto(Find(Of TextBox)(f, "txtUBSpeed1"), "1500", Find(Of ComboBox)(f, "cboRotDir1"))
+            Find(Of ComboBox)(f, "cboRotDir1").Text = "CCW"
+            Dim ee = f.Model.EE
+            Assert.Equal(150.0, ee.PWMDemand(UserMemory.PWMDemandLevel.High))
+            Assert.Equal(UserMemory.Rotation_Direction.CCW, CType(ee.PWMRotation, UserMemory.Rotation_Direction))
+            Using again = Reopened(f.Model)
+                Assert.Equal("1500", Find(Of TextBox)(again, "txtUBSpeed1").Text)
+                Assert.Equal("CCW", Find(Of ComboBox)(again, "cboRotDir1").Text)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheEnduraProTapsAndSlewTypedComeBackFromTheSavedFile()
+        MainFormTests.NewApp("ExpandedConfigureGridAllowed")
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.EndurA_Pro)
+            f.Show()
+            Dim taps = Find(Of ComboBox)(f, "cboNumTaps")
+            TypeInto(Find(Of TextBox)(f, "txtOnSlew"), "13.00", taps)
+            taps.Text = "3"
+            Dim ee = f.Model.EE
+            Assert.Equal(3, ee.Taps)
+            Assert.Equal(UserMemory.Slew_Rate.Sr1, ee.SlewOn(UserMemory.Tap.Tap3))
+            Assert.Equal(UserMemory.Slew_Rate.Slow, ee.SlewOn(UserMemory.Tap.Tap4))
+            Using again = Reopened(f.Model)
+                Assert.Equal("3", Find(Of ComboBox)(again, "cboNumTaps").Text)
+                Assert.Equal("13.00", Find(Of TextBox)(again, "txtOnSlew").Text)
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ThePwmPanelShowsTheImageAndWritesEditsBack()
         Dim ee As New UserMemory59("")

@@ -6,16 +6,16 @@ Public Class WPFViewModelTests
 
     <Fact>
     Public Sub TapRowOf42frEditorEditsTheMemoryImage()
-        Dim ee As New UserMemory42fr("")
+        Dim ee As New UserMemory42fr("") With {.RegMode = UserMemory.RegulationMode.Speed}
         Dim row As New WPF_Controls.DiscreteDemand("Speed 2", ee, UserMemory.Tap.Speed2)
-        row.Demand = 25700
+        row.Demand = 1000
         row.OnSlew = 45.5
         Assert.Equal(100, ee.Demand(UserMemory.Tap.Speed2))
         Assert.Equal(UserMemory.Slew_Rate.slew_rate_45_5, ee.SlewOn(UserMemory.Tap.Speed2))
 
         ee.Demand(UserMemory.Tap.Speed2) = 51
         ee.SlewOff(UserMemory.Tap.Speed2) = UserMemory.Slew_Rate.slew_rate_163_8
-        Assert.Equal(13107, row.Demand)
+        Assert.Equal(510, row.Demand)
         Assert.Equal(163.8, row.OffSlew)
     End Sub
 

@@ -1640,7 +1640,7 @@ Partial Public Class UserMemory
         Tap_Vc = 30
         Three = 3
         Two = 2
-        motorstart = 31
+        motorstart = 0
     End Enum
 
     Public Enum TapSource
@@ -1648,7 +1648,7 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum TapState
-        ' An active tap is 0, as the X13 and Endura Pro screens test it; the SyMAX i56 fills as enabled the taps it writes as Active.
+        ' An active (Undefined) tap is 0, an unused tap 1 and an output tap 2, as the X13 and Endura Pro screens test them; the SyMAX i56 fills as enabled the taps it writes as Active.
         Activated = 0
         Active = 0
         ActiveTap = 0
@@ -1661,10 +1661,10 @@ Partial Public Class UserMemory
         MotorControl = 9
         Off = 10
         [On] = 11
-        Output = 12
+        Output = 2
         Output12VDCCtlTap = 13
-        Undefined = 14
-        Unused = 15
+        Undefined = 0
+        Unused = 1
         Used = 16
         disabled = 17
     End Enum

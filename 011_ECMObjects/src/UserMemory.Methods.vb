@@ -145,7 +145,7 @@ Partial Public Class UserMemory
                 Return 100
             Case UnitsType.OZ_FT, UnitsType.inOzFT, UnitsType.Torque, UnitsType.TorqueUnits, UnitsType.SpecifyTorque, UnitsType.ENGLISH, UnitsType.Imperial,
                  UnitsType.englishUnits, UnitsType.StandardOrEnglish, UnitsType.SAE, UnitsType.Eng_Units
-                Return If(IsAirflowMode(), AirflowDemandMax, GetFullOutputTorque())
+                Return If(IsAirflowMode(), AirflowDemandMax, If(RegMode = RegulationMode.Speed, GetMaxSpeed, GetFullOutputTorque()))
             Case UnitsType.TorqueInOzIn : Return GetFullOutputTorque() * 12
             Case UnitsType.Foot_lb : Return GetFullOutputTorque() / 16
             Case UnitsType.NewtonMeter, UnitsType.NewtonMeters, UnitsType.inNewton, UnitsType.METRIC, UnitsType.SI, UnitsType.metricUnits, UnitsType.Metric_Units
@@ -182,14 +182,15 @@ Partial Public Class UserMemory
         Return ConvertDemand(value, fromUnits, toUnits)
     End Function
 
-    ''' <summary>Internal demand of a demand byte (0..255).</summary>
+    ''' <summary>Demand of a demand byte (0..255) in engineering units (rpm, torque or airflow, as the regulation mode).</summary>
     Public Function ProperDemand(demandByte As Double) As Double
-        Return Math.Round(demandByte * FullScale / 255)
+        Return demandByte * UnitsAtFullScale(UnitsType.Eng_Units) / 255
     End Function
 
-    ''' <summary>Demand byte of an internal demand; limited to 1..255 unless zero is allowed.</summary>
+    ''' <summary>Demand byte of a demand in engineering units; limited to 1..255 unless zero is allowed.</summary>
     Public Function ProperDemandInByte(demand As Double, Optional allowZero As Boolean = True) As Byte
-        Dim b As Double = Math.Round(demand * 255 / FullScale)
+        Dim f As Double = UnitsAtFullScale(UnitsType.Eng_Units)
+        Dim b As Double = If(f = 0, 0, Math.Round(demand * 255 / f))
         Return CByte(Math.Max(If(allowZero, 0, 1), Math.Min(255, b)))
     End Function
 

@@ -580,13 +580,15 @@ Partial Public Class UserMemory
         End Set
     End Property
 
-    Public Property TapActive(Optional p1 As Object = Nothing, Optional p2 As Object = Nothing) As Global.ECM_Objects.UserMemory.TapState
+    ''' <summary>
+    ''' A tap is active up to the number of speeds, unused beyond it. The screens pass the number they show, which
+    ''' becomes the image's (Taps); none or 0, as the analyzers pass it or a screen with none chosen, reads the image's.
+    ''' </summary>
+    Public ReadOnly Property TapActive(tap As Object, Optional numtaps As Object = 0) As Global.ECM_Objects.UserMemory.TapState
         Get
-            Return CType(CInt(GetNumber("TapActive", p1, p2)), Global.ECM_Objects.UserMemory.TapState)
+            If CInt(numtaps) > 0 Then Taps = CInt(numtaps)
+            Return If(CInt(tap) <= Taps, Global.ECM_Objects.UserMemory.TapState.Active, Global.ECM_Objects.UserMemory.TapState.Unused)
         End Get
-        Set(value As Global.ECM_Objects.UserMemory.TapState)
-            SetNumber("TapActive", CInt(value), p1, p2)
-        End Set
     End Property
 
     Public Property Taps As Integer
@@ -1789,8 +1791,14 @@ End Class
 Partial Public Class UserMemoryCR59ICE
     Inherits UserMemory
 
+    ''' <summary>A new image offers the two modes its screen lists and regulates speed in rpm, as its demand fields (500 to 1800 rpm) are given.</summary>
     Public Sub New(firmware As String)
         MyBase.New(firmware)
+        Discrete_Mode_Allowed = True
+        PWM_Mode_Allowed = True
+        Constant_Speed_Mode = True
+        RegMode = RegulationMode.Speed
+        DemandUnits = UnitsType.Eng_Units
     End Sub
 
     Public Sub New()
