@@ -1,6 +1,7 @@
 Imports System.Windows.Forms
 Imports ECM_Toolbox
 Imports ZALVOLOR.MacroObjects
+Imports vbAccelerator.Components.ListBarControl
 
 ' The group/macro editor and the protocol builder in frmMain, as its File ▸ Group/Macro menu opens
 ' them, behind the licence checks.
@@ -11,15 +12,16 @@ Public Class MacroFormTests
         Return dir
     End Function
 
-    ''' <summary>frmMain shown with one group/macro licence flag, its motor types loaded and the macro folder set.</summary>
+    ''' <summary>frmMain shown with its group/macro features for one product, its motor types loaded and the macro folder set.</summary>
     Private Shared Function MainWithMacroFolder(ByVal dir As String) As frmMain
         For Each file As String In {"rptMacro.xml", Path.Combine("graphics", "Motor.png")}
             Dim target As String = Path.Combine(Application.StartupPath, file)
             If Not System.IO.File.Exists(target) Then System.IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), target)
         Next
-        MainFormTests.NewApp("AllowGroupAndMacroFunctions_3_0")
+        MainFormTests.NewApp("AllowGroupAndMacroFunctions", "AllowGroupAndMacroFunctions_3_0")
         ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = dir
         Dim f As frmMain = MainFormTests.NewMainForm()
+        MainFormTests.Run(f, "LoadFeatures")
         f.MotorTypeDictionary = New ECM_Objects.MotorProductTypes()
         f.MotorTypeDictionary.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MotorTypeList.xml"))
         f.Show()
@@ -61,7 +63,12 @@ Public Class MacroFormTests
             For Each file As String In Directory.GetFiles(dir)
                 System.IO.File.Delete(file)
             Next
-            MainFormTests.Run(f, "mnuFileGroupSave_Click", f, EventArgs.Empty)
+            ' The list bar's Save, as the editor's activation enables it (frmMain's constructor, which
+            ' joins its own events, is not run).
+            MainFormTests.Run(f, "frmMain_MdiChildActivate", f, EventArgs.Empty)
+            Assert.True(ProgramTests.Ctl(Of MenuItem)(f, "mnuFileGroupSave").Enabled)
+            Dim bar As ListBar = ProgramTests.Ctl(Of ListBar)(f, "vlbMainToolbar")
+            MainFormTests.Run(f, "vlbMainToolbar_ItemClicked", bar, New ItemClickedEventArgs(bar.Groups("Grps/Macs").Items("SaveGMFile"), MouseButtons.Left))
             Dim fm As New MacroFileManager With {.UserFilesPath = dir}
             Assert.Equal("Fan Start", CType(fm.GetGroups()(0).Items(0), GroupMacroName).Name)
             Dim m As Macro = fm.GetMacros(MacroFileManager.MacroTypeOptions.User)(0)
@@ -230,5 +237,34 @@ Public Class MacroFormTests
             ECM_ComPort_IO_Lib.CommManager.Close()
             server.Stop()
         End Try
+    End Sub
+    <Fact>
+    Public Sub TheWizardBuildsAMacroFromAnICM2File()
+        InstallProtocols()
+        Dim dir As String = Folder()
+        ' An ICM2 sheet in torque mode (F31 5) of a 1 HP motor (B26), 40 Oz-ft on tap A (D77), a 30 s slew (H90):
+        ' rows 1 to 6 and 32 to 38 are text lines, the other rows eight cells, each followed by a space.
+        Dim cells As New Dictionary(Of String, String) From {{"B26", "1"}, {"F31", "5"}, {"D77", "40"}, {"H90", "30"}}
+        Dim file As String = Path.Combine(dir, "Fan.ICM2")
+        System.IO.File.WriteAllLines(file, Enumerable.Range(1, 98).Select(Function(row) If(row <= 6 OrElse (row >= 32 AndAlso row <= 38), "",
+            String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & " ")))))
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim ok As Action(Of Form) = Sub(d) d.DialogResult = DialogResult.OK
+            MainFormJobTests.Answer(ok,
+                                    Sub(d)
+                                        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                        d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                                    End Sub,
+                                    ok, Sub(d) MainFormTests.Run(d, "cmdOk_Click", d, EventArgs.Empty), ok,
+                                    Sub(d)
+                                        ProgramTests.Ctl(Of TextBox)(d, "txtName").Text = "Fan"
+                                        MainFormTests.Run(d, "btnOk_Click", d, EventArgs.Empty)
+                                    End Sub, ok)
+            MainFormTests.Run(f, "mnuFileGroupGenerate_Click", f, EventArgs.Empty)
+            Dim editor As frmMacros = f.MdiChildren.OfType(Of frmMacros)().Single()
+            Dim made As Macro = ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").Items.Cast(Of Macro)().Single(Function(m) m.Name = "Fan")
+            Assert.Equal({"SetDirection", "SetCutbackSpeed", "SetCutbackSlope", "SetSlewRate", "SetTorque", "Start", "mdelay", "Stop"}, made.Commands.Cast(Of Command)().Select(Function(c) c.Name).ToArray())
+            Assert.Equal(40.0, Convert.ToDouble(made.Commands(4).Arguments(0).Value))
+        End Using
     End Sub
 End Class

@@ -1,4 +1,4 @@
-Imports vbAccelerator.Components
+﻿Imports vbAccelerator.Components
 Imports ECM_Objects
 
 Partial Public Class frmMain
@@ -48,6 +48,10 @@ Partial Public Class frmMain
                 New ListBarControl.VSNetListBarItem("Save As", 8, "", "", "SaveAPPgmAs"), _
                 New ListBarControl.VSNetListBarItem("Copy Application", 9, "", "", "CopyAPApp"), _
                 New ListBarControl.VSNetListBarItem("Delete Application", 10, "", "", "DeleteAPApp"), _
+                New ListBarControl.VSNetListBarItem("Import an ECM 2.3 Motor Program", 5, "", "", "Import2P3"), _
+                New ListBarControl.VSNetListBarItem("Batch Import ECM 2.3 Motor Programs", 5, "", "", "BatchImport2P3"), _
+                New ListBarControl.VSNetListBarItem("Batch Import endura Pro Motor Programs", 5, "", "", "BatchImportX13"), _
+                New ListBarControl.VSNetListBarItem("Save Legacy ECM 2.3 Motor Program", 8, "", "", "SaveAPPgmLegacy"), _
                 New ListBarControl.VSNetListBarItem("Mail Application File to ECM Eng. Team", 3, "", "", "MailAPApp"), _
                 New ListBarControl.VSNetListBarItem("Read From Motor", 12, "", "", "ReadAPMotor"), _
                 New ListBarControl.VSNetListBarItem("Write To Motor", 12, "", "", "WriteAPMotor"))
@@ -57,8 +61,10 @@ Partial Public Class frmMain
         If App.AllowGroupAndMacroFunctions Then
             AddToolbarGroup("Grps/Macs", _
                 New ListBarControl.VSNetListBarItem("Open Editor and Performance Monitor", 1, "", "", "OpenGMEditor"), _
+                New ListBarControl.VSNetListBarItem("Save", 2, "", "", "SaveGMFile"), _
                 New ListBarControl.VSNetListBarItem("Generate Macro from ECM 2.3 Motor Program", 4, "", "", "GenerateGMFile"), _
-                New ListBarControl.VSNetListBarItem("Mail File(s) to ECM Eng. Team", 3, "", "", "MailGMApp"))
+                New ListBarControl.VSNetListBarItem("Mail File(s) to ECM Eng. Team", 3, "", "", "MailGMApp"), _
+                New ListBarControl.VSNetListBarItem("Protocol Builder", 1, "", "", "BuildGMProtocol"))
             mnuFileGroup.Visible = True
         End If
 
