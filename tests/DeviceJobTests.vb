@@ -164,6 +164,31 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub TheMyZoneControllersGraphShowsTheMotorsSpeed()
+        MacroFormTests.InstallProtocols()
+        MainFormTests.NewApp("AllowEVRALIXSpaFunctions")
+        Using f As frmMain = MainFormTests.NewMainForm()
+            f.Show()
+            MainFormTests.Run(f, "mnuToolsControlEVRALIXSpa_Click", f, EventArgs.Empty)
+            Dim ctl As frmMotorControlSPA = f.MdiChildren.OfType(Of frmMotorControlSPA)().Single()
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtAvailableMotors").Text = "1"
+            MainFormTests.Run(ctl, "btnRefresh_Click", ctl, EventArgs.Empty)
+            ProgramTests.Ctl(Of ComboBox)(ctl, "cboMotorControl").SelectedIndex = 1
+            Dim graph As ZALVOLOR.Graphing.MotorPerformanceGraph = ProgramTests.Ctl(Of ZALVOLOR.Graphing.MotorPerformanceGraph)(ctl, "mtrperfgraph")
+            graph.Graph.Running = True
+            ProgramTests.Ctl(Of ComboBox)(ctl, "cboProfiles").SelectedItem = "Steady Flow"
+            Dim until As Date = Now.AddSeconds(10)
+            While Not (graph.GraphLineSpeed.Value > 0 AndAlso graph.GraphLineTorque.Value > 0) AndAlso Now < until
+                Application.DoEvents()
+            End While
+            ' The polls of motor 1 reach its graph (the speed is rolled up from the motor's half-speed reading).
+            Assert.True(graph.GraphLineSpeed.Value > 0)
+            Assert.Equal(CSng(m_Device.TorquePercent()), graph.GraphLineTorque.Value)
+            MainFormTests.Run(ctl, "btnStopAllMotors_Click", ctl, EventArgs.Empty)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheDevelopmentUnitIsOfferedTheLicensedProducts()
         MainFormTests.NewApp("AllowVirtualDevelopmentFunctions_142R", "AllowVirtualDevelopmentFunctions_X13")
         Globals.dicCustomerLicense.Clear()

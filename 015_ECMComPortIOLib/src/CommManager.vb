@@ -618,7 +618,7 @@ Partial Public Class CommManager
             If found.Count >= count Then Exit For
             For attempt As Integer = 1 To Math.Max(1, tries)
                 If Version(V2, CByte(address)) <> 0 Then
-                    found.Add(New Motor With {.Address = CByte(address)})
+                    found.Add(New Motor With {.Address = CShort(address)})
                     Exit For
                 End If
             Next

@@ -42,9 +42,9 @@ Public Class Protocol_V2
 
 End Class
 
-''' <summary>A motor found on the bus.</summary>
+''' <summary>A motor found on the bus; its address is an Int16, as the MyZone controller looks motors up by it.</summary>
 Public Class Motor
-    Public Property Address As Byte
+    Public Property Address As Short
 End Class
 
 Public Class MotorCollection
