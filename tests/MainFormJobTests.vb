@@ -34,8 +34,8 @@ Public Class MainFormJobTests
         Return app
     End Function
 
-    ''' <summary>Answers the modal dialogs as they come, one step each, from a WinForms timer.</summary>
-    Friend Shared Sub Answer(ByVal ParamArray steps() As Action(Of Form))
+    ''' <summary>Answers the modal dialogs as they come, one step each, from a WinForms timer (returned, so that steps left unused can be stopped).</summary>
+    Friend Shared Function Answer(ByVal ParamArray steps() As Action(Of Form)) As Timer
         Dim t As New Timer With {.Interval = 200}
         Dim done As New List(Of Form)
         AddHandler t.Tick, Sub()
@@ -46,7 +46,8 @@ Public Class MainFormJobTests
                                If done.Count = steps.Length Then t.Stop()
                            End Sub
         t.Start()
-    End Sub
+        Return t
+    End Function
 
     Private Shared Function Reply(ByVal result As DialogResult) As Action(Of Form)
         Return Sub(dlg) dlg.DialogResult = result
