@@ -1,10 +1,12 @@
 Imports System.ComponentModel
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports ECM_Toolbox
 Imports ECMToolbox.Tests.MainFormTests
 Imports ECMToolbox.Tests.ProgramTests
 
 ' The airflow characterization session as frmMain opens it (File ▸ Airflow), behind the licence checks.
+<Collection("EcmDevice")>
 Public Class AirflowFormTests
     ''' <summary>The main window shown with the airflow licence flags, and a new session opened by File ▸ Airflow ▸ New.</summary>
     Private Shared Function NewSession(ByVal name As String) As frmMain
@@ -84,6 +86,47 @@ Public Class AirflowFormTests
                     Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
                 End Sub)
             Assert.Contains("Blower 9", text)
+        End Using
+    End Sub
+
+    ''' <summary>A DEC Star session's motor started against the device stand-in: the chosen slope and, in the pre-airflow step, a torque demand.</summary>
+    <Fact>
+    Public Sub TheMotorStartsAtTheChosenSlopeWithATorqueDemand()
+        Dim dev As New EcmDevice.Device()
+        dev.PutWord(EcmDevice.Device.ProductTypeOffset, ECM_Objects.UserMemory.ProductTypes.DECStar)
+        Dim srv As New EcmDevice.Server(dev)
+        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & srv.Start(0)
+        Try
+            Using f As frmMain = NewSession("Blower 10")
+                Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+                Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "DEC Star"
+                Ctl(Of ComboBox)(af, "cboCutbackSlope").SelectedIndex = 5 ' 0.30%
+                af.Session.CurrentSessionStep.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.TorquePercent = 50})
+                Run(af, "UpdateUI")
+                Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
+                Dim state As Func(Of String, Object) = Function(field) GetType(EcmDevice.Device).GetField(field, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dev)
+                Assert.Equal("T"c, state("m_Mode"))
+                Assert.Equal(CByte(ECM_ComPort_IO_Lib.UserVariable.PercentCutBackSlope._CutBackSlope_004_003ms1), state("m_Slope"))
+                Assert.NotNull(Ctl(Of PictureBox)(af, "PictureBox1").Image)
+                Run(af, "StopMotor")
+            End Using
+        Finally
+            ECM_ComPort_IO_Lib.CommManager.Close()
+            srv.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnAirflowKeepsItsValueThroughTheGridAndBack()
+        Using f As frmMain = NewSession("Blower 11")
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            af.Session.CurrentSessionStep.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.ActualAirflow = 484, .ObjectiveAirflow = 484, .Speed = 900})
+            For i As Integer = 1 To 2
+                Run(af, "UpdateUI")
+                Run(af, "SaveDataToObjModel")
+            Next
+            Assert.Equal(484, af.Session.CurrentSessionStep.OriginalPoints(0).ActualAirflow, 6)
+            Assert.Equal(484, af.Session.CurrentSessionStep.OriginalPoints(0).ObjectiveAirflow, 6)
         End Using
     End Sub
 End Class

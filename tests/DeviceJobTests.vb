@@ -20,7 +20,7 @@ Public Class DeviceJobTests
     End Sub
 
     ''' <summary>Runs the job, answering OK to each modal dialog; returns the message boxes' texts.</summary>
-    Private Shared Function Answering(ByVal job As Action) As List(Of String)
+    Friend Shared Function Answering(ByVal job As Action) As List(Of String)
         Dim messages As New List(Of String)
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()

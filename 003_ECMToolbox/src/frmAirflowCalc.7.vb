@@ -179,7 +179,7 @@ Partial Public Class frmAirflowCalc
                         Try
                             ' ''Attempt to pass the data
                             sngRef = Double.Parse(grdECMData(i, 4))
-                            ' Torque is always stored in N·m, whatever unit the grid shows.
+                            ' Torque is always stored as a percent of maximum, whatever unit the grid shows.
                             sngTq = _tqUnitConverter.Convert(sngRef, TorqueUnits, UnitConverter.UnitOfMeasure.N_m)
                         Catch ex As Exception
                             ' ''Log the error
@@ -212,7 +212,7 @@ Partial Public Class frmAirflowCalc
                         Try
                             ' ''Attempt to pass the data
                             sngRef = Double.Parse(grdECMData(i, 5))
-                            ' Airflows are always stored in L/s, whatever unit the grid shows.
+                            ' Airflows are always stored in CFM, whatever unit the grid shows.
                             sngTtlAF = _afUnitConverter.Convert(sngRef, AirflowUnits, UnitConverter.UnitOfMeasure.L_s)
                         Catch ex As Exception
                             ' ''Log the error

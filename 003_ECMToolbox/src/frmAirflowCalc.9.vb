@@ -271,12 +271,7 @@ Partial Public Class frmAirflowCalc
                     lblMotorType.Text = "ThinkTank 2.5"
                 Else
                     If MotorController.MotorProductType <> ProductTypes.UnknownProductType Then
-                        lblMotorType.Text = Globals.MainForm.MotorTypeDictionary(MotorController.MotorProductType).Name
-                        If Not My.Computer.FileSystem.FileExists(Application.StartupPath + "\graphics\" + Globals.MainForm.MotorTypeDictionary(MotorController.MotorProductType).ImageName) Then
-                            PictureBox1.Image = System.Drawing.Image.FromFile(Application.StartupPath + "\" + Globals.MainForm.MotorTypeDictionary(MotorController.MotorProductType).ImageName)
-                        Else
-                            PictureBox1.Image = System.Drawing.Image.FromFile(Application.StartupPath + "\graphics\" + Globals.MainForm.MotorTypeDictionary(MotorController.MotorProductType).ImageName)
-                        End If
+                        UpdateImage(MotorController.MotorProductType)
                     Else
                         lblMotorType.Text = String.Empty
                         PictureBox1.Image = Nothing

@@ -219,7 +219,7 @@ Partial Public Class UnitConverter
     End Enum
 
     Public Enum TorqueUnit
-        PercentMaxValue = 0
+        PercentMaxValue = 8
     End Enum
 
     Public Enum UnitOfMeasure
@@ -1800,54 +1800,54 @@ Namespace ZALVOLOR.Airflow
     Partial Public Class SessionInfo
         Public Enum CutbackSlopeOptions
             L = 0
-            c00_to_the_hundredth = 1
-            c01_to_the_hundredth = 2
-            c02_to_the_hundredth = 3
-            c03_to_the_tenth = 4
-            c04_to_the_hundredth = 5
-            c05_to_the_hundredth = 6
-            c06_to_the_hundredth = 7
-            c07_to_the_tenth = 8
-            c08_to_the_hundredth = 9
+            c00_to_the_hundredth = 0
+            c01_to_the_hundredth = 1
+            c02_to_the_hundredth = 2
+            c03_to_the_tenth = 3
+            c04_to_the_hundredth = 4
+            c05_to_the_hundredth = 5
+            c06_to_the_hundredth = 6
+            c07_to_the_tenth = 7
+            c08_to_the_hundredth = 8
             c10_to_the_hundredth = 10
             c11_to_the_tenth = 11
             c12_to_the_tenth = 12
-            c18_to_the_hundredth = 13
-            c20_to_the_hundredth = 14
-            c21_to_the_hundredth = 15
-            c22_to_the_hundredth = 16
-            d05_to_the_tenth = 17
-            d100_to_the_hundredth = 18
-            d13_to_the_hundredth = 19
-            d14_to_the_hundredth = 20
-            d15_to_the_hundredth = 21
-            d16_to_the_hundredth = 22
-            d17_to_the_hundredth = 23
-            d19_to_the_hundredth = 24
-            Slope_128ms1 = 25
-            Slope_12ms1 = 26
-            Slope_16ms1 = 27
-            Slope_20ms1 = 28
-            Slope_250ms1 = 29
-            Slope_256ms1 = 30
-            Slope_2ms1 = 31
-            Slope_30ms1 = 32
-            Slope_31ms1 = 33
-            Slope_32ms1 = 34
-            Slope_35ms1 = 35
-            Slope_3ms1 = 36
-            Slope_44ms1 = 37
-            Slope_4ms1 = 38
-            Slope_5ms1 = 39
-            Slope_60ms1 = 40
-            Slope_64ms1 = 41
-            Slope_6ms1 = 42
-            Slope_73ms1 = 43
-            Slope_7ms1 = 44
-            Slope_8ms1 = 45
-            Slope_93ms1 = 46
-            Slope_94ms1 = 47
-            Slope_95ms1 = 48
+            c18_to_the_hundredth = 18
+            c20_to_the_hundredth = 20
+            c21_to_the_hundredth = 21
+            c22_to_the_hundredth = 22
+            d05_to_the_tenth = 9
+            d100_to_the_hundredth = 23
+            d13_to_the_hundredth = 13
+            d14_to_the_hundredth = 14
+            d15_to_the_hundredth = 15
+            d16_to_the_hundredth = 16
+            d17_to_the_hundredth = 17
+            d19_to_the_hundredth = 19
+            Slope_128ms1 = 9
+            Slope_12ms1 = 19
+            Slope_16ms1 = 0
+            Slope_20ms1 = 12
+            Slope_250ms1 = 11
+            Slope_256ms1 = 10
+            Slope_2ms1 = 4
+            Slope_30ms1 = 14
+            Slope_31ms1 = 15
+            Slope_32ms1 = 1
+            Slope_35ms1 = 13
+            Slope_3ms1 = 5
+            Slope_44ms1 = 16
+            Slope_4ms1 = 3
+            Slope_5ms1 = 17
+            Slope_60ms1 = 18
+            Slope_64ms1 = 2
+            Slope_6ms1 = 6
+            Slope_73ms1 = 20
+            Slope_7ms1 = 7
+            Slope_8ms1 = 8
+            Slope_93ms1 = 22
+            Slope_94ms1 = 21
+            Slope_95ms1 = 23
         End Enum
 
         Public Enum DirectionOfRotationOptions
@@ -1906,11 +1906,11 @@ Namespace ZALVOLOR.Airflow
             Torque_Setpoint = 0
             Airflow = 1
             AirflowMode = 1
-            CFM = 1
+            CFM = 0
             CCFM = 1
             CFM_RPM = 2
-            PreAirflowMode = 3
-            MotorAdjustmentMode = 4
+            PreAirflowMode = 0
+            MotorAdjustmentMode = 0
             Map = 5
         End Enum
 

@@ -138,15 +138,15 @@ Public Class UnitConverter
     ''' <summary>Size of one unit in the base unit (CFM for airflow, N·m for torque); percent units scale by MaxValue.</summary>
     Private Function Factor(u As UnitOfMeasure) As Double
         Select Case u
-            Case UnitOfMeasure.CFM, UnitOfMeasure.ActualAirflow, UnitOfMeasure.ft3_per_min : Return 1
+            Case UnitOfMeasure.CFM, UnitOfMeasure.ActualAirflow, UnitOfMeasure.ft3_per_min, UnitOfMeasure.L_s : Return 1
             Case UnitOfMeasure.cmm : Return 35.3147
-            Case UnitOfMeasure.L_s, UnitOfMeasure.lps : Return 2.11888
+            Case UnitOfMeasure.lps : Return 2.11888
             Case UnitOfMeasure.lpm : Return 0.0353147
-            Case UnitOfMeasure.N_m, UnitOfMeasure.NewtonMeters, UnitOfMeasure.RefTorque : Return 1
+            Case UnitOfMeasure.NewtonMeters, UnitOfMeasure.RefTorque : Return 1
             Case UnitOfMeasure.lbft, UnitOfMeasure.ftlb : Return 1.35582
             Case UnitOfMeasure.OZF_IN, UnitOfMeasure.ozIn : Return 0.00706155
             Case UnitOfMeasure.oz_ft : Return 0.0847386
-            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct : Return MaxValue * Factor(RefUnits) / 100
+            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct, UnitOfMeasure.N_m : Return MaxValue * Factor(RefUnits) / 100
             Case Else : Return 1
         End Select
     End Function
@@ -159,15 +159,15 @@ Public Class UnitConverter
 
     Public Shared Function UnitString(u As UnitOfMeasure) As String
         Select Case u
-            Case UnitOfMeasure.CFM, UnitOfMeasure.ActualAirflow, UnitOfMeasure.ft3_per_min : Return "CFM"
+            Case UnitOfMeasure.CFM, UnitOfMeasure.ActualAirflow, UnitOfMeasure.ft3_per_min, UnitOfMeasure.L_s : Return "CFM"
             Case UnitOfMeasure.cmm : Return "m³/min"
-            Case UnitOfMeasure.L_s, UnitOfMeasure.lps : Return "L/s"
+            Case UnitOfMeasure.lps : Return "L/s"
             Case UnitOfMeasure.lpm : Return "L/min"
-            Case UnitOfMeasure.N_m, UnitOfMeasure.NewtonMeters, UnitOfMeasure.RefTorque : Return "N·m"
+            Case UnitOfMeasure.NewtonMeters, UnitOfMeasure.RefTorque : Return "N·m"
             Case UnitOfMeasure.lbft, UnitOfMeasure.ftlb : Return "lb·ft"
             Case UnitOfMeasure.OZF_IN, UnitOfMeasure.ozIn : Return "oz·in"
             Case UnitOfMeasure.oz_ft : Return "oz·ft"
-            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct : Return "%"
+            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct, UnitOfMeasure.N_m : Return "%"
             Case UnitOfMeasure.InchesWC : Return "in. WC"
             Case Else : Return u.ToString()
         End Select

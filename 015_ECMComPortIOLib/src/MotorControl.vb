@@ -98,6 +98,7 @@ Public Class MotorControl
 
     ''' <summary>Four constants as the V2 blower-constant packet carries them: (A1-1)·255, A2·255, log2(1/A3)/2·4096 (high, low), A4·255/2.</summary>
     Public Function SetBlowerConstants(ByVal a1 As Single, ByVal a2 As Single, ByVal a3 As Single, ByVal a4 As Single) As Boolean
+        If a3 <= 0 Then Return False ' log2(1/A3) has no value to send
         Dim k3 As Integer = CInt(Int(Math.Log(1 / a3) / Math.Log(2) / 2 * 4096))
         Return Send(Protocol_V2.t_commands.CMD_SET_BLOWER_CONSTANTS, ToByte((a1 - 1) * 255 + 0.5), ToByte(a2 * 255 + 0.5),
                     CByte((k3 >> 8) And 255), CByte(k3 And 255), ToByte(a4 * 255 / 2 + 0.5))
