@@ -99,6 +99,8 @@ Public Class AirflowFormTests
         Try
             Using f As frmMain = NewSession("Blower 10")
                 Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+                Dim log As ComPortLogControl.ComPortLogControl = Ctl(Of ComPortLogControl.ComPortLogControl)(Globals.IOLog, "txtLog")
+                Globals.App.LogControl = log
                 Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "DEC Star"
                 Ctl(Of ComboBox)(af, "cboCutbackSlope").SelectedIndex = 5 ' 0.30%
                 af.Session.CurrentSessionStep.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.TorquePercent = 50})
@@ -106,7 +108,8 @@ Public Class AirflowFormTests
                 Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
                 Dim state As Func(Of String, Object) = Function(field) GetType(EcmDevice.Device).GetField(field, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dev)
                 Assert.Equal("T"c, state("m_Mode"))
-                Assert.Equal(CByte(ECM_ComPort_IO_Lib.UserVariable.PercentCutBackSlope._CutBackSlope_004_003ms1), state("m_Slope"))
+                ' The V2 cutback-slope frame (command 50h, one byte) carries the slope chosen.
+                Assert.Contains("Sent: 61 09 02 00 50 " & CInt(ECM_ComPort_IO_Lib.UserVariable.PercentCutBackSlope._CutBackSlope_004_003ms1).ToString("X2"), log.Text)
                 Assert.NotNull(Ctl(Of PictureBox)(af, "PictureBox1").Image)
                 Run(af, "StopMotor")
             End Using
