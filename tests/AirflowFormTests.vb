@@ -10,6 +10,7 @@ Public Class AirflowFormTests
     Private Shared Function NewSession(ByVal name As String) As frmMain
         NewApp("AllowAirflowFunctions", "AllowAirflowFunctions_DEC_Star")
         Dim f As frmMain = NewMainForm()
+        f.Size = New Drawing.Size(1600, 1200)
         ' The report definition and the motor image are read beside the program (the test host's folder).
         For Each file As String In {"rptSession.xml", Path.Combine("graphics", "Motor.png")}
             IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), Path.Combine(Application.StartupPath, file), True)
@@ -62,6 +63,26 @@ Public Class AirflowFormTests
             txt.Text = "1200"
             Run(af, "txtMaxAirflow_Validating", txt, e)
             Assert.False(e.Cancel)
+            Assert.Equal("", Ctl(Of ErrorProvider)(af, "ErrorProvider1").GetError(txt))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheGridShowsATypedPoint()
+        Using f As frmMain = NewSession("Blower 10")
+            Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(CType(f.ActiveMdiChild, frmAirflowCalc), "grdECMData")
+            grid(1, 7) = "1000"
+            Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(7, 1, False)
+            Using bmp As New Drawing.Bitmap(grid.Width, grid.Height)
+                grid.DrawToBitmap(bmp, New Drawing.Rectangle(Drawing.Point.Empty, grid.Size))
+                Dim ink As Integer = 0
+                For x As Integer = cell.Left + 2 To cell.Right - 2
+                    For y As Integer = cell.Top + 2 To cell.Bottom - 2
+                        If bmp.GetPixel(x, y).GetBrightness() < 0.5 Then ink += 1
+                    Next
+                Next
+                Assert.True(ink > 10, "no text drawn in the speed cell")
+            End Using
         End Using
     End Sub
 

@@ -648,6 +648,8 @@ Partial Public Class frmAirflowCalc
             e.Cancel = True
             txtMaxAirflow.Select(0, txtMaxAirflow.Text.Length)
             ErrorProvider1.SetError(txtMaxAirflow, "The Max Airflow value is invalid.  Please provide a valid value.")
+        Else
+            ErrorProvider1.SetError(txtMaxAirflow, "")
         End If
     End Sub
 

@@ -589,6 +589,21 @@ Public Class C1FlexGrid
         If _redraw Then MyBase.OnPaint(e)
     End Sub
 
+    ' Mono's view draws no text in a cell lower than a line of its font and some (17 px rows here): the text is drawn
+    ' here, in the cell's colours and alignment, clipped to the cell as a flex grid draws it.
+    Protected Overrides Sub OnCellPainting(ByVal e As DataGridViewCellPaintingEventArgs)
+        MyBase.OnCellPainting(e)
+        If e.Handled OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse (e.PaintParts And DataGridViewPaintParts.ContentForeground) = 0 Then Return
+        e.Paint(e.ClipBounds, e.PaintParts And Not DataGridViewPaintParts.ContentForeground)
+        Dim a As Integer = CInt(e.CellStyle.Alignment)
+        Dim flags As TextFormatFlags = TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix Or
+            If((a And &H222) <> 0, TextFormatFlags.HorizontalCenter, If((a And &H444) <> 0, TextFormatFlags.Right, TextFormatFlags.Left)) Or
+            If((a And &H7) <> 0, TextFormatFlags.Top, If((a And &H700) <> 0, TextFormatFlags.Bottom, TextFormatFlags.VerticalCenter))
+        Dim selected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0
+        TextRenderer.DrawText(e.Graphics, CStr(e.FormattedValue), e.CellStyle.Font, e.CellBounds, If(selected, e.CellStyle.SelectionForeColor, e.CellStyle.ForeColor), flags)
+        e.Handled = True
+    End Sub
+
     ' ---- list editor for cells with a ComboList ("a|b|c"; a leading "|" lets free text in) ----
 
     Protected Overrides Sub OnCellClick(ByVal e As DataGridViewCellEventArgs)
