@@ -7,7 +7,7 @@ Imports ECMToolbox.Tests.ProgramTests
 ' The airflow characterization session as frmMain opens it (File ▸ Airflow), behind the licence checks.
 Public Class AirflowFormTests
     ''' <summary>The main window shown with the airflow licence flags, and a new session opened by File ▸ Airflow ▸ New.</summary>
-    Private Shared Function NewSession(ByVal name As String) As frmMain
+    Friend Shared Function NewSession(ByVal name As String) As frmMain
         NewApp("AllowAirflowFunctions", "AllowAirflowFunctions_DEC_Star")
         Dim f As frmMain = NewMainForm()
         f.Size = New Drawing.Size(1600, 1200)

@@ -51,4 +51,23 @@ Public Class HelpTests
             Assert.Contains("Name of the session", shown.Text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ASessionFieldShowsTheStandardHelpWhereTheSettingPoints()
+        Dim dir As String = TempFolder()
+        Dim help As New HelpStandardCollection
+        help.Add(New HelpStandard With {.HelpID = "SessionNameControl", .HelpText = Rtf("Name of the blower's session")})
+        Call New HelpFileManager().SaveStandardHelp(help, dir)
+        ECM_Toolbox.My.MySettings.Default.AIRFLOW_STANDARD_HELP_DATA_FILE_PATH = dir
+        Using f As ECM_Toolbox.frmMain = AirflowFormTests.NewSession("Blower 11")
+            ECM_Toolbox.Globals.Settings.AIRFLOW_STANDARD_HELP_DATA_FILE_PATH = ""
+            Dim af As Form = f.ActiveMdiChild
+            ' The session tab, then its name field, as the user clicks them.
+            ProgramTests.Ctl(Of TabControl)(af, "tabSession").SelectedTab = ProgramTests.Ctl(Of TabPage)(af, "SessionInfo")
+            ProgramTests.Ctl(Of TextBox)(af, "txtName").Focus()
+            Application.DoEvents()
+            Dim shown As RichTextBox = ConfigurationTests.Find(Of RichTextBox)(ProgramTests.Ctl(Of HelpViewer)(af, "HelpViewer1"), "rtfHelp")
+            Assert.Contains("Name of the blower's session", shown.Text)
+        End Using
+    End Sub
 End Class

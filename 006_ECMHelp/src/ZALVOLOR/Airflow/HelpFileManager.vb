@@ -60,7 +60,7 @@ Namespace ZALVOLOR.Airflow
 
         End Sub
 
-        Public Function LoadStandardHelp() As HelpStandardCollection
+        Public Function LoadStandardHelp(ByVal filePath As String) As HelpStandardCollection
 
             Dim oSer As New XmlSerializer(GetType(HelpStandardCollection))
             Try
@@ -70,6 +70,8 @@ Namespace ZALVOLOR.Airflow
                 ' A copy in the documents folder takes precedence over the one beside the
                 ' executable.
                 If System.IO.File.Exists(System.IO.Path.Combine(Globals.DocumentPath, standardHelpFilename)) Then BinderPath = Globals.DocumentPath
+                ' A path given (where the standard help is saved) is read first of all.
+                If Trim(filePath) <> "" Then BinderPath = filePath
 
                 Dim oFile As New System.IO.FileStream(System.IO.Path.Combine(BinderPath, standardHelpFilename), System.IO.FileMode.Open)
                 oFile.Position = 0

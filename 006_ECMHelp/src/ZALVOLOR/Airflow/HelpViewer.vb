@@ -359,8 +359,10 @@ Public Property CustomHelpPath() As String
     Private Sub HelpViewer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Both collections are filled only here. LoadHelpText and the editors loop over them, so
         ' they need Load to have run first.
-        helpTextStandard = helpFM.LoadStandardHelp()
+        helpTextStandard = helpFM.LoadStandardHelp(StandardHelpPath)
         helpTextCustom = helpFM.LoadCustomHelp(CustomHelpPath)
+        ' Mono's hidden RichTextBox gives no selected RTF until it has a handle, and LoadHelpText copies through it.
+        Dim copyHandle As IntPtr = rtfCopy.Handle
     End Sub
 End Class
 End Namespace
