@@ -87,8 +87,13 @@ Public Class AirflowFormTests
     End Sub
 
     <Fact>
-    Public Sub ASessionPrintsWithItsName()
+    Public Sub ASessionPrintsWithItsPoints()
         Using f As frmMain = NewSession("Blower 9")
+            ' A captured point (speed 1234 rpm, 567 W) as the capture leaves it in the grid and the session.
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(af, "grdECMData")
+            grid(1, 3) = "0.3" : grid(1, 4) = "50" : grid(1, 7) = "1234" : grid(1, 8) = "567"
+            Run(af, "SaveDataToObjModel")
             Dim text As String = PrintingTests.PrintedText(
                 Sub()
                     Dim t As New Timer With {.Interval = 200}
@@ -105,6 +110,9 @@ Public Class AirflowFormTests
                     Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
                 End Sub)
             Assert.Contains("Blower 9", text)
+            For Each printed As String In {"Static", "Speed", "Watts", "1234", "567"}
+                Assert.Contains(printed, text)
+            Next
         End Using
     End Sub
 End Class

@@ -48,13 +48,15 @@ Public Class PrintingTests
     End Sub
 
     <Fact>
-    Public Sub AGraphPrintsWithItsTitle()
+    Public Sub AGraphPrintsWithItsTitleAndLegend()
         Using graph As New AirflowGraph With {.Title = "Blower 42 Characterization", .Size = New Drawing.Size(600, 400)}
+            graph.Legends.Add(New Legend(Point.StyleOptions.CirclePoint, "Actual Data Points"))
             Dim text As String = PrintedText(Sub()
                                                  MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
                                                  graph.PrintDocument(False)
                                              End Sub)
             Assert.Contains("Blower 42 Characterization", text)
+            Assert.Contains("Actual Data Points", text)
         End Using
     End Sub
 End Class

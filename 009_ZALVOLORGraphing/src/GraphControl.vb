@@ -1585,8 +1585,12 @@ Partial Public Class GraphControl
     ''' always prints as a single page.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs)
-        DrawGraph(e.Graphics, e.MarginBounds, Me.m_printLegend, Me.m_printDateTime, Me.m_printingNotes)
-        e.Graphics.DrawRectangle(Pens.Black, e.MarginBounds)
+        ' Drawn in points: Mono places printed text as if 1/100 inch were a point, so text right of 7.9 in or below
+        ' 6.1 in (the legend) fell off the page.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim bounds As New Rectangle(CInt(e.MarginBounds.X * 0.72), CInt(e.MarginBounds.Y * 0.72), CInt(e.MarginBounds.Width * 0.72), CInt(e.MarginBounds.Height * 0.72))
+        DrawGraph(e.Graphics, bounds, Me.m_printLegend, Me.m_printDateTime, Me.m_printingNotes)
+        e.Graphics.DrawRectangle(Pens.Black, bounds)
         e.HasMorePages = False
     End Sub
 
