@@ -9,9 +9,10 @@ Imports ECMToolbox.Tests.ProgramTests
 <Collection("EcmDevice")>
 Public Class AirflowFormTests
     ''' <summary>The main window shown with the airflow licence flags, and a new session opened by File ▸ Airflow ▸ New.</summary>
-    Private Shared Function NewSession(ByVal name As String) As frmMain
+    Friend Shared Function NewSession(ByVal name As String) As frmMain
         NewApp("AllowAirflowFunctions", "AllowAirflowFunctions_DEC_Star")
         Dim f As frmMain = NewMainForm()
+        f.Size = New Drawing.Size(1600, 1200)
         ' The report definition and the motor image are read beside the program (the test host's folder).
         For Each file As String In {"rptSession.xml", Path.Combine("graphics", "Motor.png")}
             IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), Path.Combine(Application.StartupPath, file), True)
@@ -64,12 +65,37 @@ Public Class AirflowFormTests
             txt.Text = "1200"
             Run(af, "txtMaxAirflow_Validating", txt, e)
             Assert.False(e.Cancel)
+            Assert.Equal("", Ctl(Of ErrorProvider)(af, "ErrorProvider1").GetError(txt))
         End Using
     End Sub
 
     <Fact>
-    Public Sub ASessionPrintsWithItsName()
+    Public Sub TheGridShowsATypedPoint()
+        Using f As frmMain = NewSession("Blower 10")
+            Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(CType(f.ActiveMdiChild, frmAirflowCalc), "grdECMData")
+            grid(1, 7) = "1000"
+            Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(7, 1, False)
+            Using bmp As New Drawing.Bitmap(grid.Width, grid.Height)
+                grid.DrawToBitmap(bmp, New Drawing.Rectangle(Drawing.Point.Empty, grid.Size))
+                Dim ink As Integer = 0
+                For x As Integer = cell.Left + 2 To cell.Right - 2
+                    For y As Integer = cell.Top + 2 To cell.Bottom - 2
+                        If bmp.GetPixel(x, y).GetBrightness() < 0.5 Then ink += 1
+                    Next
+                Next
+                Assert.True(ink > 10, "no text drawn in the speed cell")
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASessionPrintsWithItsPoints()
         Using f As frmMain = NewSession("Blower 9")
+            ' A captured point (speed 1234 rpm, 567 W) as the capture leaves it in the grid and the session.
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(af, "grdECMData")
+            grid(1, 3) = "0.3" : grid(1, 4) = "50" : grid(1, 7) = "1234" : grid(1, 8) = "567"
+            Run(af, "SaveDataToObjModel")
             Dim text As String = PrintingTests.PrintedText(
                 Sub()
                     Dim t As New Timer With {.Interval = 200}
@@ -86,6 +112,9 @@ Public Class AirflowFormTests
                     Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
                 End Sub)
             Assert.Contains("Blower 9", text)
+            For Each printed As String In {"Static", "Speed", "Watts", "1234", "567"}
+                Assert.Contains(printed, text)
+            Next
         End Using
     End Sub
 
