@@ -9,8 +9,8 @@ Imports ECMToolbox.Tests.ProgramTests
 <Collection("EcmDevice")>
 Public Class AirflowFormTests
     ''' <summary>The main window shown with the airflow licence flags, and a new session opened by File ▸ Airflow ▸ New.</summary>
-    Private Shared Function NewSession(ByVal name As String) As frmMain
-        NewApp("AllowAirflowFunctions", "AllowAirflowFunctions_DEC_Star")
+    Private Shared Function NewSession(ByVal name As String, ParamArray flags() As String) As frmMain
+        NewApp({"AllowAirflowFunctions", "AllowAirflowFunctions_DEC_Star"}.Concat(flags).ToArray())
         Dim f As frmMain = NewMainForm()
         ' The report definition and the motor image are read beside the program (the test host's folder).
         For Each file As String In {"rptSession.xml", Path.Combine("graphics", "Motor.png")}
@@ -27,26 +27,32 @@ Public Class AirflowFormTests
         Return f
     End Function
 
+    ''' <summary>A DEC Star session's nameplate voltage, horsepower and algorithm version come back as chosen; it saves again (a refusal's box is answered, so the save fails instead of hanging).</summary>
     <Fact>
-    Public Sub ASessionIsSavedAndOpenedAgain()
-        Using f As frmMain = NewSession("Blower 7")
-            For Each cbo As String In {"cboMotorProductType", "cboNameplateVoltage", "cboHorsepower"}
-                Ctl(Of ComboBox)(CType(f.ActiveMdiChild, frmAirflowCalc), cbo).SelectedIndex = 0
+    Public Sub ASessionIsSavedAndOpenedAgainWithItsNameplate()
+        Using f As frmMain = NewSession("Blower 7", "AllowCCFM2_DEC_Star")
+            Dim names As String() = {"cboMotorProductType", "cboNameplateVoltage", "cboHorsepower", "cboAlgoVer"}
+            Dim chosen As String() = {"DEC Star", "277", "3/4", "2"}
+            For i As Integer = 0 To 3
+                Ctl(Of ComboBox)(CType(f.ActiveMdiChild, frmAirflowCalc), names(i)).SelectedItem = chosen(i)
             Next
-            Run(f, "mnuFileAirflowSave_Click", f, EventArgs.Empty)
+            Using MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
+                Run(f, "mnuFileAirflowSave_Click", f, EventArgs.Empty)
+            End Using
             Assert.True(File.Exists(Path.Combine(Globals.Settings.AIRFLOW_DATA_FILE_PATH, "Blower 7.ECM_AFSession")))
-            Dim t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   For Each dlg As dlgFileOpenAFSession In Application.OpenForms.OfType(Of dlgFileOpenAFSession)().ToList()
-                                       t.Stop()
-                                       Ctl(Of ListBox)(dlg, "lstSessions").SelectedIndex = 0
-                                       Ctl(Of Button)(dlg, "cmdOk").PerformClick()
-                                   Next
-                               End Sub
-            t.Start()
-            Run(f, "mnuFileAirflowOpen_Click", f, EventArgs.Empty)
+            Using MainFormJobTests.Answer(Sub(d)
+                                              Ctl(Of ListBox)(d, "lstSessions").SelectedIndex = 0
+                                              Ctl(Of Button)(d, "cmdOk").PerformClick()
+                                          End Sub)
+                Run(f, "mnuFileAirflowOpen_Click", f, EventArgs.Empty)
+            End Using
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
             Assert.Equal(2, f.MdiChildren.Length)
-            Assert.Equal("Blower 7", CType(f.ActiveMdiChild, frmAirflowCalc).Session.Info.Name)
+            Assert.Equal("Blower 7", af.Session.Info.Name)
+            Assert.Equal(chosen, names.Select(Function(c) Ctl(Of ComboBox)(af, c).Text).ToArray())
+            Using MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
+                Assert.True(af.Save(Globals.Settings.AIRFLOW_DATA_FILE_PATH))
+            End Using
         End Using
     End Sub
 

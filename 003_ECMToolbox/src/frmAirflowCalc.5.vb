@@ -28,7 +28,6 @@ Partial Public Class frmAirflowCalc
 
             'put shortcut to the session info so less typing
             With Session.Info
-                cboAlgoVer.Text = .AlgorithmVersion
                 txtBlowerChar.Text = .BlowerCharData
                 txtBlowerID.Text = .BlowerID
                 txtBlowerScroll.Text = .BlowerScrollDesc
@@ -46,6 +45,8 @@ Partial Public Class frmAirflowCalc
                 ' The combo is selected by the product type's display name from the main form's
                 ' dictionary, not by the enum value.
                 cboMotorProductType.SelectedItem = Globals.MainForm.MotorTypeDictionary(.MotorProductType).Name
+                ' Set after the product type, whose change refills the version list.
+                cboAlgoVer.Text = .AlgorithmVersion
 
                 ' GetNameplateVoltageString keys off the form's MotorProductType property, not
                 ' .MotorProductType, so the label picked depends on what that property returns at
@@ -267,6 +268,16 @@ Partial Public Class frmAirflowCalc
                         Return "120"
                     Case Airflow.SessionInfo.VoltageOptions.v230
                         Return "240"
+                    Case Airflow.SessionInfo.VoltageOptions.v277
+                        Return "277"
+                    Case Else
+                        Return ""
+                End Select
+
+            Case UserMemory.ProductTypes.DECStar
+                Select Case voltageOption
+                    Case Airflow.SessionInfo.VoltageOptions.v115
+                        Return "120/240"
                     Case Airflow.SessionInfo.VoltageOptions.v277
                         Return "277"
                     Case Else

@@ -462,6 +462,9 @@ Partial Public Class frmAirflowCalc
                         Case Else
                             Voltage = (cboNameplateVoltage.SelectedIndex + 1)
                     End Select
+                Case ECM_Objects.UserMemory.ProductTypes.DECStar
+                    ' "120/240" and "277", as its horsepower list and the nameplate lookup read them.
+                    Voltage = If(cboNameplateVoltage.SelectedIndex = 1, ECM_Objects.UserMemory.MotorVoltageType.v277, ECM_Objects.UserMemory.MotorVoltageType.v120)
                 Case ECM_Objects.UserMemory.ProductTypes.PM908
                     Select Case cboNameplateVoltage.SelectedIndex
                         Case 1

@@ -1857,42 +1857,45 @@ Namespace ZALVOLOR.Airflow
         End Enum
 
         Public Enum HorsepowerOptions
-            One = 0
-            OneHalf = 1
-            OneThird = 2
-            ThreeQuarter = 3
-            Between_1_And_3 = 4
-            Less_Than_1_4 = 5
-            One_Fifth = 6
+            ' The form stores the HP its combo's label stands for (frmAirflowCalc.Horsepower) and looks the label up by these.
+            One = UserMemory.HP.One
+            OneHalf = UserMemory.HP.OneHalf
+            OneThird = UserMemory.HP.OneThird
+            ThreeQuarter = UserMemory.HP.threeFourths
+            Between_1_And_3 = UserMemory.HP.One
+            Less_Than_1_4 = UserMemory.HP.OneFifteenth
+            One_Fifth = UserMemory.HP.OneFifteenth
             One_Fifth_Special = 7
-            One_Half = 1
-            One_Half_Above_1200_RPM = 8
+            One_Half = UserMemory.HP.OneHalf
+            One_Half_Above_1200_RPM = UserMemory.HP.oneHalf_1800
             One_Point_Eight = 9
-            One_Quarter = 10
-            One_Sixth = 11
-            One_Special = 12
-            One_Tenth = 13
-            One_Third = 2
-            One_Third_CE = 14
-            One_Third_Special = 15
+            One_Quarter = UserMemory.HP.oneQuarter
+            One_Sixth = UserMemory.HP.oneSixth
+            One_Special = UserMemory.HP.one_1800
+            One_Tenth = UserMemory.HP.OneTenth
+            One_Third = UserMemory.HP.OneThird
+            One_Third_CE = UserMemory.HP.oneThird_CE_Only
+            One_Third_Special = UserMemory.HP.oneThird_1800
             Other_Motor = 16
-            Three_Quarter = 3
-            Three_Quarter_New = 17
-            Three_Quarter_Long_Stack = 18
-            One_1200 = 19
+            Three_Quarter = UserMemory.HP.threeFourths
+            Three_Quarter_New = UserMemory.HP.threeFourths_1800
+            Three_Quarter_Long_Stack = UserMemory.HP.threeFourths_LongStack
+            One_1200 = UserMemory.HP.one_HiTorque
             One_2000 = 20
             One_3rd_2700 = 21
-            Three_4th_1050 = 22
-            One_Eighth = 23
-            One_Eighth_Special = 24
-            One_Quarter_Special = 25
+            Three_4th_1050 = UserMemory.HP.threeFourths_LongStack
+            One_Eighth = UserMemory.HP.oneEight
+            One_Eighth_Special = UserMemory.HP.oneEight_1800
+            One_Quarter_Special = UserMemory.HP.oneQuarter_1800
         End Enum
 
         Public Enum VoltageOptions
-            v115 = 0
-            v230 = 1
-            v277 = 2
-            v460 = 3
+            ' The form stores the MotorVoltageType of the nameplate voltage chosen (0 before one is).
+            Voltage230Unknown = UserMemory.MotorVoltageType.Voltage230Unknown
+            v115 = UserMemory.MotorVoltageType.v120
+            v230 = UserMemory.MotorVoltageType.v240
+            v277 = UserMemory.MotorVoltageType.v277
+            v460 = UserMemory.MotorVoltageType.v460
         End Enum
 
     End Class
