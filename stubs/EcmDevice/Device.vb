@@ -38,6 +38,8 @@ Public Class Device
     Private m_Mode As Char = "T"c        ' T torque, A airflow, S speed
     Private m_TorqueTenths As Integer
     Private m_Airflow, m_MaxAirflow, m_SpeedDemand, m_CutbackSpeed As Integer
+    ''' <summary>The blower constants last written: A1-A4 (V2 "A"), or A0-A6 (CCFM2 "a").</summary>
+    Public Constants() As Double = {}
     Private ReadOnly m_Lock As New Object
 
     Public Sub New()
@@ -89,7 +91,16 @@ Public Class Device
                 Case "T"c : Return MaxSpeed * Math.Sqrt(Math.Max(0, m_TorqueTenths) / 1000.0)
                 Case "A"c
                     Dim cfm As Integer = If(m_MaxAirflow > 0, Math.Min(m_Airflow, m_MaxAirflow), m_Airflow)
-                    Return Math.Min(MaxSpeed, cfm * 1.2)
+                    If Constants.Length <> 4 OrElse m_MaxAirflow <= 0 Then Return Math.Min(MaxSpeed, cfm * 1.2)
+                    ' The speed where the constants' airflow A2*S + A3*S^A4*T^A1 (airflow and torque on 0-65535),
+                    ' with the fan law's torque T, meets the demand.
+                    Dim lo As Double = 0, hi As Double = MaxSpeed
+                    For i As Integer = 1 To 40
+                        Dim s As Double = (lo + hi) / 2
+                        Dim t As Double = 65535 * (s / MaxSpeed) ^ 2
+                        If Constants(1) * s + Constants(2) * s ^ Constants(3) * t ^ Constants(0) < cfm * 65535.0 / m_MaxAirflow Then lo = s Else hi = s
+                    Next
+                    Return lo
                 Case Else : Return Math.Min(MaxSpeed, m_SpeedDemand)
             End Select
         End If
@@ -209,7 +220,10 @@ Public Class Device
                 Case "K"c : m_SpeedDemand = Word(data, 0) : m_Mode = "S"c
                 Case "M"c : m_MaxAirflow = Word(data, 0)
                 Case "L"c : m_CutbackSpeed = data(0) * 256 \ 22
-                Case "A"c, "a"c, "k"c, "P"c, "F"c, "R"c, "X"c
+                Case "A"c ' (A1-1)*255, A2*255, log2(1/A3)/2*4096 (high, low), A4*255/2
+                    Constants = {1 + data(0) / 255, data(1) / 255, 2 ^ (-2 * Word({data(3), data(2)}, 0) / 4096), data(4) * 2 / 255}
+                Case "a"c : Constants = Enumerable.Range(0, 7).Select(Function(i) CDbl(BitConverter.ToSingle(data, 4 * i))).ToArray()
+                Case "k"c, "P"c, "F"c, "R"c, "X"c
                 Case "G"c : m_Running = True
                 Case "Q"c : m_Running = False
                 Case "O"c : m_Running = data(0) <> 0
