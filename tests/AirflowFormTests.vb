@@ -108,10 +108,70 @@ Public Class AirflowFormTests
                 Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
                 Dim state As Func(Of String, Object) = Function(field) GetType(EcmDevice.Device).GetField(field, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dev)
                 Assert.Equal("T"c, state("m_Mode"))
+                Assert.Equal(500, state("m_TorqueTenths")) ' the grid's 50 %
                 ' The V2 cutback-slope frame (command 50h, one byte) carries the slope chosen.
                 Assert.Contains("Sent: 61 09 02 00 50 " & CInt(ECM_ComPort_IO_Lib.UserVariable.PercentCutBackSlope._CutBackSlope_004_003ms1).ToString("X2"), log.Text)
                 Assert.NotNull(Ctl(Of PictureBox)(af, "PictureBox1").Image)
                 Run(af, "StopMotor")
+            End Using
+        Finally
+            ECM_ComPort_IO_Lib.CommManager.Close()
+            srv.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>Points as the torque step measures them: torque in percent, speed, and an airflow within 2 % of A1..A4 = 1.2, 0.3, 2E-4, 1.</summary>
+    Private Shared Sub AddPoints(ByVal af As frmAirflowCalc)
+        For t As Integer = 10 To 90 Step 10
+            Dim s As Double = Math.Round(1300 * Math.Sqrt(t / 100))
+            Dim cfm As Double = Math.Round((0.3 * s + 0.0002 * s * (t * 655.35) ^ 1.2) / 65535 * 2500 * If(t Mod 20 = 0, 1.02, 0.98))
+            af.Session.CurrentSessionStep.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.TorquePercent = t, .Speed = s, .ActualAirflow = cfm, .ObjectiveAirflow = cfm})
+        Next
+        af.Session.CurrentSessionStep.MaxAirFlow = 2500
+        Run(af, "UpdateUI")
+    End Sub
+
+    <Fact>
+    Public Sub TheGraphsTorqueAxisFitsThePoints()
+        Using f As frmMain = NewSession("Blower 12")
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            AddPoints(af)
+            Dim graph As ZALVOLOR.Graphing.AirflowGraph = Ctl(Of ZALVOLOR.Graphing.AirflowGraph)(af, "afgraph")
+            Assert.InRange(graph.XAxis.Maximum, 90, 100)
+            Assert.Equal("Torque(%)", graph.XAxis.Label)
+        End Using
+    End Sub
+
+    ''' <summary>The torque step's fit accepted: a new airflow step whose constants the motor keeps and runs by.</summary>
+    <Fact>
+    Public Sub TheFittedConstantsAreAcceptedAndWrittenToTheMotor()
+        Dim dev As New EcmDevice.Device()
+        dev.PutWord(EcmDevice.Device.ProductTypeOffset, ECM_Objects.UserMemory.ProductTypes.DECStar)
+        Dim srv As New EcmDevice.Server(dev)
+        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & srv.Start(0)
+        Try
+            Using f As frmMain = NewSession("Blower 13")
+                Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+                Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "DEC Star"
+                Ctl(Of ComboBox)(af, "cboCutbackSlope").SelectedIndex = 5
+                AddPoints(af)
+                Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
+                Run(af, "StopMotor")
+                Run(af, "cmdAutoFit_Click", af, EventArgs.Empty)
+                Dim calc As Controls_Configuration.A_Constants = Ctl(Of Controls_Configuration.A_Constants)(af, "CalcConstants")
+                Dim a() As Double = {calc.ConstantA1, calc.ConstantA2, calc.ConstantA3, calc.ConstantA4}
+                Assert.InRange(a(0), 1, 2) : Assert.InRange(a(1), 0, 1) : Assert.InRange(a(2), 0.000000000234, 0.001) : Assert.InRange(a(3), 0, 2)
+                Dim t As Timer = MainFormJobTests.Answer(Sub(dlg) dlg.DialogResult = DialogResult.Yes, Sub(dlg) dlg.DialogResult = DialogResult.OK)
+                Run(af, "cmdCopyToActive_Click", af, EventArgs.Empty)
+                t.Stop()
+                Assert.Equal(2, af.Session.SessionSteps.Count)
+                ' The V2 packet carries A1, A2 and A4 in 1/255 steps and A3 as a power of two.
+                For i As Integer = 0 To 3
+                    Assert.InRange(dev.Constants(i), a(i) * 0.99 - 0.008, a(i) * 1.01 + 0.008)
+                Next
+                Dim mode As FieldInfo = GetType(EcmDevice.Device).GetField("m_Mode", BindingFlags.Instance Or BindingFlags.NonPublic)
+                Assert.Equal("A"c, mode.GetValue(dev))
+                Run(af, "TimerStopMotor") ' the polling the write restarted, stopped with the motor
             End Using
         Finally
             ECM_ComPort_IO_Lib.CommManager.Close()

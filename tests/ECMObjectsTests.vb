@@ -82,7 +82,7 @@ Public Class ECMObjectsTests
     <Fact>
     Public Sub OptimizationFitsTheConstantsOfItsPoints()
         ' airflow (0..65535 scale) = A2*speed + A3*speed^A4*torque^A1, torque on 0..65535
-        Dim a1 = 0.9, a2 = 10.0, a3 = 0.05, a4 = 0.8, maxAirflow = 1000.0
+        Dim a1 = 1.2, a2 = 0.3, a3 = 0.0002, a4 = 1.0, maxAirflow = 2500.0
         Dim pts As New PointCollection
         For speed As Double = 400 To 1200 Step 200
             For tq As Double = 20 To 80 Step 20
@@ -91,7 +91,7 @@ Public Class ECMObjectsTests
             Next
         Next
         Dim input As New OptimizationInput With {.Points = pts, .MaxAirflow = maxAirflow, .PointsType = OptimizationInput.PointsTypeOptions.Airflow,
-            .Constants = New AirflowConstants(0, 1, 8, 0.04, 0.85, 0, 0)}
+            .Constants = New AirflowConstants(0, 1.1, 0.5, 0.0001, 0.9, 0, 0)}
         Dim opt As New Optimization(input) With {.BestFitMethod = Optimization.BestFitOptions.R2Error}
 
         Assert.True(opt.Calculate(Optimization.CalculationModeOptions.CalculateBothConstants), opt.ErrorMessage)

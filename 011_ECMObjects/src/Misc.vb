@@ -135,18 +135,21 @@ Public Class UnitConverter
         Me.RefUnits = refUnits
     End Sub
 
-    ''' <summary>Size of one unit in the base unit (CFM for airflow, N·m for torque); percent units scale by MaxValue.</summary>
+    ''' <summary>
+    ''' Size of one unit in the base unit (CFM for airflow, N·m for torque); percent units scale by MaxValue. The airflow
+    ''' form's torque units (ftlb), its stored torque (N_m) and the motor's torque demand (RefTorque) are percent of maximum.
+    ''' </summary>
     Private Function Factor(u As UnitOfMeasure) As Double
         Select Case u
             Case UnitOfMeasure.CFM, UnitOfMeasure.ActualAirflow, UnitOfMeasure.ft3_per_min, UnitOfMeasure.L_s : Return 1
             Case UnitOfMeasure.cmm : Return 35.3147
             Case UnitOfMeasure.lps : Return 2.11888
             Case UnitOfMeasure.lpm : Return 0.0353147
-            Case UnitOfMeasure.NewtonMeters, UnitOfMeasure.RefTorque : Return 1
-            Case UnitOfMeasure.lbft, UnitOfMeasure.ftlb : Return 1.35582
+            Case UnitOfMeasure.NewtonMeters : Return 1
+            Case UnitOfMeasure.lbft : Return 1.35582
             Case UnitOfMeasure.OZF_IN, UnitOfMeasure.ozIn : Return 0.00706155
             Case UnitOfMeasure.oz_ft : Return 0.0847386
-            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct, UnitOfMeasure.N_m : Return MaxValue * Factor(RefUnits) / 100
+            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct, UnitOfMeasure.N_m, UnitOfMeasure.ftlb, UnitOfMeasure.RefTorque : Return MaxValue * Factor(RefUnits) / 100
             Case Else : Return 1
         End Select
     End Function
@@ -163,11 +166,11 @@ Public Class UnitConverter
             Case UnitOfMeasure.cmm : Return "m³/min"
             Case UnitOfMeasure.lps : Return "L/s"
             Case UnitOfMeasure.lpm : Return "L/min"
-            Case UnitOfMeasure.NewtonMeters, UnitOfMeasure.RefTorque : Return "N·m"
-            Case UnitOfMeasure.lbft, UnitOfMeasure.ftlb : Return "lb·ft"
+            Case UnitOfMeasure.NewtonMeters : Return "N·m"
+            Case UnitOfMeasure.lbft : Return "lb·ft"
             Case UnitOfMeasure.OZF_IN, UnitOfMeasure.ozIn : Return "oz·in"
             Case UnitOfMeasure.oz_ft : Return "oz·ft"
-            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct, UnitOfMeasure.N_m : Return "%"
+            Case UnitOfMeasure.Percent, UnitOfMeasure.TorquePercent, UnitOfMeasure.PercentPct, UnitOfMeasure.N_m, UnitOfMeasure.ftlb, UnitOfMeasure.RefTorque : Return "%"
             Case UnitOfMeasure.InchesWC : Return "in. WC"
             Case Else : Return u.ToString()
         End Select

@@ -17,7 +17,8 @@ Namespace ZALVOLOR.Airflow
 
     ''' <summary>
     ''' Fits the blower constants A1..A4 of airflow = A2*speed + A3*speed^A4*torque^A1 (airflow and torque on the
-    ''' motor's 0-65535 scales) to the enabled points, by Nelder-Mead (NonLinearRegression) or Powell's method.
+    ''' motor's 0-65535 scales) to the enabled points, by Nelder-Mead (NonLinearRegression) or Powell's method, within the
+    ''' constants' limits.
     ''' </summary>
     Public Class Optimization
 
@@ -26,6 +27,9 @@ Namespace ZALVOLOR.Airflow
             R2Error
         End Enum
 
+        ' A1..A4 stay within the limits the constants panel (002 A_Constants) accepts and the motor's packet carries.
+        Private Shared ReadOnly Lower() As Double = {1, 0, 0.000000000234, 0}
+        Private Shared ReadOnly Upper() As Double = {2, 1, 0.001, 2}
         Private ReadOnly m_Input As OptimizationInput
         Private m_Free() As Integer
 
@@ -53,7 +57,11 @@ Namespace ZALVOLOR.Airflow
             m_Free = If(mode = CalculationModeOptions.CalculateA0A2A4, {1, 3}, {0, 1, 2, 3})
 
             Dim p0(m_Free.Length - 1) As Double
-            For i As Integer = 0 To m_Free.Length - 1 : p0(i) = x(m_Free(i)) : Next
+            ' The free constants are searched as angles whose sine spans their limits.
+            For i As Integer = 0 To m_Free.Length - 1
+                Dim j As Integer = m_Free(i)
+                p0(i) = Math.Asin(Math.Max(-1, Math.Min(1, 2 * (x(j) - Lower(j)) / (Upper(j) - Lower(j)) - 1)))
+            Next
             Dim f As Func(Of Double(), Double) = Function(p) Objective(Expand(x, p), pts)
             Dim best() As Double = If(SolutionMethod = SolutionMethodOptions.Powell, Powell(f, p0), NelderMead(f, p0))
             x = Expand(x, best)
@@ -82,7 +90,10 @@ Namespace ZALVOLOR.Airflow
 
         Private Function Expand(x() As Double, p() As Double) As Double()
             Dim r() As Double = CType(x.Clone(), Double())
-            For i As Integer = 0 To m_Free.Length - 1 : r(m_Free(i)) = p(i) : Next
+            For i As Integer = 0 To m_Free.Length - 1
+                Dim j As Integer = m_Free(i)
+                r(j) = Lower(j) + (Upper(j) - Lower(j)) * (Math.Sin(p(i)) + 1) / 2
+            Next
             Return r
         End Function
 

@@ -61,10 +61,10 @@ Namespace ZALVOLOR.Airflow
         Public Property RegressionError As PointRegressionError
         <XmlIgnore()> Public Property CalculatedPoint As Point
 
-        ''' <summary>Torque in the motor's 0-65535 scale.</summary>
+        ''' <summary>Torque as a fraction of the maximum, which the graph scales by its maximum torque.</summary>
         Public ReadOnly Property Torque As Double
             Get
-                Return TorquePercent * 655.35
+                Return TorquePercent / 100
             End Get
         End Property
 
