@@ -131,4 +131,18 @@ Public Module Globals
         End Get
     End Property
 
+    ''' <summary>
+    ''' The label printer's longer or shorter paper side in inches (PaperSize is in hundredths), as the
+    ''' batch imports reset a label size their control found invalid; the fallback when the printer can't be read.
+    ''' </summary>
+    Friend Function LabelPaperSide(ByVal longer As Boolean, ByVal fallback As Double) As Double
+        Try
+            Dim pd As New System.Drawing.Printing.PrintDocument
+            pd.DefaultPageSettings.PrinterSettings.PrinterName = Settings.PRINTER
+            Dim size As System.Drawing.Printing.PaperSize = pd.DefaultPageSettings.PaperSize
+            Return If(longer, Math.Max(size.Height, size.Width), Math.Min(size.Height, size.Width)) / 100
+        Catch ex As Exception
+            Return fallback
+        End Try
+    End Function
 End Module

@@ -64,29 +64,13 @@ Public Class dlgBatchImport2P3
 		Me.Close()
 	End Sub
 
-	''' <summary>
-	''' Resets only the width the control found invalid, to the longer paper side as above, or 5.5.
-	''' </summary>
+	''' <summary>Resets only the width the control found invalid, to the longer paper side as above, or 5.5.</summary>
 	Private Sub _newAppPgm_WidthNeeded() Handles _newAppPgm.WidthNeeded
-		Try
-			Dim _PD As New System.Drawing.Printing.PrintDocument
-			_PD.DefaultPageSettings.PrinterSettings.PrinterName = Globals.Settings.PRINTER
-			_newAppPgm.LabelWidth = Math.Max(_PD.DefaultPageSettings.PaperSize.Height, _PD.DefaultPageSettings.PaperSize.Width) / 100
-		Catch ex As Exception
-			_newAppPgm.LabelWidth = "5.5"
-		End Try
+		_newAppPgm.LabelWidth = LabelPaperSide(True, 5.5)
 	End Sub
 
-	''' <summary>
-	''' Resets only the height, to the shorter paper side, or 1.5.
-	''' </summary>
+	''' <summary>Resets only the height, to the shorter paper side, or 1.5.</summary>
 	Private Sub _newAppPgm_HeightNeeded() Handles _newAppPgm.HeightNeeded
-		Try
-			Dim _PD As New System.Drawing.Printing.PrintDocument
-			_PD.DefaultPageSettings.PrinterSettings.PrinterName = Globals.Settings.PRINTER
-			_newAppPgm.LabelHeight = Math.Min(_PD.DefaultPageSettings.PaperSize.Height, _PD.DefaultPageSettings.PaperSize.Width) / 100
-		Catch ex As Exception
-			_newAppPgm.LabelHeight = "1.5"
-		End Try
+		_newAppPgm.LabelHeight = LabelPaperSide(False, 1.5)
 	End Sub
 End Class

@@ -107,30 +107,14 @@ Public Class dlgBatchImport
         Me.Dispose()
     End Sub
 
-    ''' <summary>
-    ''' Resets only the width the control found invalid, to the longer paper side as above, or 5.5.
-    ''' </summary>
+    ''' <summary>Resets only the width the control found invalid, to the longer paper side as above, or 5.5.</summary>
     Private Sub _newAppPgm_WidthNeeded() Handles _newAppPgm.WidthNeeded
-        Try
-            Dim p As New PrintDocument()
-            p.DefaultPageSettings.PrinterSettings.PrinterName = Settings.PRINTER
-            _newAppPgm.LabelWidth = Math.Max(p.DefaultPageSettings.PaperSize.Height, p.DefaultPageSettings.PaperSize.Width) / 100
-        Catch ex As Exception
-            _newAppPgm.LabelWidth = "5.5"
-        End Try
+        _newAppPgm.LabelWidth = LabelPaperSide(True, 5.5)
     End Sub
 
-    ''' <summary>
-    ''' Resets only the height, to the shorter paper side, or 1.5.
-    ''' </summary>
+    ''' <summary>Resets only the height, to the shorter paper side, or 1.5.</summary>
     Private Sub _newAppPgm_HeightNeeded() Handles _newAppPgm.HeightNeeded
-        Try
-            Dim p As New PrintDocument()
-            p.DefaultPageSettings.PrinterSettings.PrinterName = Settings.PRINTER
-            _newAppPgm.LabelHeight = Math.Min(p.DefaultPageSettings.PaperSize.Height, p.DefaultPageSettings.PaperSize.Width) / 100
-        Catch ex As Exception
-            _newAppPgm.LabelHeight = "1.5"
-        End Try
+        _newAppPgm.LabelHeight = LabelPaperSide(False, 1.5)
     End Sub
 
     ''' <summary>
