@@ -238,7 +238,7 @@ Public Class ECM_Model_2P3
         If lines.Length < 98 Then Throw New IO.InvalidDataException("an ICM2 file has 98 lines, this one " & lines.Length & ".")
         Dim cells As New Dictionary(Of String, String)
         For i As Integer = 0 To lines.Length - 1
-            If i <= 5 OrElse (i >= 31 AndAlso i <= 37) Then Continue For
+            If IsTextLine(i) Then Continue For
             Dim parts() As String = lines(i).Split(" "c)
             Dim row() As String = parts.Take(parts.Length - 1).Where(Function(c) c <> "").ToArray()
             If row.Length <> 8 Then Throw New IO.InvalidDataException("line " & (i + 1) & " does not hold eight cells.")
@@ -247,6 +247,11 @@ Public Class ECM_Model_2P3
             Next
         Next
         Return cells
+    End Function
+
+    ''' <summary>Lines 1 to 6 and 32 to 38 (indexes 0-5 and 31-37) of an ICM2 file are text, not cells.</summary>
+    Private Shared Function IsTextLine(i As Integer) As Boolean
+        Return i <= 5 OrElse (i >= 31 AndAlso i <= 37)
     End Function
 
     ''' <summary>The ICM2 file of a 5.0 image: the cells ImportModel reads, 0 in the others, the text lines empty.</summary>
@@ -263,7 +268,7 @@ Public Class ECM_Model_2P3
         Dim lines(97) As String
         For i As Integer = 0 To 97
             Dim row As Integer = i + 1
-            lines(i) = If(i <= 5 OrElse (i >= 31 AndAlso i <= 37), "",
+            lines(i) = If(IsTextLine(i), "",
                           String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & " ")))
         Next
         Return lines
