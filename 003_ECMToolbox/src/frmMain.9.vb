@@ -1,4 +1,4 @@
-﻿Imports vbAccelerator.Components
+Imports vbAccelerator.Components
 Imports ECM_Objects
 
 Partial Public Class frmMain
