@@ -124,35 +124,47 @@ Public Class AirflowFormTests
         End Using
     End Sub
 
-    ''' <summary>A DEC Star session's motor started against the device stand-in: the chosen slope and, in the pre-airflow step, a torque demand.</summary>
-    <Fact>
-    Public Sub TheMotorStartsAtTheChosenSlopeWithATorqueDemand()
+    ''' <summary>A DEC Star session (cutback slope 0.30 %) run against the device stand-in holding a DEC Star image.</summary>
+    Private Shared Sub WithDecStarMotor(ByVal name As String, ByVal job As Action(Of frmAirflowCalc, EcmDevice.Device))
         Dim dev As New EcmDevice.Device()
         dev.PutWord(EcmDevice.Device.ProductTypeOffset, ECM_Objects.UserMemory.ProductTypes.DECStar)
         Dim srv As New EcmDevice.Server(dev)
         ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & srv.Start(0)
         Try
-            Using f As frmMain = NewSession("Blower 10")
+            Using f As frmMain = NewSession(name)
                 Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
-                Dim log As ComPortLogControl.ComPortLogControl = Ctl(Of ComPortLogControl.ComPortLogControl)(Globals.IOLog, "txtLog")
-                Globals.App.LogControl = log
                 Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "DEC Star"
                 Ctl(Of ComboBox)(af, "cboCutbackSlope").SelectedIndex = 5 ' 0.30%
-                af.Session.CurrentSessionStep.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.TorquePercent = 50})
-                Run(af, "UpdateUI")
-                Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
-                Dim state As Func(Of String, Object) = Function(field) GetType(EcmDevice.Device).GetField(field, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dev)
-                Assert.Equal("T"c, state("m_Mode"))
-                Assert.Equal(500, state("m_TorqueTenths")) ' the grid's 50 %
-                ' The V2 cutback-slope frame (command 50h, one byte) carries the slope chosen.
-                Assert.Contains("Sent: 61 09 02 00 50 " & CInt(ECM_ComPort_IO_Lib.UserVariable.PercentCutBackSlope._CutBackSlope_004_003ms1).ToString("X2"), log.Text)
-                Assert.NotNull(Ctl(Of PictureBox)(af, "PictureBox1").Image)
-                Run(af, "StopMotor")
+                job(af, dev)
             End Using
         Finally
             ECM_ComPort_IO_Lib.CommManager.Close()
             srv.Stop()
         End Try
+    End Sub
+
+    ''' <summary>What the device stand-in was told last (m_Mode, m_TorqueTenths).</summary>
+    Private Shared Function DeviceState(ByVal dev As EcmDevice.Device, ByVal field As String) As Object
+        Return GetType(EcmDevice.Device).GetField(field, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dev)
+    End Function
+
+    ''' <summary>A DEC Star session's motor started against the device stand-in: the chosen slope and, in the pre-airflow step, a torque demand.</summary>
+    <Fact>
+    Public Sub TheMotorStartsAtTheChosenSlopeWithATorqueDemand()
+        WithDecStarMotor("Blower 10",
+            Sub(af, dev)
+                Dim log As ComPortLogControl.ComPortLogControl = Ctl(Of ComPortLogControl.ComPortLogControl)(Globals.IOLog, "txtLog")
+                Globals.App.LogControl = log
+                af.Session.CurrentSessionStep.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.TorquePercent = 50})
+                Run(af, "UpdateUI")
+                Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
+                Assert.Equal("T"c, DeviceState(dev, "m_Mode"))
+                Assert.Equal(500, DeviceState(dev, "m_TorqueTenths")) ' the grid's 50 %
+                ' The V2 cutback-slope frame (command 50h, one byte) carries the slope chosen.
+                Assert.Contains("Sent: 61 09 02 00 50 " & CInt(ECM_ComPort_IO_Lib.UserVariable.PercentCutBackSlope._CutBackSlope_004_003ms1).ToString("X2"), log.Text)
+                Assert.NotNull(Ctl(Of PictureBox)(af, "PictureBox1").Image)
+                Run(af, "StopMotor")
+            End Sub)
     End Sub
 
     ''' <summary>Points as the torque step measures them: torque in percent, speed, and an airflow within 2 % of A1..A4 = 1.2, 0.3, 2E-4, 1.</summary>
@@ -180,15 +192,8 @@ Public Class AirflowFormTests
     ''' <summary>The torque step's fit accepted: a new airflow step whose constants the motor keeps and runs by.</summary>
     <Fact>
     Public Sub TheFittedConstantsAreAcceptedAndWrittenToTheMotor()
-        Dim dev As New EcmDevice.Device()
-        dev.PutWord(EcmDevice.Device.ProductTypeOffset, ECM_Objects.UserMemory.ProductTypes.DECStar)
-        Dim srv As New EcmDevice.Server(dev)
-        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & srv.Start(0)
-        Try
-            Using f As frmMain = NewSession("Blower 13")
-                Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
-                Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "DEC Star"
-                Ctl(Of ComboBox)(af, "cboCutbackSlope").SelectedIndex = 5
+        WithDecStarMotor("Blower 13",
+            Sub(af, dev)
                 AddPoints(af)
                 Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
                 Run(af, "StopMotor")
@@ -204,14 +209,9 @@ Public Class AirflowFormTests
                 For i As Integer = 0 To 3
                     Assert.InRange(dev.Constants(i), a(i) * 0.99 - 0.008, a(i) * 1.01 + 0.008)
                 Next
-                Dim mode As FieldInfo = GetType(EcmDevice.Device).GetField("m_Mode", BindingFlags.Instance Or BindingFlags.NonPublic)
-                Assert.Equal("A"c, mode.GetValue(dev))
+                Assert.Equal("A"c, DeviceState(dev, "m_Mode"))
                 Run(af, "TimerStopMotor") ' the polling the write restarted, stopped with the motor
-            End Using
-        Finally
-            ECM_ComPort_IO_Lib.CommManager.Close()
-            srv.Stop()
-        End Try
+            End Sub)
     End Sub
 
     <Fact>

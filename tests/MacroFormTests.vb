@@ -227,7 +227,8 @@ Public Class MacroFormTests
                 graph.Graph.Running = True
                 MainFormTests.Run(editor, "btnSend_Click", editor, EventArgs.Empty)
                 Dim until As Date = Now.AddSeconds(20)
-                While Now < until AndAlso Not graph.GraphLineSpeed.Value > 0
+                ' Speed and torque are polled one after the other: both are waited for.
+                While Now < until AndAlso Not (graph.GraphLineSpeed.Value > 0 AndAlso graph.GraphLineTorque.Value > 0)
                     Application.DoEvents()
                 End While
                 Assert.Equal(40.0, device.TorquePercent())
