@@ -175,19 +175,25 @@ Public Class MacroFormTests
         Dim g As New Group With {.Name = name}
         g.Items.Add(New GroupMacroName With {.Name = name})
         fm.SaveGroup(g)
-        MainFormTests.NewApp("AllowGroupAndMacroFunctions_3_0")
-        Using f As frmMain = MainFormTests.NewMainForm()
-            ' An error box, if the send fails, is answered too; the timer stops with the job.
-            Using MainFormJobTests.Answer(Sub(d)
-                                              Dim items As ListBox = ProgramTests.Ctl(Of ListBox)(d, "lstItems")
-                                              items.SelectedItem = items.Items.Cast(Of Group)().Single(Function(x) x.Name = name)
-                                              MainFormTests.Run(d, "cmdOk_Click", d, EventArgs.Empty)
-                                          End Sub, Sub(d) d.DialogResult = DialogResult.OK)
-                MainFormTests.Run(f, "mnuFileGroupMail_Click", f, EventArgs.Empty)
+        Try
+            MainFormTests.NewApp("AllowGroupAndMacroFunctions_3_0")
+            Using f As frmMain = MainFormTests.NewMainForm()
+                ' An error box, if the send fails, is answered too; the timer stops with the job.
+                Using MainFormJobTests.Answer(Sub(d)
+                                                  Dim items As ListBox = ProgramTests.Ctl(Of ListBox)(d, "lstItems")
+                                                  items.SelectedItem = items.Items.Cast(Of Group)().Single(Function(x) x.Name = name)
+                                                  MainFormTests.Run(d, "cmdOk_Click", d, EventArgs.Empty)
+                                              End Sub, Sub(d) d.DialogResult = DialogResult.OK)
+                    MainFormTests.Run(f, "mnuFileGroupMail_Click", f, EventArgs.Empty)
+                End Using
             End Using
-        End Using
-        Dim message As String = Directory.GetDirectories(outbox).Single()
-        Assert.Equal({name & ".ECM_Group", name & ".ECM_Macro", "message.txt"}, Directory.GetFiles(message).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+            Dim message As String = Directory.GetDirectories(outbox).Single()
+            Assert.Equal({name & ".ECM_Group", name & ".ECM_Macro", "message.txt"}, Directory.GetFiles(message).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+        Finally
+            ' The user's own folder keeps no test files.
+            System.IO.File.Delete(fm.UserFilesPath & name & ".ECM_Group")
+            System.IO.File.Delete(fm.UserFilesPath & name & ".ECM_Macro")
+        End Try
     End Sub
     <Fact>
     Public Sub AMacroOfTheShippedProtocolRunsTheMotorAtTheTorqueTypedInTheGrid()
