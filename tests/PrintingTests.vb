@@ -59,4 +59,22 @@ Public Class PrintingTests
             Assert.Contains("Actual Data Points", text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheReportViewerShowsTheValuesOfAProgramsDataSet()
+        MainFormTests.NewApp()
+        Using f As ECM_Toolbox.frmMain = MainFormTests.NewMainForm()
+            f.Show()
+            Dim mdl As ECM_Objects.ECM_Model = ECM_Objects.Globals.NewModel(ECM_Objects.UserMemory.ProductTypes.EndurA_Pro, "")
+            mdl.EE.ProgramExpectedVoltage(True, "") = "120 VAC"
+            MainFormTests.Run(f, "OpenModel", New ECM_Objects.ECM_Application(""), mdl, False)
+            RunAsAProgram()
+            MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
+            Dim viewer As Control = ProgramTests.Ctl(Of Control)(f.MdiChildren.OfType(Of ECM_Toolbox.frmCrystalRptViewer)().Single(), "CrystalReportViewer1")
+            Using page As New Drawing.Printing.PrintDocument
+                AddHandler page.PrintPage, Sub(s, e) MainFormTests.Run(viewer, "OnPaint", New PaintEventArgs(e.Graphics, e.PageBounds))
+                Assert.Contains("120 VAC", PrintedText(AddressOf page.Print))
+            End Using
+        End Using
+    End Sub
 End Class

@@ -110,7 +110,7 @@ Namespace Windows.Forms
         None
     End Enum
 
-    ' Shows the shown report's visible text objects and its data rows as plain lines.
+    ' Shows the shown report's visible text objects and the data rows of its table or data set as plain lines.
     Public Class CrystalReportViewer
         Inherits Global.System.Windows.Forms.Control
 
@@ -142,12 +142,14 @@ Namespace Windows.Forms
                     If TypeOf o Is CrystalReports.Engine.TextObject AndAlso Not o.ObjectFormat.EnableSuppress Then lines.Add(CType(o, CrystalReports.Engine.TextObject).Text)
                 Next
             Next
-            Dim table As DataTable = TryCast(doc.DataSource, DataTable)
-            If table IsNot Nothing Then
-                For Each r As DataRow In table.Rows
-                    lines.Add(String.Join("  ", r.ItemArray))
-                Next
-            End If
+            Dim ds As DataSet = TryCast(doc.DataSource, DataSet)
+            For Each table As DataTable In If(ds IsNot Nothing, CType(ds.Tables, IEnumerable), {TryCast(doc.DataSource, DataTable)})
+                If table IsNot Nothing Then
+                    For Each r As DataRow In table.Rows
+                        lines.Add(String.Join("  ", r.ItemArray))
+                    Next
+                End If
+            Next
             Dim y As Single = 4
             For Each l As String In lines
                 e.Graphics.DrawString(l, Font, SystemBrushes.ControlText, 4, y)
