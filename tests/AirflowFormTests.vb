@@ -227,4 +227,26 @@ Public Class AirflowFormTests
             Assert.Equal(484, af.Session.CurrentSessionStep.OriginalPoints(0).ObjectiveAirflow, 6)
         End Using
     End Sub
+
+    ''' <summary>A 5.0 session (the form's "stdX13 5 0", ECMtr's voltages and horsepower) is saved and opened again with its voltage.</summary>
+    <Fact>
+    Public Sub A5P0SessionIsSavedAndOpenedAgainWithItsVoltage()
+        Using f As frmMain = NewSession("Blower 14", "AllowAirflowFunctions_5_0")
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "stdX13 5 0"
+            Ctl(Of ComboBox)(af, "cboNameplateVoltage").SelectedItem = "240"
+            Ctl(Of ComboBox)(af, "cboHorsepower").SelectedItem = "1/2"
+            Using MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
+                Run(f, "mnuFileAirflowSave_Click", f, EventArgs.Empty)
+            End Using
+            Using MainFormJobTests.Answer(Sub(d)
+                                              Ctl(Of ListBox)(d, "lstSessions").SelectedIndex = 0
+                                              Ctl(Of Button)(d, "cmdOk").PerformClick()
+                                          End Sub)
+                Run(f, "mnuFileAirflowOpen_Click", f, EventArgs.Empty)
+            End Using
+            Assert.Equal(2, f.MdiChildren.Length)
+            Assert.Equal("240", Ctl(Of ComboBox)(CType(f.ActiveMdiChild, frmAirflowCalc), "cboNameplateVoltage").Text)
+        End Using
+    End Sub
 End Class

@@ -284,6 +284,18 @@ Partial Public Class frmAirflowCalc
                         Return ""
                 End Select
 
+            Case UserMemory.ProductTypes.ECMtr
+                Select Case voltageOption
+                    Case Airflow.SessionInfo.VoltageOptions.v115
+                        Return "120"
+                    Case Airflow.SessionInfo.VoltageOptions.v230
+                        Return "240"
+                    Case Airflow.SessionInfo.VoltageOptions.v277
+                        Return "277"
+                    Case Else
+                        Return ""
+                End Select
+
             Case UserMemory.ProductTypes.BigBlock, UserMemory.ProductTypes.BigBlock_B22
                 Select Case voltageOption
                     Case Airflow.SessionInfo.VoltageOptions.v115

@@ -1180,7 +1180,7 @@ Partial Public Class UserMemory
         multipulse = 251
         stdX13_3_0 = 252
         stdX13_42fr = 253
-        stdX13_5_0 = 254
+        stdX13_5_0 = 80
         stdX13_5_9 = 255
         stdX13_5_9_CR_ICE = 256
         tX1_ECM = 257
