@@ -262,7 +262,7 @@ Partial Public Class frmAirflowCalc
     ''' </summary>
     Private Function GetNameplateVoltageString(ByVal voltageOption As Airflow.SessionInfo.VoltageOptions) As String
         Select Case MotorProductType
-            Case UserMemory.ProductTypes.SMD_1K
+            Case UserMemory.ProductTypes.SMD_1K, UserMemory.ProductTypes.ECMtr
                 Select Case voltageOption
                     Case Airflow.SessionInfo.VoltageOptions.v115
                         Return "120"
@@ -278,18 +278,6 @@ Partial Public Class frmAirflowCalc
                 Select Case voltageOption
                     Case Airflow.SessionInfo.VoltageOptions.v115
                         Return "120/240"
-                    Case Airflow.SessionInfo.VoltageOptions.v277
-                        Return "277"
-                    Case Else
-                        Return ""
-                End Select
-
-            Case UserMemory.ProductTypes.ECMtr
-                Select Case voltageOption
-                    Case Airflow.SessionInfo.VoltageOptions.v115
-                        Return "120"
-                    Case Airflow.SessionInfo.VoltageOptions.v230
-                        Return "240"
                     Case Airflow.SessionInfo.VoltageOptions.v277
                         Return "277"
                     Case Else
