@@ -42,7 +42,7 @@ Public Module Globals
         Select Case productType
             Case PT.DECStar, PT.DECStarZH, PT.EcmDscStar : Return New UserMemoryDECStar("")
             Case PT.DEC_STAR_EVRALIX, PT.DEC_Star_protocol_EVRALIX : Return New UserMemoryDECStarEVRALIX("")
-            Case PT.Endura, PT.EnduraOne, PT.GenI_Endura, PT.CLV_ENDURA, PT.ECM_CRENDURA_2_0a, PT.endura_DD, PT.endura_ICM1, PT.endura_ICM1_DL,
+            Case PT.Endura, PT.GenI_Endura, PT.CLV_ENDURA, PT.ECM_CRENDURA_2_0a, PT.endura_DD, PT.endura_ICM1, PT.endura_ICM1_DL,
                  PT.MPT_Liquid_Primary_Closed_Loop_Board_Pro : Return New UserMemoryEndura("")
             Case PT.EnduraPro, PT.Endura_Pro, PT.CLV_ENDURA_PRO, PT.ECM_CRENDURAPRO_2_0a, PT.ECM_CRENDURAPRO_2_0a_V18,
                  PT.Franklin_Open_Loop_Control_Board_Pro_MPTL_Format, PT.MPT_Liquid_Primary_Open_Loop_Board_Pro,
@@ -58,7 +58,7 @@ Public Module Globals
             Case PT.CR59_ICE, PT.EcmC59ICE, PT.CR_59_HRV_ICE : Return New UserMemoryCR59ICE("")
             Case PT.CR59_LORROVEX : Return New UserMemoryCR59Lorrovex("")
             Case PT.CR_59, PT.CR_59_Arctic, PT.Decimal59_H, PT.EcmC59H, PT.LabTest59, PT.CRD : Return New UserMemory59("")
-            Case PT.Three_Point_Zero, PT.CR59_3_0, PT.DC3Phase, PT.CRD3 : Return New UserMemory3P0("")
+            Case PT.Three_Point_Zero, PT.DC3Phase, PT.CRD3 : Return New UserMemory3P0("")
             Case PT.FENVOVEL, PT.FENVOVEL_GE, PT.FENVOVEL_Unconfigured, PT.PSC_FENVOVEL, PT.Explorer_i20 : Return New UserMemoryFENVOVEL("")
             Case PT.SyMAX_i56, PT.SyMaxI56 : Return New UserMemorySyMAXi56("")
             Case PT.CR142R, PT.ECM142R, PT.EcmC142R, PT.X2_142R, PT.X2_142R_XM, PT.FH_16_Xterior, PT.Explorer_i10 : Return New UserMemoryXterior("")
@@ -71,7 +71,7 @@ Public Module Globals
 
     Public Function NewSecondaryMemory(productType As PT, readType As SecondaryUserMemory.ReadType) As SecondaryUserMemory
         Dim m As SecondaryUserMemory
-        If productType = PT.DC3Phase OrElse productType = PT.Three_Point_Zero OrElse productType = PT.CR59_3_0 Then
+        If productType = PT.DC3Phase OrElse productType = PT.Three_Point_Zero OrElse productType = PT.ThinkTank3 Then
             m = New SecondaryUserMemory3P0()
         ElseIf MotorFamily_5P0.Contains(productType) Then
             m = New SecondaryUserMemory5P0()
