@@ -7,9 +7,9 @@ Imports vbAccelerator.Components.ListBarControl
 ' frmMain's application, upload and window jobs, run through its menu handlers behind the licence checks.
 Public Class MainFormJobTests
 
-    ''' <summary>frmMain shown with the application/program licence of the ICE 59 and a data folder of the test's own.</summary>
-    Private Shared Function NewShownMainForm(ByVal dataPath As String) As frmMain
-        MainFormTests.NewApp("AllowApplicationAndProgramFunctions", "AllowApplicationAndProgramFunctions_CR59_ICE")
+    ''' <summary>frmMain shown with the application/program licence of the ICE 59 (and of the products named) and a data folder of the test's own.</summary>
+    Private Shared Function NewShownMainForm(ByVal dataPath As String, ParamArray products() As String) As frmMain
+        MainFormTests.NewApp({"AllowApplicationAndProgramFunctions", "AllowApplicationAndProgramFunctions_CR59_ICE"}.Concat(products.Select(Function(p) "AllowApplicationAndProgramFunctions_" & p)).ToArray())
         ECM_Toolbox.Globals.dicCustomerLicense.Clear()
         Directory.CreateDirectory(dataPath)
         ECM_Toolbox.Globals.Settings.DATA_FILE_PATH = dataPath
@@ -213,6 +213,37 @@ Public Class MainFormJobTests
             Dim item As ListBarItem = ProgramTests.Ctl(Of ListBar)(f, "vlbMainToolbar").Groups("Shortcuts").Items.Cast(Of ListBarItem)().Single()
             Assert.Equal("Open Program", item.Caption)
             Assert.Equal("OpenAPPgm", item.Key)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FileNewShowsTheScreenOfEachLicensedProductAndSaves()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-new")
+        If Directory.Exists(dataPath) Then Directory.Delete(dataPath, True)
+        Using f As frmMain = NewShownMainForm(dataPath, "CR142_ICE", "FENVOVEL", "MPT_28")
+            Dim allowed As Dictionary(Of UserMemory.ProductTypes, Boolean) = ECM_Toolbox.Globals.GetAllowApplicationAndProgramFunctions()
+            For Each product In {("ICE 142", GetType(Controls_Configuration.Customer_Configuration_CR142_ICE)), ("FENVOVEL", GetType(Controls_Configuration.Customer_Configuration_FENVOVEL)),
+                                 ("endura One", GetType(Controls_Configuration.Customer_Configuration_MPT_28))}
+                ' File ▸ New's choice: a product the licence table allows, typed as MotorTypeList.xml gives it; then a new current program of it.
+                Dim type As UserMemory.ProductTypes = f.MotorTypeDictionary(ECM_Toolbox.Globals.dicCustomerLicense.Single(Function(l) allowed(l.Key) AndAlso l.Value.ProductFriendlyName = product.Item1).Key).Type
+                Dim app As New ECM_Application(Path.Combine(dataPath, product.Item1 & "." & ECM_Application.AppFileType))
+                app.Info.AppName = product.Item1
+                app.Models.Add(ECM_Objects.Globals.NewModel(type, ""))
+                app.Models(0).MdlName = "Pgm1"
+                app.Models(0).PublicationStatus = ECM_Model.PubState.Current
+                MainFormTests.Run(f, "OpenModel", app, app.Models(0), False)
+                Dim editor As frmEditor = CType(f.ActiveMdiChild, frmEditor)
+                Dim screen As Control = ProgramTests.Ctl(Of TabPage)(editor, "tabConfigure").Controls(0)
+                Assert.IsType(product.Item2, screen)
+                ConfigurationTests.Find(Of ComboBox)(screen, "cboPgmVolts").SelectedIndex = 0
+                Assert.NotEqual("", editor.Model.EE.ProgramExpectedVoltage(True, ""))
+                MainFormTests.Run(f, "mnuFileAppPgmSave_Click", f, EventArgs.Empty)
+                Dim saved As New ECM_Application("")
+                saved.Load(app.Info.FileSpec, "")
+                Assert.Equal(type, saved.Models.Single().MotorProductType)
+                Assert.Equal(editor.Model.EE.ProgramExpectedVoltage(True, ""), saved.Models.Single().EE.ProgramExpectedVoltage(True, ""))
+                editor.Dispose()
+            Next
         End Using
     End Sub
 End Class

@@ -481,21 +481,21 @@ Partial Public Class UserMemory
         End Set
     End Property
 
-    Public Property RptOffDelay(p1 As Object) As Double
+    Public Property RptOffDelay(p1 As Object) As String
         Get
-            Return CDbl(GetNumber("RptOffDelay", p1))
+            Return CStr(GetNumber("RptOffDelay", p1))
         End Get
-        Set(value As Double)
-            SetNumber("RptOffDelay", value, p1)
+        Set(value As String)
+            SetNumber("RptOffDelay", CDbl(value), p1)
         End Set
     End Property
 
-    Public Property RptOnDelay(p1 As Object) As Double
+    Public Property RptOnDelay(p1 As Object) As String
         Get
-            Return CDbl(GetNumber("RptOnDelay", p1))
+            Return CStr(GetNumber("RptOnDelay", p1))
         End Get
-        Set(value As Double)
-            SetNumber("RptOnDelay", value, p1)
+        Set(value As String)
+            SetNumber("RptOnDelay", CDbl(value), p1)
         End Set
     End Property
 
@@ -1902,8 +1902,10 @@ End Class
 Partial Public Class UserMemoryFENVOVEL
     Inherits UserMemory
 
+    ''' <summary>A new image expects 120Vac, the one voltage its screen lists and always shows.</summary>
     Public Sub New(firmware As String)
         MyBase.New(firmware)
+        ProgramExpectedVoltage = "120Vac"
     End Sub
 
     Public Sub New()
