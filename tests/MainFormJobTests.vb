@@ -8,7 +8,7 @@ Imports vbAccelerator.Components.ListBarControl
 Public Class MainFormJobTests
 
     ''' <summary>frmMain shown with the application/program licence of the ICE 59 and a data folder of the test's own.</summary>
-    Private Shared Function NewShownMainForm(ByVal dataPath As String) As frmMain
+    Friend Shared Function NewShownMainForm(ByVal dataPath As String) As frmMain
         MainFormTests.NewApp("AllowApplicationAndProgramFunctions", "AllowApplicationAndProgramFunctions_CR59_ICE")
         ECM_Toolbox.Globals.dicCustomerLicense.Clear()
         Directory.CreateDirectory(dataPath)
@@ -137,24 +137,6 @@ Public Class MainFormJobTests
             Dim viewer As frmCrystalRptViewer = f.MdiChildren.OfType(Of frmCrystalRptViewer)().Single()
             Dim info As DataTable = CType(CType(ProgramTests.Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(viewer, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource, DataTable)
             Assert.Equal("120 VAC", info.Select("Parameter = 'ProgramExpectedVoltage'").Single()("Value"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub TheReportOfAnEnduraProProgramShowsItsFiveTaps()
-        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-print")
-        Using f As frmMain = NewShownMainForm(dataPath)
-            Dim app As New ECM_Application(Path.Combine(dataPath, "Pump." & ECM_Application.AppFileType))
-            Dim mdl As ECM_Model = ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.EndurA_Pro, "")
-            app.Models.Add(mdl)
-            CType(mdl.EE, UserMemoryX13).RptOffDelay(UserMemory.Tap.SpeedSet5) = 30
-            MainFormTests.Run(f, "OpenModel", app, mdl, False)
-            PrintingTests.RunAsAProgram()
-            MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
-            Dim viewer As frmCrystalRptViewer = f.MdiChildren.OfType(Of frmCrystalRptViewer)().Single()
-            Dim rpt = CType(ProgramTests.Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(viewer, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
-            Assert.IsType(Of rptEnduraPro_Config)(rpt)
-            Assert.Equal("30", CType(rpt.DataSource, DataSet).Tables("ConfigFields").Rows(0)("txtDelay5"))
         End Using
     End Sub
 

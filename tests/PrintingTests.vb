@@ -1,6 +1,8 @@
 Imports System.Diagnostics
 Imports System.Threading
 Imports System.Windows.Forms
+Imports ECM_Objects
+Imports ECM_Toolbox
 Imports ZALVOLOR.Graphing
 
 ' Mono loads its printer list on first use without a lock, and forms share one UI state: tests run one at a time.
@@ -57,6 +59,26 @@ Public Class PrintingTests
                                              End Sub)
             Assert.Contains("Blower 42 Characterization", text)
             Assert.Contains("Actual Data Points", text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEnduraProProgramPrintsItsTapCountAndDelays()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "Printing-enduraPro")
+        Using f As frmMain = MainFormJobTests.NewShownMainForm(dataPath)
+            Dim app As New ECM_Application(Path.Combine(dataPath, "Pump." & ECM_Application.AppFileType))
+            Dim mdl As ECM_Model = ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.Endura_Pro, "")
+            app.Models.Add(mdl)
+            ' As the screen stores 3 taps of 1/2 HP, a Max. Off Delay of 480 s and tap 1 at 50 % with delays on 13 s (code 1), off 30 s (code 6).
+            Dim ee As UserMemory = mdl.EE, tap1 As UserMemory.Tap = UserMemory.Tap.Tap1
+            ee.Taps = 3 : ee.Horsepower = UserMemory.HP.Half_TwelveHundred : ee.MaxOffDelay = 64 : ee.Demand(tap1) = 128 : ee.OnDelay(tap1) = 1 : ee.OffDelay(tap1) = 6
+            MainFormTests.Run(f, "OpenModel", app, mdl, False)
+            RunAsAProgram()
+            MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
+            Dim viewer As frmCrystalRptViewer = f.MdiChildren.OfType(Of frmCrystalRptViewer)().Single()
+            Dim rpt = CType(ProgramTests.Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(viewer, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+            Dim row As Data.DataRow = CType(rpt.DataSource, Data.DataSet).Tables("ConfigFields").Rows(0)
+            Assert.Equal(New Object() {"3", "1/2 (Up to 1200 RPM)", "20.08", "13", "30"}, {row("txtTapCount"), row("txtHorsepower"), row("txtTorque1"), row("txtOnDelay1"), row("txtDelay1")})
         End Using
     End Sub
 End Class

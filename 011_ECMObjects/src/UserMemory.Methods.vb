@@ -115,7 +115,7 @@ Partial Public Class UserMemory
 #Region " Demand units "
 
     ''' <summary>Horsepower of the HP setting, read from the setting's name (OneThird, One_Half, ThreeQuarter, ...).</summary>
-    Private Function HorsepowerValue() As Double
+    Protected Function HorsepowerValue() As Double
         Dim n As String = Horsepower.ToString().ToLowerInvariant().Replace("_", "")
         For Each kv As KeyValuePair(Of String, Double) In {
             New KeyValuePair(Of String, Double)("threequart", 0.75), New KeyValuePair(Of String, Double)("three4th", 0.75),
@@ -321,6 +321,160 @@ Partial Public Class UserMemory
     End Function
 
 #End Region
+
+#Region " Report readings "
+
+    ' What the tap screens (X13, endura, endura Pro, MPT 2.8) show of the image, read as their reports print it.
+
+    Public ReadOnly Property RptNumOfTaps As Integer
+        Get
+            Return Taps
+        End Get
+    End Property
+
+    ''' <summary>The horsepower as the tap screens name it (X13 and MPT 2.8 "1/2", endura and endura Pro "1/2 (Up to 1200 RPM)"), of the values they write and read.</summary>
+    Public ReadOnly Property RptHorsepower As String
+        Get
+            Select Case Horsepower
+                Case HP.One, HP.HP_1 : Return "1"
+                Case HP.ThreeQuarters, HP.HP_0_75 : Return "3/4"
+                Case HP.OneHalf, HP.HP_0_5 : Return "1/2"
+                Case HP.OneThird, HP.HP_0_33 : Return "1/3"
+                Case HP.HP_One_High : Return "1 (Up to 1800 RPM)"
+                Case HP.HP_ThreeQtrs_High : Return "3/4 (Up to 1800 RPM)"
+                Case HP.HP_OneHalf_High, HP.Def_HP_Hi_Spd, HP.Half_EighteenHundred_New : Return "1/2 (Up to 1800 RPM)"
+                Case HP.HP_OneThird_High, HP.Def_One_Third_Hi_Spd, HP.Third_EighteenHundred_New : Return "1/3 (Up to 1800 RPM)"
+                Case HP.HP_One_Low, HP.Def_OneHP, HP.One_TwelveHundred : Return "1 (Up to 1200 RPM)"
+                Case HP.HP_ThreeQtrs_Low, HP.Def_Three_Fourth, HP.ThreeQtr_TwelveHundred : Return "3/4 (Up to 1200 RPM)"
+                Case HP.HP_OneHalf_Low, HP.Def_HP, HP.Half_TwelveHundred : Return "1/2 (Up to 1200 RPM)"
+                Case HP.HP_OneThird_Low, HP.Def_One_Third, HP.Third_TwelveHundred : Return "1/3 (Up to 1200 RPM)"
+                Case Else : Return ""
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property RptDirOfRotation As String
+        Get
+            Return If(Rotation(Tap.Tap1) = Rotation_Direction.CCW, "CCW", If(Rotation(Tap.Tap1) = Rotation_Direction.CW, "CW", ""))
+        End Get
+    End Property
+
+    Public ReadOnly Property RptInputType As String
+        Get
+            Select Case ControlPowerSource
+                Case Ctl_Voltage.AC, Ctl_Voltage.AC_Power, Ctl_Voltage.VAC, Ctl_Voltage.Pwr_24VAC : Return "AC"
+                Case Ctl_Voltage.DC, Ctl_Voltage.DC_Power, Ctl_Voltage.VDC, Ctl_Voltage.Pwr_12VDC : Return "DC"
+                Case Else : Return ""
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property RptOutputType As String
+        Get
+            Select Case OutputState
+                Case Output_Mode.RPM_Out, Output_Mode.Output_TAP4, Output_Mode.OneTap_Sec, Output_Mode.Configured, Output_Mode.LocalPower : Return "T4 Out, T5 12v"
+                Case Output_Mode.None, Output_Mode.Disabled, Output_Mode.NoTaps, Output_Mode.Default : Return "None"
+                Case Else : Return ""
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>A tap's demand as torque of the horsepower's full output (the application's table), "" for no demand.</summary>
+    Public ReadOnly Property RptTorque(tap As Object) As String
+        Get
+            Return If(Demand(tap) = 0, "", Format(Demand(tap) / 255 * Globals.App.GetFullOutputTorque(Horsepower, MotorProductType), "0.00"))
+        End Get
+    End Property
+
+    Public ReadOnly Property RptPctFullOutput(tap As Object) As String
+        Get
+            Return If(Demand(tap) = 0, "", Format(Demand(tap) / 255 * 100, "0.00"))
+        End Get
+    End Property
+
+    ''' <summary>The screens' off delay steps (the X13 screen's table): a delay factor above n of them is stored as code n.</summary>
+    Protected Shared ReadOnly OffDelaySteps As Double() = {0, 5, 8, 10, 12, 15, 21, 31, 41, 47, 63, 83, 110, 145, 193}
+
+    ''' <summary>The on delay steps (codes 0 to 7).</summary>
+    Protected Overridable ReadOnly Property OnDelaySteps As Double()
+        Get
+            Return {0, 10, 21, 31, 41, 50, 63}
+        End Get
+    End Property
+
+    ''' <summary>The delays in seconds the screen offers at this Max. Off Delay.</summary>
+    Protected Overridable Function DelayChoices() As String()
+        Return If(MaxOffDelay < 205, {"0", "13", "30", "45", "60", "90", "120"}, {"0", "30", "45", "60", "90", "120", "200"})
+    End Function
+
+    ''' <summary>The delay factor of a delay in seconds (MaxOffDelay counts 7.5 s).</summary>
+    Protected Overridable Function DelayFactor(seconds As Double) As Double
+        Return seconds * 2048 / MaxOffDelay / 60
+    End Function
+
+    ''' <summary>The offered delay the screen stores as the code, or "???" as the screens show a code none of them stores.</summary>
+    Private Function DelayReading(code As Double, steps As Double()) As String
+        Return If(DelayChoices().FirstOrDefault(Function(s) steps.Count(Function(t) DelayFactor(CDbl(s)) > t) = code), "???")
+    End Function
+
+    Public ReadOnly Property RptOffDelay(tap As Object) As String
+        Get
+            Return DelayReading(OffDelay(tap), OffDelaySteps)
+        End Get
+    End Property
+
+    Public ReadOnly Property RptOnDelay(tap As Object) As String
+        Get
+            Return DelayReading(OnDelay(tap), OnDelaySteps)
+        End Get
+    End Property
+
+#End Region
+
+End Class
+
+Partial Public Class UserMemoryEnduraPro
+
+    ' The endura Pro screen offers shorter delays below a Max. Off Delay of 29 and of 50, and floors the delay factor.
+    Protected Overrides Function DelayChoices() As String()
+        If MaxOffDelay < 29 Then Return {"0", "3", "7", "15", "23", "27"}
+        If MaxOffDelay < 50 Then Return {"0", "8", "16", "25", "40", "52", "60"}
+        Return MyBase.DelayChoices()
+    End Function
+
+    Protected Overrides Function DelayFactor(seconds As Double) As Double
+        Return Math.Floor(MyBase.DelayFactor(seconds))
+    End Function
+
+End Class
+
+Partial Public Class UserMemory_MPT_28
+
+    ' The MPT 2.8 screen offers one list, scales seconds by 4 / 0.1 / MaxOffDelay and stores on delays on the off delay steps.
+    Protected Overrides ReadOnly Property OnDelaySteps As Double()
+        Get
+            Return OffDelaySteps
+        End Get
+    End Property
+
+    Protected Overrides Function DelayChoices() As String()
+        Return {"0", "13", "30", "45", "60", "90", "120"}
+    End Function
+
+    Protected Overrides Function DelayFactor(seconds As Double) As Double
+        Return seconds * 4 / 0.1 / MaxOffDelay
+    End Function
+
+End Class
+
+Partial Public Class UserMemorySyMAXi56
+
+    ''' <summary>The SyMAX i56 screen shows the horsepower as a number ("0.5 HP").</summary>
+    Public Shadows ReadOnly Property RptHorsepower As Double
+        Get
+            Return HorsepowerValue()
+        End Get
+    End Property
 
 End Class
 

@@ -445,87 +445,6 @@ Partial Public Class UserMemory
         End Set
     End Property
 
-    Public Property RptDirOfRotation As Double
-        Get
-            Return CDbl(GetNumber("RptDirOfRotation"))
-        End Get
-        Set(value As Double)
-            SetNumber("RptDirOfRotation", value)
-        End Set
-    End Property
-
-    Public Property RptHorsepower As Double
-        Get
-            Return CDbl(GetNumber("RptHorsepower"))
-        End Get
-        Set(value As Double)
-            SetNumber("RptHorsepower", value)
-        End Set
-    End Property
-
-    Public Property RptInputType As String
-        Get
-            Return GetText("RptInputType")
-        End Get
-        Set(value As String)
-            SetText("RptInputType", value)
-        End Set
-    End Property
-
-    Public Property RptNumOfTaps As Double
-        Get
-            Return CDbl(GetNumber("RptNumOfTaps"))
-        End Get
-        Set(value As Double)
-            SetNumber("RptNumOfTaps", value)
-        End Set
-    End Property
-
-    Public Property RptOffDelay(p1 As Object) As Double
-        Get
-            Return CDbl(GetNumber("RptOffDelay", p1))
-        End Get
-        Set(value As Double)
-            SetNumber("RptOffDelay", value, p1)
-        End Set
-    End Property
-
-    Public Property RptOnDelay(p1 As Object) As Double
-        Get
-            Return CDbl(GetNumber("RptOnDelay", p1))
-        End Get
-        Set(value As Double)
-            SetNumber("RptOnDelay", value, p1)
-        End Set
-    End Property
-
-    Public Property RptOutputType As String
-        Get
-            Return GetText("RptOutputType")
-        End Get
-        Set(value As String)
-            SetText("RptOutputType", value)
-        End Set
-    End Property
-
-    Public Property RptPctFullOutput(p1 As Object) As Double
-        Get
-            Return CDbl(GetNumber("RptPctFullOutput", p1))
-        End Get
-        Set(value As Double)
-            SetNumber("RptPctFullOutput", value, p1)
-        End Set
-    End Property
-
-    Public Property RptTorque(p1 As Object) As Double
-        Get
-            Return CDbl(GetNumber("RptTorque", p1))
-        End Get
-        Set(value As Double)
-            SetNumber("RptTorque", value, p1)
-        End Set
-    End Property
-
     Public Property Serial_Input_Mode_Allowed As Boolean
         Get
             Return GetNumber("Serial_Input_Mode_Allowed") <> 0
@@ -2133,7 +2052,7 @@ Partial Public Class EEMap
         While t IsNot Nothing
             Select Case t.Name
                 Case "UserMemory"
-                    list.InsertRange(0, {"AirflowDemandMax:L:1", "BrakingOption:B:1", "Constant_CFM_Mode:B:1", "Constant_Speed_Mode:B:1", "Constant_Torque_Mode:B:1", "ControlPowerSource:W:1", "CustomerLetters:A:1", "Demand:L:256", "DemandConstant_Airflow:L:256", "DemandMax:L:1", "DemandUnits:W:1", "Discrete_Mode_Allowed:B:1", "FeedbackCoeffD:L:1", "FeedbackCoeffI:L:1", "FeedbackCoeffP:L:1", "FieldAdjustableTaps:B:1", "Firmware:A:1", "GUID_ee:A:1", "GUIDAutoUpdateAllowed:B:1", "Horsepower:W:1", "LowSpeedLimitFlag:B:1", "MaxDemand:L:1", "MaxOffDelay:W:1", "MinDemand:L:1", "MotorOffAtZeroDC:B:1", "MotorProductType:W:1", "MotorVoltage:L:1", "MultAuxOutBlink:L:16", "MultHiLimitRate:L:1", "MultHiLimitSpeed:L:16", "NumPulses:W:1", "OffDelay:L:32", "OffDutyCycle:L:1", "OnDelay:L:16", "OnDemand:L:1", "OpMode:W:1", "OutputState:W:1", "ProgramExpectedInputVoltage:W:1", "ProgramExpectedVoltage:A:256", "PWM_Mode_Allowed:B:1", "PWMDemand:L:39", "PWMFrequencyRange:W:1", "PWMRotation:W:1", "PWMTurnOffPoint:L:1", "PWMTurnOnPoint:L:1", "RegMode:W:1", "RescueMode:B:1", "RescueModeSpeed:L:1", "Rotation:W:32", "RptDirOfRotation:L:1", "RptHorsepower:L:1", "RptInputType:A:1", "RptNumOfTaps:L:1", "RptOffDelay:L:16", "RptOnDelay:L:16", "RptOutputType:A:1", "RptPctFullOutput:L:16", "RptTorque:L:16", "Serial_Input_Mode_Allowed:B:1", "SerialNumberAsBase36:A:1", "SlewOff:W:32", "SlewOn:W:32", "SlewRate:W:15", "SpeedRange:W:1", "TapActive:W:256", "Taps:W:1", "TurnOffPointAsPercent:L:1", "TurnOnPointAsPercent:L:1"})
+                    list.InsertRange(0, {"AirflowDemandMax:L:1", "BrakingOption:B:1", "Constant_CFM_Mode:B:1", "Constant_Speed_Mode:B:1", "Constant_Torque_Mode:B:1", "ControlPowerSource:W:1", "CustomerLetters:A:1", "Demand:L:256", "DemandConstant_Airflow:L:256", "DemandMax:L:1", "DemandUnits:W:1", "Discrete_Mode_Allowed:B:1", "FeedbackCoeffD:L:1", "FeedbackCoeffI:L:1", "FeedbackCoeffP:L:1", "FieldAdjustableTaps:B:1", "Firmware:A:1", "GUID_ee:A:1", "GUIDAutoUpdateAllowed:B:1", "Horsepower:W:1", "LowSpeedLimitFlag:B:1", "MaxDemand:L:1", "MaxOffDelay:W:1", "MinDemand:L:1", "MotorOffAtZeroDC:B:1", "MotorProductType:W:1", "MotorVoltage:L:1", "MultAuxOutBlink:L:16", "MultHiLimitRate:L:1", "MultHiLimitSpeed:L:16", "NumPulses:W:1", "OffDelay:L:32", "OffDutyCycle:L:1", "OnDelay:L:16", "OnDemand:L:1", "OpMode:W:1", "OutputState:W:1", "ProgramExpectedInputVoltage:W:1", "ProgramExpectedVoltage:A:256", "PWM_Mode_Allowed:B:1", "PWMDemand:L:39", "PWMFrequencyRange:W:1", "PWMRotation:W:1", "PWMTurnOffPoint:L:1", "PWMTurnOnPoint:L:1", "RegMode:W:1", "RescueMode:B:1", "RescueModeSpeed:L:1", "Rotation:W:32", "Serial_Input_Mode_Allowed:B:1", "SerialNumberAsBase36:A:1", "SlewOff:W:32", "SlewOn:W:32", "SlewRate:W:15", "SpeedRange:W:1", "TapActive:W:256", "Taps:W:1", "TurnOffPointAsPercent:L:1", "TurnOnPointAsPercent:L:1"})
                 Case "UserMemory5P0"
                     list.InsertRange(0, {"_nvCutNL:B:1", "_nvCfmScl:B:1", "AdjFactor:L:256", "AirflowConstant_CCFM2:L:29", "AltKMultipliers:B:1", "BackupTstatTap:L:1", "BackupVSpdTap:L:1", "CCFM_Version:L:1", "CoolTstatTap:L:1", "CoolVSpdTap:L:1", "DemandFloor:L:1", "Emulate2P3Airflow:B:1", "FieldSelectTaps:W:1", "ForcedEMMode:B:1", "HeatPumpAuxiliaryHeat:B:1", "HeatPumpTstatTap:L:1", "HeatPumpVSpdTap:L:1", "ImportedFrom2P3:B:1", "isInverted:B:1", "LineG:W:1", "LineO:W:1", "MaxTstatTap:L:1", "MaxVSpdTap:L:1", "MinAirFlowValue:L:45", "MinTstatTap:L:1", "MinVSpdTap:L:1", "MultAuxOutLoSpeed:L:1", "MultHiLimitOsc:B:1", "MultK:L:256", "MultKZone:L:13", "OnDemandInterpolation:B:1", "OriginalAirflowConstant:L:29", "ProfileDemand:W:256", "ProfileHeatPumpRunMode:L:5", "ProfileSelectFieldMode:W:1", "ProfileTime:W:256", "TestMode:W:1", "VSpdAlternateW:W:1", "VSpdInstantOff:B:1", "VSpdSlewRateOn:B:1"})
                 Case "SecondaryUserMemory"
