@@ -1,6 +1,8 @@
 Imports System.Diagnostics
 Imports System.Threading
 Imports System.Windows.Forms
+Imports ECM_Objects
+Imports ECM_Toolbox
 Imports ZALVOLOR.Graphing
 
 ' Mono loads its printer list on first use without a lock, and forms share one UI state: tests run one at a time.
@@ -61,16 +63,24 @@ Public Class PrintingTests
     End Sub
 
     <Fact>
-    Public Sub TheReportViewerShowsTheValuesOfAProgramsDataSet()
-        MainFormTests.NewApp()
-        Using f As ECM_Toolbox.frmMain = MainFormTests.NewMainForm()
-            f.Show()
-            Dim mdl As ECM_Objects.ECM_Model = ECM_Objects.Globals.NewModel(ECM_Objects.UserMemory.ProductTypes.EndurA_Pro, "")
-            mdl.EE.ProgramExpectedVoltage(True, "") = "120 VAC"
-            MainFormTests.Run(f, "OpenModel", New ECM_Objects.ECM_Application(""), mdl, False)
+    Public Sub AnEnduraProProgramPrintsItsTapCountAndDelays()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "Printing-enduraPro")
+        Using f As frmMain = MainFormJobTests.NewShownMainForm(dataPath)
+            Dim app As New ECM_Application(Path.Combine(dataPath, "Pump." & ECM_Application.AppFileType))
+            Dim mdl As ECM_Model = ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.Endura_Pro, "")
+            app.Models.Add(mdl)
+            ' As the screen stores 3 taps of 1/2 HP, a Max. Off Delay of 480 s and tap 1 at 50 % with delays on 13 s (code 1), off 30 s (code 6).
+            Dim ee As UserMemory = mdl.EE, tap1 As UserMemory.Tap = UserMemory.Tap.Tap1
+            ee.Taps = 3 : ee.Horsepower = UserMemory.HP.Half_TwelveHundred : ee.MaxOffDelay = 64 : ee.Demand(tap1) = 128 : ee.OnDelay(tap1) = 1 : ee.OffDelay(tap1) = 6
+            ee.ProgramExpectedVoltage(True, "") = "120 VAC"
+            MainFormTests.Run(f, "OpenModel", app, mdl, False)
             RunAsAProgram()
             MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
-            Dim viewer As Control = ProgramTests.Ctl(Of Control)(f.MdiChildren.OfType(Of ECM_Toolbox.frmCrystalRptViewer)().Single(), "CrystalReportViewer1")
+            Dim viewer As Control = ProgramTests.Ctl(Of Control)(f.MdiChildren.OfType(Of frmCrystalRptViewer)().Single(), "CrystalReportViewer1")
+            Dim rpt = CType(CType(viewer, CrystalDecisions.Windows.Forms.CrystalReportViewer).ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+            Dim row As Data.DataRow = CType(rpt.DataSource, Data.DataSet).Tables("ConfigFields").Rows(0)
+            Assert.Equal(New Object() {"3", "1/2 (Up to 1200 RPM)", "20.08", "13", "30"}, {row("txtTapCount"), row("txtHorsepower"), row("txtTorque1"), row("txtOnDelay1"), row("txtDelay1")})
+            ' The viewer shows the data set's values.
             Using page As New Drawing.Printing.PrintDocument
                 AddHandler page.PrintPage, Sub(s, e) MainFormTests.Run(viewer, "OnPaint", New PaintEventArgs(e.Graphics, e.PageBounds))
                 Assert.Contains("120 VAC", PrintedText(AddressOf page.Print))
