@@ -166,6 +166,8 @@ Public Class DeviceJobTests
     <Fact>
     Public Sub TheMyZoneControllersGraphShowsTheMotorsSpeed()
         MacroFormTests.InstallProtocols()
+        ' As frmMain's start sets an empty macro folder: the controller reads it for each command it sends.
+        ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = ECM_Objects.Globals.InitFolder("GroupsAndMacros")
         MainFormTests.NewApp("AllowEVRALIXSpaFunctions")
         Using f As frmMain = MainFormTests.NewMainForm()
             f.Show()

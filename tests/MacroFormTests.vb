@@ -16,6 +16,7 @@ Public Class MacroFormTests
     Private Shared Function MainWithMacroFolder(ByVal dir As String) As frmMain
         For Each file As String In {"rptMacro.xml", Path.Combine("graphics", "Motor.png")}
             Dim target As String = Path.Combine(Application.StartupPath, file)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
             If Not System.IO.File.Exists(target) Then System.IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), target)
         Next
         MainFormTests.NewApp("AllowGroupAndMacroFunctions", "AllowGroupAndMacroFunctions_3_0")
