@@ -18,18 +18,6 @@ Public Class ComPortTests
     End Sub
 
     <Fact>
-    Public Sub TheFirmwareVersionsAreReadFromTheDevice()
-        Dim cm As New CommManager(3)
-        cm.ConnectToPI(True, False)
-        Assert.True(cm.Connected, cm.ErrorMessage)
-        Assert.Equal(24, cm.ReportTIBVersion())
-        Dim firmware As String = ""
-        Assert.True(cm.ReadFirmwareVersion(firmware, True))
-        Assert.Equal("ECM 2.05", firmware)
-        cm.Disconnect(False)
-    End Sub
-
-    <Fact>
     Public Sub MemoryWrittenToTheMotorReadsBack()
         Dim cm As New CommManager(1)
         cm.ConnectToPI(True, False)

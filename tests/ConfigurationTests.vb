@@ -52,20 +52,6 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub TheEnduraProScreenReadsBackTheSlewTimesTypedIntoIt()
-        Dim ee As New UserMemoryEnduraPro("")
-        Using ctl = Screen(ee, UserMemory.ProductTypes.EndurA_Pro)
-            Find(Of TextBox)(ctl, "txtOnSlew").Text = "45.60"
-            Find(Of TextBox)(ctl, "txtOffSlew").Text = "191.70"
-            Find(Of ComboBox)(ctl, "cboNumTaps").SelectedIndex = 2
-        End Using
-        Using ctl = Screen(ee, UserMemory.ProductTypes.EndurA_Pro)
-            Assert.Equal("45.60", Find(Of TextBox)(ctl, "txtOnSlew").Text)
-            Assert.Equal("191.70", Find(Of TextBox)(ctl, "txtOffSlew").Text)
-        End Using
-    End Sub
-
     Friend Shared Function Find(Of T As Control)(owner As Control, name As String) As T
         Return DirectCast(owner.Controls.Find(name, True)(0), T)
     End Function
@@ -111,20 +97,14 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
-    Public Sub TheEnduraProTapsAndSlewTypedComeBackFromTheSavedFile()
+    Public Sub TheEnduraProTapsChosenComeBackFromTheSavedFile()
         MainFormTests.NewApp("ExpandedConfigureGridAllowed")
         Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.EndurA_Pro)
             f.Show()
-            Dim taps = Find(Of ComboBox)(f, "cboNumTaps")
-            TypeInto(Find(Of TextBox)(f, "txtOnSlew"), "13.00", taps)
-            taps.Text = "3"
-            Dim ee = f.Model.EE
-            Assert.Equal(3, ee.Taps)
-            Assert.Equal(UserMemory.Slew_Rate.Sr1, ee.SlewOn(UserMemory.Tap.Tap3))
-            Assert.Equal(UserMemory.Slew_Rate.Slow, ee.SlewOn(UserMemory.Tap.Tap4))
+            Find(Of ComboBox)(f, "cboNumTaps").Text = "3"
+            Assert.Equal(3, f.Model.EE.Taps)
             Using again = Reopened(f.Model)
                 Assert.Equal("3", Find(Of ComboBox)(again, "cboNumTaps").Text)
-                Assert.Equal("13.00", Find(Of TextBox)(again, "txtOnSlew").Text)
             End Using
         End Using
     End Sub

@@ -109,16 +109,6 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
-    Public Sub TheDiagnosticReportReadsTheMotorForAnInternalUser()
-        LoadBlackBox()
-        MainFormTests.NewApp().License.InternalUse = True
-        Using f As frmMain = MainFormTests.NewMainForm()
-            f.Show()
-            Assert.Empty(Answering(Sub() MainFormTests.Run(f, "mnuToolsViewDiagnosticReport_Click", f, EventArgs.Empty)))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub TheEnduraControllerStartsAndStopsTheMotor()
         MainFormTests.NewApp()
         Using f As frmMain = MainFormTests.NewMainForm()

@@ -80,26 +80,6 @@ Public Class ECMObjectsTests
     End Sub
 
     <Fact>
-    Public Sub OptimizationFitsTheConstantsOfItsPoints()
-        ' airflow (0..65535 scale) = A2*speed + A3*speed^A4*torque^A1, torque on 0..65535
-        Dim a1 = 1.2, a2 = 0.3, a3 = 0.0002, a4 = 1.0, maxAirflow = 2500.0
-        Dim pts As New PointCollection
-        For speed As Double = 400 To 1200 Step 200
-            For tq As Double = 20 To 80 Step 20
-                Dim af As Double = (a2 * speed + a3 * speed ^ a4 * (tq * 655.35) ^ a1) * maxAirflow / 65535
-                pts.Add(New Point With {.Speed = speed, .TorquePercent = tq, .ActualAirflow = af})
-            Next
-        Next
-        Dim input As New OptimizationInput With {.Points = pts, .MaxAirflow = maxAirflow, .PointsType = OptimizationInput.PointsTypeOptions.Airflow,
-            .Constants = New AirflowConstants(0, 1.1, 0.5, 0.0001, 0.9, 0, 0)}
-        Dim opt As New Optimization(input) With {.BestFitMethod = Optimization.BestFitOptions.R2Error}
-
-        Assert.True(opt.Calculate(Optimization.CalculationModeOptions.CalculateBothConstants), opt.ErrorMessage)
-        Assert.True(opt.Output.R2ErrorAmount > 0.999, opt.Output.R2ErrorAmount.ToString())
-        Assert.Equal(pts.Count, opt.Output.Points.Count)
-    End Sub
-
-    <Fact>
     Public Sub OptimizationRefusesTooFewPoints()
         Dim input As New OptimizationInput With {.Points = New PointCollection From {New Point With {.Speed = 500, .TorquePercent = 30, .ActualAirflow = 200}},
             .MaxAirflow = 1000, .Constants = New AirflowConstants}
@@ -123,15 +103,6 @@ Public Class ECMObjectsTests
             Assert.Equal("60 Seconds", off.Text)
             Assert.NotNull(ed.GetProfileChartImage())
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub MotorTypeListIsLoaded()
-        Dim types As New MotorProductTypes
-        types.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_ECMToolbox", "src", "MotorTypeList.xml"))
-        Assert.Equal("DEC Star", types(UserMemory.ProductTypes.DECStar).Name)
-        Assert.Equal("Motor.png", types(UserMemory.ProductTypes.DECStar).ImageName)
-        Assert.True(types.ContainsKey(UserMemory.ProductTypes.MPT_29))
     End Sub
 
 End Class

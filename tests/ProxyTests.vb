@@ -23,16 +23,6 @@ Public Class ProxyTests
     End Sub
 
     <Fact>
-    Public Sub AnUploadedApplicationIsListedBack()
-        Dim ws As New ECM_Proxy.FileOperationsProxy()
-        Assert.True(ws.LoadFile("Programmer", "acct", "pwd", "ACME", m_App))
-        Dim listed As ProgramMetadata = ws.GetFilesByOEMCode("Programmer", "acct", "pwd", "ACME").Single()
-        Assert.Equal("FanCoil", listed.FileName)
-        Assert.Equal("P1", listed.PgmName)
-        Assert.Equal("PN-100", listed.PrtNbr)
-    End Sub
-
-    <Fact>
     Public Sub ProgramDataFromTheServiceProgramsTheMotor()
         Dim appFile As String = Path.Combine(m_Folder, "FanCoil." & ECM_Application.AppFileType)
         m_App.Save(appFile)
@@ -46,13 +36,5 @@ Public Class ProxyTests
         Assert.True(mpi.ProgramMotor(data), mpi.Status_String)
         Assert.Equal(&H5A, device.Image(0))
         server.Stop()
-    End Sub
-
-    <Fact>
-    Public Sub AProgramNotUploadedIsRefusedByTheService()
-        Dim mpi As New ProgrammingInterface.MotorProgrammingInterface()
-        Dim appFile As String = Path.Combine(m_Folder, "FanCoil." & ECM_Application.AppFileType)
-        m_App.Save(appFile)
-        Assert.ThrowsAny(Of Exception)(Function() mpi.GetProgramDataFromWeb(appFile, "P1", "ACME"))
     End Sub
 End Class

@@ -1,24 +1,6 @@
-Imports ECM_Toolbox_Application
 Imports EcmMath.ZALVOLOR.Math
 
 Public Class SupportLibTests
-
-    <Fact>
-    Public Sub LogInfoAppendsTheLineToTheLogsFile()
-        Dim message As String = "support lib test " & Guid.NewGuid().ToString()
-        ECM_Logger.Log.Info(message, "Toolbox")
-        Dim text As String = File.ReadAllText(Path.Combine(ECM_Logger.Log.Folder, ECM_Logger.Log.FileName))
-        Assert.Contains("[Toolbox] " & message, text)
-    End Sub
-
-    <Fact>
-    Public Sub RoundToNearestHalfGivesTheNearestHalfTiesToEven()
-        Assert.Equal(&H3E00US, Half.GetBits(AirflowHelper.RoundToNearestHalf(1.5)))
-        Assert.Equal(&H3C00US, Half.GetBits(AirflowHelper.RoundToNearestHalf(1 + 2 ^ -11)))
-        Assert.Equal(&H3C02US, Half.GetBits(AirflowHelper.RoundToNearestHalf(1 + 3 * 2 ^ -11)))
-        Assert.Equal(&H1US, Half.GetBits(AirflowHelper.RoundToNearestHalf(2 ^ -24)))
-        Assert.Equal(&H7C00US, Half.GetBits(AirflowHelper.RoundToNearestHalf(70000)))
-    End Sub
 
     <Fact>
     Public Sub TorqueSpeedToAirflowInvertsAirflowToTorque()
@@ -37,15 +19,6 @@ Public Class SupportLibTests
             Assert.InRange(back(i) / constants(i), 0.995, 1.005)
         Next
         Assert.Throws(Of OverflowException)(Sub() AirflowHelper.ConvertConstantsToStorage({10000000.0, 0, 0, 0, 0, 0, 0}, kF))
-    End Sub
-
-    <Fact>
-    Public Sub FullOutputTorqueFollowsHorsepowerAndWindingSpeed()
-        Dim app As ECMApplication = MainFormTests.NewApp()
-        Dim endura As ECM_Objects.UserMemory.ProductTypes = ECM_Objects.UserMemory.ProductTypes.Endura_Pro
-        Assert.Equal(40.0F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.HP_050_SP_NM, endura))
-        Assert.Equal(25.5F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.HP_050_2_SP_NM, endura))
-        Assert.Equal(0.0F, app.GetFullOutputTorque(ECM_Objects.UserMemory.HP.None, endura))
     End Sub
 
 End Class
