@@ -3,19 +3,7 @@ Imports LogControl = ComPortLogControl.ComPortLogControl
 
 <Collection("EcmDevice")>
 Public Class ComPortTests
-    Implements IDisposable
-
-    Private ReadOnly m_Device As New EcmDevice.Device()
-    Private ReadOnly m_Server As New EcmDevice.Server(m_Device)
-
-    Public Sub New()
-        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & m_Server.Start(0)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        CommManager.Close()
-        m_Server.Stop()
-    End Sub
+    Inherits DeviceStandInTest
 
     <Fact>
     Public Sub MemoryWrittenToTheMotorReadsBack()

@@ -2,12 +2,11 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports ECM_Toolbox
 
-' frmMain's device jobs against the device stand-in, behind the licence checks (see MainFormTests).
-<Collection("EcmDevice")>
-Public Class DeviceJobTests
+' Each test with a new device stand-in, which the serial library is pointed at (ComPortTests, DeviceJobTests).
+Public MustInherit Class DeviceStandInTest
     Implements IDisposable
 
-    Private ReadOnly m_Device As New EcmDevice.Device()
+    Protected ReadOnly m_Device As New EcmDevice.Device()
     Private ReadOnly m_Server As New EcmDevice.Server(m_Device)
 
     Public Sub New()
@@ -18,32 +17,30 @@ Public Class DeviceJobTests
         ECM_ComPort_IO_Lib.CommManager.Close()
         m_Server.Stop()
     End Sub
+End Class
 
-    ''' <summary>Runs the job, answering OK to each modal dialog; returns the message boxes' texts.</summary>
+' frmMain's device jobs against the device stand-in, behind the licence checks (see MainFormTests).
+<Collection("EcmDevice")>
+Public Class DeviceJobTests
+    Inherits DeviceStandInTest
+
+    ''' <summary>Runs the job, answering OK to each modal dialog (up to nine); returns the message boxes' texts.</summary>
     Friend Shared Function Answering(ByVal job As Action) As List(Of String)
         Dim messages As New List(Of String)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If Not f.Modal OrElse Not f.Visible Then Continue For
-                                   Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                   If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
-                                   If TypeOf f Is PrintPreviewDialog Then
-                                       ' The preview's own print button: the document to the printer.
-                                       Dim doc As Drawing.Printing.PrintDocument = CType(f, PrintPreviewDialog).Document
-                                       doc.PrintController = New Drawing.Printing.StandardPrintController()
-                                       doc.Print()
-                                   End If
-                                   f.DialogResult = DialogResult.OK
-                                   Exit For
-                               Next
-                           End Sub
-        t.Start()
-        Try
+        Dim ok As Action(Of Form) = Sub(f)
+                                        Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                        If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
+                                        If TypeOf f Is PrintPreviewDialog Then
+                                            ' The preview's own print button: the document to the printer.
+                                            Dim doc As Drawing.Printing.PrintDocument = CType(f, PrintPreviewDialog).Document
+                                            doc.PrintController = New Drawing.Printing.StandardPrintController()
+                                            doc.Print()
+                                        End If
+                                        f.DialogResult = DialogResult.OK
+                                    End Sub
+        Using MainFormJobTests.Answer(Enumerable.Repeat(ok, 9).ToArray())
             job()
-        Finally
-            t.Dispose()
-        End Try
+        End Using
         Return messages
     End Function
 

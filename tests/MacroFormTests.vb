@@ -47,6 +47,17 @@ Public Class MacroFormTests
         fm.SaveGroup(g)
     End Sub
 
+    ''' <summary>Runs the check on the editor opened on the seeded files (in a shown frmMain), its macro selected, and on the folder.</summary>
+    Private Shared Sub OnTheSeededMacro(ByVal check As Action(Of frmMacros, String))
+        Dim dir As String = Folder()
+        SeedFiles(dir)
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim editor As frmMacros = OpenEditor(f)
+            ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
+            check(editor, dir)
+        End Using
+    End Sub
+
     ''' <summary>The protocol files shipped beside the program, in the documents folder the program reads them from.</summary>
     Friend Shared Sub InstallProtocols()
         For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.ECM_Protocol")
@@ -131,38 +142,30 @@ Public Class MacroFormTests
 
     <Fact>
     Public Sub RenamingAMacroCarriesTheNameIntoItsGroupAndFiles()
-        Dim dir As String = Folder()
-        SeedFiles(dir)
-        Using f As frmMain = MainWithMacroFolder(dir)
-            Dim editor As frmMacros = OpenEditor(f)
-            ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
-            MainFormJobTests.Answer(Sub(d)
-                       ProgramTests.Ctl(Of TextBox)(d, "txtName").Text = "Fan Go"
-                       MainFormTests.Run(d, "btnOk_Click", d, EventArgs.Empty)
-                   End Sub)
-            MainFormTests.Run(editor, "btnEdit1_Click", editor, EventArgs.Empty)
-            Assert.Equal(New String() {"Fan Go.ECM_Macro", "Morning.ECM_Group"}, Directory.GetFiles(dir).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
-            Assert.Equal("Fan Go", CType(New MacroFileManager With {.UserFilesPath = dir}.GetGroups()(0).Items(0), GroupMacroName).Name)
-        End Using
+        OnTheSeededMacro(Sub(editor, dir)
+                             MainFormJobTests.Answer(Sub(d)
+                                                         ProgramTests.Ctl(Of TextBox)(d, "txtName").Text = "Fan Go"
+                                                         MainFormTests.Run(d, "btnOk_Click", d, EventArgs.Empty)
+                                                     End Sub)
+                             MainFormTests.Run(editor, "btnEdit1_Click", editor, EventArgs.Empty)
+                             Assert.Equal(New String() {"Fan Go.ECM_Macro", "Morning.ECM_Group"}, Directory.GetFiles(dir).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+                             Assert.Equal("Fan Go", CType(New MacroFileManager With {.UserFilesPath = dir}.GetGroups()(0).Items(0), GroupMacroName).Name)
+                         End Sub)
     End Sub
 
     <Fact>
     Public Sub AMacroAGroupUsesIsNotDeleted()
-        Dim dir As String = Folder()
-        SeedFiles(dir)
-        Using f As frmMain = MainWithMacroFolder(dir)
-            Dim editor As frmMacros = OpenEditor(f)
-            ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
-            Dim refusal As String = Nothing
-            MainFormJobTests.Answer(Sub(d)
-                       refusal = d.Text
-                       d.DialogResult = DialogResult.OK
-                   End Sub)
-            MainFormTests.Run(editor, "btnDelete_Click", editor, EventArgs.Empty)
-            Assert.Equal("Macro In Use", refusal)
-            Assert.Equal(1, ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").Items.Count)
-            Assert.True(System.IO.File.Exists(Path.Combine(dir, "Fan Start.ECM_Macro")))
-        End Using
+        OnTheSeededMacro(Sub(editor, dir)
+                             Dim refusal As String = Nothing
+                             MainFormJobTests.Answer(Sub(d)
+                                                         refusal = d.Text
+                                                         d.DialogResult = DialogResult.OK
+                                                     End Sub)
+                             MainFormTests.Run(editor, "btnDelete_Click", editor, EventArgs.Empty)
+                             Assert.Equal("Macro In Use", refusal)
+                             Assert.Equal(1, ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").Items.Count)
+                             Assert.True(System.IO.File.Exists(Path.Combine(dir, "Fan Start.ECM_Macro")))
+                         End Sub)
     End Sub
     <Fact>
     Public Sub AGroupMailedWithTheDefaultFolderReachesTheOutbox()
