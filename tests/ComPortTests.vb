@@ -3,31 +3,7 @@ Imports LogControl = ComPortLogControl.ComPortLogControl
 
 <Collection("EcmDevice")>
 Public Class ComPortTests
-    Implements IDisposable
-
-    Private ReadOnly m_Device As New EcmDevice.Device()
-    Private ReadOnly m_Server As New EcmDevice.Server(m_Device)
-
-    Public Sub New()
-        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & m_Server.Start(0)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        CommManager.Close()
-        m_Server.Stop()
-    End Sub
-
-    <Fact>
-    Public Sub TheFirmwareVersionsAreReadFromTheDevice()
-        Dim cm As New CommManager(3)
-        cm.ConnectToPI(True, False)
-        Assert.True(cm.Connected, cm.ErrorMessage)
-        Assert.Equal(24, cm.ReportTIBVersion())
-        Dim firmware As String = ""
-        Assert.True(cm.ReadFirmwareVersion(firmware, True))
-        Assert.Equal("ECM 2.05", firmware)
-        cm.Disconnect(False)
-    End Sub
+    Inherits DeviceStandInTest
 
     <Fact>
     Public Sub MemoryWrittenToTheMotorReadsBack()
