@@ -118,6 +118,8 @@ Public Class ConfigurationTests
             Dim taps = Find(Of ComboBox)(f, "cboNumTaps")
             TypeInto(Find(Of TextBox)(f, "txtOnSlew"), "13.00", taps)
             taps.Text = "3"
+            Dim chosen = {"3/4 (Up to 1200 RPM)", "DC", "None"}, combos = {"cboHP", "cboInputType", "cboOutputType"}
+            For i = 0 To 2 : Find(Of ComboBox)(f, combos(i)).Text = chosen(i) : Next
             Dim ee = f.Model.EE
             Assert.Equal(3, ee.Taps)
             Assert.Equal(UserMemory.Slew_Rate.Sr1, ee.SlewOn(UserMemory.Tap.Tap3))
@@ -125,6 +127,7 @@ Public Class ConfigurationTests
             Using again = Reopened(f.Model)
                 Assert.Equal("3", Find(Of ComboBox)(again, "cboNumTaps").Text)
                 Assert.Equal("13.00", Find(Of TextBox)(again, "txtOnSlew").Text)
+                Assert.Equal(chosen, combos.Select(Function(c) Find(Of ComboBox)(again, c).Text))
             End Using
         End Using
     End Sub

@@ -308,10 +308,11 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Ctl_Voltage
+        ' The endura Pro screen writes AC_Power/DC_Power and shows them again as AC/DC.
         AC = 0
-        AC_Power = 1
+        AC_Power = 0
         DC = 2
-        DC_Power = 3
+        DC_Power = 2
         Pwr_12VDC = 4
         Pwr_24VAC = 5
         VAC = 6
@@ -438,30 +439,31 @@ Partial Public Class UserMemory
     Public Enum HP
         ' The Explorer i10's 1200 RPM horsepowers are 0 to 4 (1/5, 1/3, 1/2, 3/4, 1 as its list orders them) and its
         ' 1800 RPM ones above 6, as its PWM panel takes Horsepower > 6 for an 1800 RPM motor.
+        ' The endura Pro screen writes the _TwelveHundred/_EighteenHundred_New names and shows them again as its Def_ and _SP_NM ones.
         CR34_0_045 = 0
-        Def_HP = 149
-        Def_HP_Hi_Spd = 150
-        Def_OneHP = 151
-        Def_One_Third = 152
-        Def_One_Third_Hi_Spd = 5
-        Def_Three_Fourth = 6
+        Def_HP = 47
+        Def_HP_Hi_Spd = 46
+        Def_OneHP = 73
+        Def_One_Third = 81
+        Def_One_Third_Hi_Spd = 80
+        Def_Three_Fourth = 82
         EPA = 7
         EPF = 8
         EPM = 9
         EPN = 10
         EPP = 11
         HP3900 = 12
-        HP_033_2_SP_NM = 13
-        HP_033_SP_NM = 14
-        HP_050_2_SP_NM = 15
-        HP_050_SP_NM = 16
-        HP_075_SP_NM = 17
+        HP_033_2_SP_NM = 80
+        HP_033_SP_NM = 81
+        HP_050_2_SP_NM = 46
+        HP_050_SP_NM = 47
+        HP_075_SP_NM = 82
         HP_0_33 = 18
         HP_0_5 = 19
         HP_0_75 = 20
         HP_1 = 21
         HP1 = 21
-        HP_100_SP_NM = 22
+        HP_100_SP_NM = 73
         HP_1_2 = 23
         HP_1_OVER_1_1200 = 4
         HP_1_OVER_1_1800 = 25
@@ -789,6 +791,7 @@ Partial Public Class UserMemory
         ' Codes follow the order of each product's output list: DEC Star's Dis…EON_Blink (the 5P0's Off and 2.3 blink take its codes),
         ' the 3P0's Off, RPM_MODE, Blink_Code; the 59 and the 42fr/MPT 2.9 editors name the same codes.
         ' The Explorer i10's report speed No/Yes are its aux output Off/RPM Mode; the SyMAX i56's Off/RPM are its list's 0/1.
+        ' The endura Pro screen writes Output_TAP4/Disabled and shows them again as OneTap_Sec/NoTaps.
         Blink = 2
         Blink_Code = 2
         Blink_Mode = 2
@@ -843,8 +846,8 @@ Partial Public Class UserMemory
         eTach = 48
         High_Range = 49
         Low_Range = 50
-        NoTaps = 51
-        OneTap_Sec = 52
+        NoTaps = 9
+        OneTap_Sec = 30
         Constant_Output = 53
         Data = 54
         Pulse_HiLine = 55

@@ -342,12 +342,12 @@ Partial Public Class UserMemory
                 Case HP.OneThird, HP.HP_0_33 : Return "1/3"
                 Case HP.HP_One_High : Return "1 (Up to 1800 RPM)"
                 Case HP.HP_ThreeQtrs_High : Return "3/4 (Up to 1800 RPM)"
-                Case HP.HP_OneHalf_High, HP.Def_HP_Hi_Spd, HP.Half_EighteenHundred_New : Return "1/2 (Up to 1800 RPM)"
-                Case HP.HP_OneThird_High, HP.Def_One_Third_Hi_Spd, HP.Third_EighteenHundred_New : Return "1/3 (Up to 1800 RPM)"
-                Case HP.HP_One_Low, HP.Def_OneHP, HP.One_TwelveHundred : Return "1 (Up to 1200 RPM)"
-                Case HP.HP_ThreeQtrs_Low, HP.Def_Three_Fourth, HP.ThreeQtr_TwelveHundred : Return "3/4 (Up to 1200 RPM)"
-                Case HP.HP_OneHalf_Low, HP.Def_HP, HP.Half_TwelveHundred : Return "1/2 (Up to 1200 RPM)"
-                Case HP.HP_OneThird_Low, HP.Def_One_Third, HP.Third_TwelveHundred : Return "1/3 (Up to 1200 RPM)"
+                Case HP.HP_OneHalf_High, HP.Half_EighteenHundred_New : Return "1/2 (Up to 1800 RPM)"
+                Case HP.HP_OneThird_High, HP.Third_EighteenHundred_New : Return "1/3 (Up to 1800 RPM)"
+                Case HP.HP_One_Low, HP.One_TwelveHundred : Return "1 (Up to 1200 RPM)"
+                Case HP.HP_ThreeQtrs_Low, HP.ThreeQtr_TwelveHundred : Return "3/4 (Up to 1200 RPM)"
+                Case HP.HP_OneHalf_Low, HP.Half_TwelveHundred : Return "1/2 (Up to 1200 RPM)"
+                Case HP.HP_OneThird_Low, HP.Third_TwelveHundred : Return "1/3 (Up to 1200 RPM)"
                 Case Else : Return ""
             End Select
         End Get
@@ -362,8 +362,8 @@ Partial Public Class UserMemory
     Public ReadOnly Property RptInputType As String
         Get
             Select Case ControlPowerSource
-                Case Ctl_Voltage.AC, Ctl_Voltage.AC_Power, Ctl_Voltage.VAC, Ctl_Voltage.Pwr_24VAC : Return "AC"
-                Case Ctl_Voltage.DC, Ctl_Voltage.DC_Power, Ctl_Voltage.VDC, Ctl_Voltage.Pwr_12VDC : Return "DC"
+                Case Ctl_Voltage.AC, Ctl_Voltage.VAC, Ctl_Voltage.Pwr_24VAC : Return "AC"
+                Case Ctl_Voltage.DC, Ctl_Voltage.VDC, Ctl_Voltage.Pwr_12VDC : Return "DC"
                 Case Else : Return ""
             End Select
         End Get
@@ -372,8 +372,8 @@ Partial Public Class UserMemory
     Public ReadOnly Property RptOutputType As String
         Get
             Select Case OutputState
-                Case Output_Mode.RPM_Out, Output_Mode.Output_TAP4, Output_Mode.OneTap_Sec, Output_Mode.Configured, Output_Mode.LocalPower : Return "T4 Out, T5 12v"
-                Case Output_Mode.None, Output_Mode.Disabled, Output_Mode.NoTaps, Output_Mode.Default : Return "None"
+                Case Output_Mode.RPM_Out, Output_Mode.Output_TAP4, Output_Mode.Configured, Output_Mode.LocalPower : Return "T4 Out, T5 12v"
+                Case Output_Mode.None, Output_Mode.Disabled, Output_Mode.Default : Return "None"
                 Case Else : Return ""
             End Select
         End Get
