@@ -97,14 +97,17 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
-    Public Sub TheEnduraProTapsChosenComeBackFromTheSavedFile()
+    Public Sub TheEnduraProChoicesComeBackFromTheSavedFile()
         MainFormTests.NewApp("ExpandedConfigureGridAllowed")
         Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.EndurA_Pro)
             f.Show()
             Find(Of ComboBox)(f, "cboNumTaps").Text = "3"
+            Dim chosen = {"3/4 (Up to 1200 RPM)", "DC", "None"}, combos = {"cboHP", "cboInputType", "cboOutputType"}
+            For i = 0 To 2 : Find(Of ComboBox)(f, combos(i)).Text = chosen(i) : Next
             Assert.Equal(3, f.Model.EE.Taps)
             Using again = Reopened(f.Model)
                 Assert.Equal("3", Find(Of ComboBox)(again, "cboNumTaps").Text)
+                Assert.Equal(chosen, combos.Select(Function(c) Find(Of ComboBox)(again, c).Text))
             End Using
         End Using
     End Sub
