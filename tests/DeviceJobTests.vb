@@ -82,6 +82,7 @@ Public Class DeviceJobTests
         diag.LastDataPointSlot = 3
         diag.SerialNumberAsBase36 = "7QX41K2"
         diag.Group(0) = "AB1234"
+        For slot As Integer = 0 To 3 : diag.SpeedLastDataPoint(slot) = 1000 + 100 * slot : Next
         For i As Integer = 0 To diag.UserMemoryBytesToReadWrite - 1
             m_Device.Image(i) = diag.ByteValueAt(i)
         Next
@@ -98,6 +99,9 @@ Public Class DeviceJobTests
             Assert.Empty(Answering(Sub() MainFormTests.Run(f, "mnuToolsViewDiagnosticReport_Click", f, EventArgs.Empty)))
             Dim report As frmDiagnosticReport = f.MdiChildren.OfType(Of frmDiagnosticReport)().Single()
             Assert.Equal("7QX41K2", ProgramTests.Ctl(Of TextBox)(ProgramTests.Ctl(Of Control)(report, "ucCtl_Diagnostic"), "txtSerialNumber").Text)
+            ' Speed (Last Recorded) is the newest point, slot LastDataPointSlot 3; History 3 the oldest.
+            Dim ld As C1.Win.C1FlexGrid.C1FlexGrid = ProgramTests.Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(ProgramTests.Ctl(Of Control)(report, "ucCtl_Diagnostic"), "gLD")
+            Assert.Equal({"1300", "1200", "1100", "1000"}, {"speed_0", "speed_1", "speed_2", "speed_3"}.Select(Function(n) CStr(ld(Enumerable.Range(1, ld.Rows.Count - 1).Single(Function(r) CStr(ld(r, 2)) = n), 1))).ToArray())
             Dim text As String = PrintingTests.PrintedText(Sub() Assert.Empty(Answering(Sub() MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty))))
             Assert.Contains("BlaKBox Diagnostic", text)
             Assert.Contains("7QX41K2", text)

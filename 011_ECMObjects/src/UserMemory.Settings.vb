@@ -1011,10 +1011,10 @@ Partial Public Class SecondaryUserMemory
 
     Public Property BusVoltageLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("BusVoltageLastDataPoint", p1))
+            Return CDbl(GetNumber("BusVoltageLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("BusVoltageLastDataPoint", value, p1)
+            SetNumber("BusVoltageLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
@@ -1047,10 +1047,10 @@ Partial Public Class SecondaryUserMemory
 
     Public Property DemandLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("DemandLastDataPoint", p1))
+            Return CDbl(GetNumber("DemandLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("DemandLastDataPoint", value, p1)
+            SetNumber("DemandLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
@@ -1245,10 +1245,10 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ShaftWattsLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("ShaftWattsLastDataPoint", p1))
+            Return CDbl(GetNumber("ShaftWattsLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("ShaftWattsLastDataPoint", value, p1)
+            SetNumber("ShaftWattsLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
@@ -1290,19 +1290,19 @@ Partial Public Class SecondaryUserMemory
 
     Public Property SpeedLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("SpeedLastDataPoint", p1))
+            Return CDbl(GetNumber("SpeedLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("SpeedLastDataPoint", value, p1)
+            SetNumber("SpeedLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
     Public Property TemperatureLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("TemperatureLastDataPoint", p1))
+            Return CDbl(GetNumber("TemperatureLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("TemperatureLastDataPoint", value, p1)
+            SetNumber("TemperatureLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
@@ -1416,10 +1416,10 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TimestampLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("TimestampLastDataPoint", p1))
+            Return CDbl(GetNumber("TimestampLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("TimestampLastDataPoint", value, p1)
+            SetNumber("TimestampLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
@@ -1655,19 +1655,19 @@ Partial Public Class SecondaryUserMemory3P0
 
     Public Property FlagsLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("FlagsLastDataPoint", p1))
+            Return CDbl(GetNumber("FlagsLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("FlagsLastDataPoint", value, p1)
+            SetNumber("FlagsLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
     Public Property InputWattsLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("InputWattsLastDataPoint", p1))
+            Return CDbl(GetNumber("InputWattsLastDataPoint", If(p1, LastDataPointSlot)))
         End Get
         Set(value As Double)
-            SetNumber("InputWattsLastDataPoint", value, p1)
+            SetNumber("InputWattsLastDataPoint", value, If(p1, LastDataPointSlot))
         End Set
     End Property
 
