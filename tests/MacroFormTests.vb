@@ -251,9 +251,9 @@ Public Class MacroFormTests
     Public Sub TheWizardBuildsAMacroFromAnICM2File()
         InstallProtocols()
         Dim dir As String = Folder()
-        ' An ICM2 sheet in torque mode (F31 5) of a 1 HP motor (B26), 40 Oz-ft on tap A (D77), a 30 s slew (H90):
+        ' An ICM2 sheet in torque mode (F31 5) of a ½ HP motor (B26), 21 Oz-ft on tap A (D77), a 30 s slew (H90):
         ' rows 1 to 6 and 32 to 38 are text lines, the other rows eight cells, each followed by a space.
-        Dim cells As New Dictionary(Of String, String) From {{"B26", "1"}, {"F31", "5"}, {"D77", "40"}, {"H90", "30"}}
+        Dim cells As New Dictionary(Of String, String) From {{"B26", "0.5"}, {"F31", "5"}, {"D77", "21"}, {"H90", "30"}}
         Dim file As String = Path.Combine(dir, "Fan.ICM2")
         System.IO.File.WriteAllLines(file, Enumerable.Range(1, 98).Select(Function(row) If(row <= 6 OrElse (row >= 32 AndAlso row <= 38), "",
             String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & " ")))))
@@ -273,7 +273,8 @@ Public Class MacroFormTests
             Dim editor As frmMacros = f.MdiChildren.OfType(Of frmMacros)().Single()
             Dim made As Macro = ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").Items.Cast(Of Macro)().Single(Function(m) m.Name = "Fan")
             Assert.Equal({"SetDirection", "SetCutbackSpeed", "SetCutbackSlope", "SetSlewRate", "SetTorque", "Start", "mdelay", "Stop"}, made.Commands.Cast(Of Command)().Select(Function(c) c.Name).ToArray())
-            Assert.Equal(40.0, Convert.ToDouble(made.Commands(4).Arguments(0).Value))
+            ' 21 of the ½ HP motor's full 42 Oz-ft: 50 % in tenths of a percent, as the device takes SetTorque.
+            Assert.Equal(500.0, Convert.ToDouble(made.Commands(4).Arguments(0).Value))
         End Using
     End Sub
 End Class

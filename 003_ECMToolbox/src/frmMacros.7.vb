@@ -297,6 +297,8 @@ Partial Public Class frmMacros
         MostRecentDemand = CommandValue 'This will ultimately be the "full demand" as well because the most recent demand is
         'always used for all calculations
         If OutputOfRange = False Then
+            ' The command takes tenths of a percent of the full torque MaxDemand: 21 of 42 Oz-ft is 500.
+            CommandValue = Int(CommandValue * 1000 / MaxDemand + 0.5)
             ' CommandValue is split into a low byte and a high byte. For example, 1000 gives 232
             ' at index 5 and 3 at index 6. MostRecentDemand has already been overwritten at this
             ' point, even when the value is out of range.
