@@ -168,7 +168,11 @@ Public Class MainFormJobTests
             Dim icm2 As String = Path.Combine(dataPath, "Coil.ICM")
             File.WriteAllLines(icm2, Enumerable.Range(1, 98).Select(Function(row) If(row <= 6 OrElse (row >= 32 AndAlso row <= 38), "ECM 2.3 program",
                 String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & "   ")))))
-            Answer(Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK))
+            ' The application dialog takes its prefilled notes on OK (a refusal cancels the import).
+            Answer(Sub(d) d.BeginInvoke(Sub()
+                                             ProgramTests.Ctl(Of Button)(d, "cmdOK").PerformClick()
+                                             If d.DialogResult <> DialogResult.OK Then d.DialogResult = DialogResult.Cancel
+                                         End Sub), Reply(DialogResult.OK), Reply(DialogResult.OK))
             MainFormTests.Run(f, "Import2P3Pgm", icm2)
             Dim editor As frmEditor = CType(f.ActiveMdiChild, frmEditor)
             Dim read = Function(ee As UserMemory) New Object() {ee.Rotation, ee.RegMode, ee.Horsepower, ee.MultHiLimitSpeed, ee.AirflowDemandMax, ee.DemandConstant_Airflow(UserMemory.ConstantLetter.Const_C)}

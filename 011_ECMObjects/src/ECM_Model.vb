@@ -77,9 +77,9 @@ Partial Public Class ECM_Model
         Return CType([Enum].Parse(GetType(T), prefix & value, True), T)
     End Function
 
-    ''' <summary>Notes are stored in XML attributes: control characters other than tab and line breaks are dropped.</summary>
+    ''' <summary>Only what the application dialog's notes check takes stays: letters, digits, spaces, underscores and dashes.</summary>
     Public Shared Function RemoveInvalidNotesChars(notes As String) As String
-        Return New String(If(notes, "").Where(Function(c) Not Char.IsControl(c) OrElse c = vbTab OrElse c = vbCr OrElse c = vbLf).ToArray())
+        Return New String(If(notes, "").Where(Function(c) Char.IsLetterOrDigit(c) OrElse " _-".Contains(c)).ToArray())
     End Function
 
 #Region " Distributor files "
