@@ -87,4 +87,20 @@ Public Class PrintingTests
             End Using
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AnEnduraOneProgramPrintsTheInputTypeItsScreenChose()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "Printing-enduraOne")
+        Using f As frmMain = MainFormJobTests.NewShownMainForm(dataPath)
+            Dim app As New ECM_Application(Path.Combine(dataPath, "Pump." & ECM_Application.AppFileType))
+            app.Models.Add(ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.EnduraOne, ""))
+            MainFormTests.Run(f, "OpenModel", app, app.Models(0), False)
+            ConfigurationTests.Find(Of ComboBox)(f.MdiChildren.Single(), "cboInputType").Text = "DC"
+            RunAsAProgram()
+            MainFormTests.Run(f, "mnuFilePrint_Click", f, EventArgs.Empty)
+            Dim viewer = CType(ProgramTests.Ctl(Of Control)(f.MdiChildren.OfType(Of frmCrystalRptViewer)().Single(), "CrystalReportViewer1"), CrystalDecisions.Windows.Forms.CrystalReportViewer)
+            Dim row As Data.DataRow = CType(CType(viewer.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource, Data.DataSet).Tables("ConfigFields").Rows(0)
+            Assert.Equal(New Object() {"DC", "Tap 2 or 3"}, {row("txtInputType"), row("lblTap2")})
+        End Using
+    End Sub
 End Class

@@ -308,13 +308,14 @@ Partial Public Class UserMemory
     End Enum
 
     Public Enum Ctl_Voltage
-        ' The endura Pro screen writes AC_Power/DC_Power and shows them again as AC/DC.
+        ' The endura Pro screen writes AC_Power/DC_Power and shows them again as AC/DC; the MPT 2.8
+        ' screen writes Pwr_24VAC/Pwr_12VDC and its print reads them as AC/DC.
         AC = 0
         AC_Power = 0
         DC = 2
         DC_Power = 2
-        Pwr_12VDC = 4
-        Pwr_24VAC = 5
+        Pwr_12VDC = 2
+        Pwr_24VAC = 0
         VAC = 6
         VDC = 7
     End Enum

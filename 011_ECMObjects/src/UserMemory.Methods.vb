@@ -362,8 +362,8 @@ Partial Public Class UserMemory
     Public ReadOnly Property RptInputType As String
         Get
             Select Case ControlPowerSource
-                Case Ctl_Voltage.AC, Ctl_Voltage.VAC, Ctl_Voltage.Pwr_24VAC : Return "AC"
-                Case Ctl_Voltage.DC, Ctl_Voltage.VDC, Ctl_Voltage.Pwr_12VDC : Return "DC"
+                Case Ctl_Voltage.AC, Ctl_Voltage.VAC : Return "AC"
+                Case Ctl_Voltage.DC, Ctl_Voltage.VDC : Return "DC"
                 Case Else : Return ""
             End Select
         End Get
