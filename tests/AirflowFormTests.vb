@@ -28,12 +28,14 @@ Public Class AirflowFormTests
         Return f
     End Function
 
-    ''' <summary>A DEC Star session's nameplate voltage, horsepower and algorithm version come back as chosen; it saves again (a refusal's box is answered, so the save fails instead of hanging).</summary>
-    <Fact>
-    Public Sub ASessionIsSavedAndOpenedAgainWithItsNameplate()
-        Using f As frmMain = NewSession("Blower 7", "AllowCCFM2_DEC_Star")
+    ''' <summary>A DEC Star or a 5.0 ("stdX13 5 0", ECMtr's voltages and horsepower) session's nameplate voltage, horsepower and algorithm version come back as chosen; it saves again (a refusal's box is answered, so the save fails instead of hanging).</summary>
+    <Theory>
+    <InlineData("DEC Star", "277", "3/4", "AllowCCFM2_DEC_Star")>
+    <InlineData("stdX13 5 0", "240", "1/2", "AllowAirflowFunctions_5_0", "AllowCCFM2_5_0")>
+    Public Sub ASessionIsSavedAndOpenedAgainWithItsNameplate(ByVal product As String, ByVal voltage As String, ByVal horsepower As String, ByVal ParamArray flags() As String)
+        Using f As frmMain = NewSession("Blower 7", flags)
             Dim names As String() = {"cboMotorProductType", "cboNameplateVoltage", "cboHorsepower", "cboAlgoVer"}
-            Dim chosen As String() = {"DEC Star", "277", "3/4", "2"}
+            Dim chosen As String() = {product, voltage, horsepower, "2"}
             For i As Integer = 0 To 3
                 Ctl(Of ComboBox)(CType(f.ActiveMdiChild, frmAirflowCalc), names(i)).SelectedItem = chosen(i)
             Next
@@ -225,28 +227,6 @@ Public Class AirflowFormTests
             Next
             Assert.Equal(484, af.Session.CurrentSessionStep.OriginalPoints(0).ActualAirflow, 6)
             Assert.Equal(484, af.Session.CurrentSessionStep.OriginalPoints(0).ObjectiveAirflow, 6)
-        End Using
-    End Sub
-
-    ''' <summary>A 5.0 session (the form's "stdX13 5 0", ECMtr's voltages and horsepower) is saved and opened again with its voltage.</summary>
-    <Fact>
-    Public Sub A5P0SessionIsSavedAndOpenedAgainWithItsVoltage()
-        Using f As frmMain = NewSession("Blower 14", "AllowAirflowFunctions_5_0")
-            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
-            Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "stdX13 5 0"
-            Ctl(Of ComboBox)(af, "cboNameplateVoltage").SelectedItem = "240"
-            Ctl(Of ComboBox)(af, "cboHorsepower").SelectedItem = "1/2"
-            Using MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
-                Run(f, "mnuFileAirflowSave_Click", f, EventArgs.Empty)
-            End Using
-            Using MainFormJobTests.Answer(Sub(d)
-                                              Ctl(Of ListBox)(d, "lstSessions").SelectedIndex = 0
-                                              Ctl(Of Button)(d, "cmdOk").PerformClick()
-                                          End Sub)
-                Run(f, "mnuFileAirflowOpen_Click", f, EventArgs.Empty)
-            End Using
-            Assert.Equal(2, f.MdiChildren.Length)
-            Assert.Equal("240", Ctl(Of ComboBox)(CType(f.ActiveMdiChild, frmAirflowCalc), "cboNameplateVoltage").Text)
         End Using
     End Sub
 End Class
