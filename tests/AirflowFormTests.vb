@@ -128,21 +128,15 @@ Public Class AirflowFormTests
 
     ''' <summary>A DEC Star session (cutback slope 0.30 %) run against the device stand-in holding a DEC Star image.</summary>
     Private Shared Sub WithDecStarMotor(ByVal name As String, ByVal job As Action(Of frmAirflowCalc, EcmDevice.Device))
-        Dim dev As New EcmDevice.Device()
-        dev.PutWord(EcmDevice.Device.ProductTypeOffset, ECM_Objects.UserMemory.ProductTypes.DECStar)
-        Dim srv As New EcmDevice.Server(dev)
-        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & srv.Start(0)
-        Try
+        Using stand As New DeviceStandInTest()
+            stand.m_Device.PutWord(EcmDevice.Device.ProductTypeOffset, ECM_Objects.UserMemory.ProductTypes.DECStar)
             Using f As frmMain = NewSession(name)
                 Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
                 Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "DEC Star"
                 Ctl(Of ComboBox)(af, "cboCutbackSlope").SelectedIndex = 5 ' 0.30%
-                job(af, dev)
+                job(af, stand.m_Device)
             End Using
-        Finally
-            ECM_ComPort_IO_Lib.CommManager.Close()
-            srv.Stop()
-        End Try
+        End Using
     End Sub
 
     ''' <summary>What the device stand-in was told last (m_Mode, m_TorqueTenths).</summary>

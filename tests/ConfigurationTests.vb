@@ -153,17 +153,14 @@ Public Class ConfigurationTests
     End Sub
     <Fact>
     Public Sub TheDiagnosticControlDecodesTheBlackBoxReadFromTheMotor()
-        Dim device As New EcmDevice.Device()
-        Dim server As New EcmDevice.Server(device)
-        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & server.Start(0)
-        Try
+        Using stand As New DeviceStandInTest()
             Dim box = ECM_Objects.Globals.NewSecondaryMemory(CType(229, UserMemory.ProductTypes), SecondaryUserMemory.ReadType.Diagnostic)
             box.TotalGoodStarts = 1234
             box.TotalStallEvents = 7
             box.Group("") = "G42"
             box.LastDataPointSlot = 1
             For i As Integer = 0 To box.UserMemoryBytesToReadWrite - 1
-                device.Image(i) = box.ByteValueAt(i)
+                stand.m_Device.Image(i) = box.ByteValueAt(i)
             Next
             Using diag As New Ctl_Diagnostic()
                 Dim args As Object() = {""}
@@ -176,10 +173,7 @@ Public Class ConfigurationTests
                 Assert.Equal("1234", shown("Good Starts"))
                 Assert.Equal("7", shown("Stall Events"))
             End Using
-        Finally
-            ECM_ComPort_IO_Lib.CommManager.Close()
-            server.Stop()
-        End Try
+        End Using
     End Sub
 
     <Fact>

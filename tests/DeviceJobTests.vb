@@ -2,11 +2,12 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports ECM_Toolbox
 
-' Each test with a new device stand-in, which the serial library is pointed at (ComPortTests, DeviceJobTests).
-Public MustInherit Class DeviceStandInTest
+' Each test with a new device stand-in, which the serial library is pointed at (ComPortTests, DeviceJobTests), or one
+' test's own in a Using block; disposing it closes the port and stops the stand-in.
+Public Class DeviceStandInTest
     Implements IDisposable
 
-    Protected ReadOnly m_Device As New EcmDevice.Device()
+    Friend ReadOnly m_Device As New EcmDevice.Device()
     Private ReadOnly m_Server As New EcmDevice.Server(m_Device)
 
     Public Sub New()

@@ -201,13 +201,10 @@ Public Class MacroFormTests
     End Sub
     <Fact>
     Public Sub AMacroOfTheShippedProtocolRunsTheMotorAtTheTorqueTypedInTheGrid()
-        Dim device As New EcmDevice.Device()
-        Dim server As New EcmDevice.Server(device)
-        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & server.Start(0)
         InstallProtocols()
         Dim dir As String = Folder()
         Call New MacroFileManager With {.UserFilesPath = dir}.SaveMacro(New Macro With {.Name = "Run"}, MacroFileManager.ExtensionOptions.Default)
-        Try
+        Using stand As New DeviceStandInTest()
             Using f As frmMain = MainWithMacroFolder(dir)
                 Dim editor As frmMacros = OpenEditor(f)
                 ProgramTests.Ctl(Of ListBox)(editor, "Listbox1").SelectedIndex = 0
@@ -241,15 +238,12 @@ Public Class MacroFormTests
                 While Now < until AndAlso Not (graph.GraphLineSpeed.Value > 0 AndAlso graph.GraphLineTorque.Value > 0)
                     Application.DoEvents()
                 End While
-                Assert.Equal(40.0, device.TorquePercent())
-                Assert.Equal(CSng(device.Speed()), graph.GraphLineSpeed.Value, 0)
+                Assert.Equal(40.0, stand.m_Device.TorquePercent())
+                Assert.Equal(CSng(stand.m_Device.Speed()), graph.GraphLineSpeed.Value, 0)
                 Assert.Equal(40.0F, graph.GraphLineTorque.Value)
                 MainFormTests.Run(editor, "btnStopMotor_Click", editor, EventArgs.Empty)
             End Using
-        Finally
-            ECM_ComPort_IO_Lib.CommManager.Close()
-            server.Stop()
-        End Try
+        End Using
     End Sub
     <Fact>
     Public Sub TheWizardBuildsAMacroFromAnICM2File()

@@ -27,14 +27,12 @@ Public Class ProxyTests
         Dim appFile As String = Path.Combine(m_Folder, "FanCoil." & ECM_Application.AppFileType)
         m_App.Save(appFile)
         Assert.True(New ECM_Proxy.FileOperationsProxy().LoadFile("Programmer", "acct", "pwd", "ACME", m_App))
-        Dim device As New EcmDevice.Device()
-        Dim server As New EcmDevice.Server(device)
-        ECM_ComPort_IO_Lib.My.MySettings.Default.COMMADDRESS = "127.0.0.1:" & server.Start(0)
-        Dim mpi As New ProgrammingInterface.MotorProgrammingInterface() With {.ComPort = 1}
-        Dim data As String = mpi.GetProgramDataFromWeb(appFile, "P1", "ACME")
-        Assert.Contains("P1", data)
-        Assert.True(mpi.ProgramMotor(data), mpi.Status_String)
-        Assert.Equal(&H5A, device.Image(0))
-        server.Stop()
+        Using stand As New DeviceStandInTest()
+            Dim mpi As New ProgrammingInterface.MotorProgrammingInterface() With {.ComPort = 1}
+            Dim data As String = mpi.GetProgramDataFromWeb(appFile, "P1", "ACME")
+            Assert.Contains("P1", data)
+            Assert.True(mpi.ProgramMotor(data), mpi.Status_String)
+            Assert.Equal(&H5A, stand.m_Device.Image(0))
+        End Using
     End Sub
 End Class
