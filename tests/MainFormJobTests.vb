@@ -206,10 +206,10 @@ Public Class MainFormJobTests
     Public Sub FileNewShowsTheScreenOfEachLicensedProductAndSaves()
         Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-new")
         If Directory.Exists(dataPath) Then Directory.Delete(dataPath, True)
-        Using f As frmMain = NewShownMainForm(dataPath, "CR142_ICE", "FENVOVEL", "MPT_28")
+        Using f As frmMain = NewShownMainForm(dataPath, "CR142_ICE", "FENVOVEL", "MPT_28", "MPT_35")
             Dim allowed As Dictionary(Of UserMemory.ProductTypes, Boolean) = ECM_Toolbox.Globals.GetAllowApplicationAndProgramFunctions()
-            For Each product In {("ICE 142", GetType(Controls_Configuration.Customer_Configuration_CR142_ICE)), ("FENVOVEL", GetType(Controls_Configuration.Customer_Configuration_FENVOVEL)),
-                                 ("endura One", GetType(Controls_Configuration.Customer_Configuration_MPT_28))}
+            For Each product In {("ICE 142", GetType(Controls_Configuration.Customer_Configuration_CR142_ICE), "cboPgmVolts"), ("FENVOVEL", GetType(Controls_Configuration.Customer_Configuration_FENVOVEL), "cboPgmVolts"),
+                                 ("endura One", GetType(Controls_Configuration.Customer_Configuration_MPT_28), "cboPgmVolts"), ("Eon Lite", GetType(Controls_Configuration.Customer_Configuration_MPT_35), "_voltageCmb")}
                 ' File ▸ New's choice: a product the licence table allows, typed as MotorTypeList.xml gives it; then a new current program of it.
                 Dim type As UserMemory.ProductTypes = f.MotorTypeDictionary(ECM_Toolbox.Globals.dicCustomerLicense.Single(Function(l) allowed(l.Key) AndAlso l.Value.ProductFriendlyName = product.Item1).Key).Type
                 Dim app As New ECM_Application(Path.Combine(dataPath, product.Item1 & "." & ECM_Application.AppFileType))
@@ -221,13 +221,18 @@ Public Class MainFormJobTests
                 Dim editor As frmEditor = CType(f.ActiveMdiChild, frmEditor)
                 Dim screen As Control = ProgramTests.Ctl(Of TabPage)(editor, "tabConfigure").Controls(0)
                 Assert.IsType(product.Item2, screen)
-                ConfigurationTests.Find(Of ComboBox)(screen, "cboPgmVolts").SelectedIndex = 0
-                Assert.NotEqual("", editor.Model.EE.ProgramExpectedVoltage(True, ""))
+                Dim volts As ComboBox = ConfigurationTests.Find(Of ComboBox)(screen, product.Item3)
+                volts.SelectedIndex = 0
+                Assert.Equal(volts.Text, editor.Model.EE.ProgramExpectedVoltage(True, ""))
                 MainFormTests.Run(f, "mnuFileAppPgmSave_Click", f, EventArgs.Empty)
-                Dim saved As New ECM_Application("")
-                saved.Load(app.Info.FileSpec, "")
-                Assert.Equal(type, saved.Models.Single().MotorProductType)
-                Assert.Equal(editor.Model.EE.ProgramExpectedVoltage(True, ""), saved.Models.Single().EE.ProgramExpectedVoltage(True, ""))
+                ' File ▸ Open of the saved program: its editor shows the same screen and voltage.
+                MainFormTests.Run(f, "OpenProgram", app.Info.FileSpec, "Pgm1")
+                Dim again As frmEditor = CType(f.ActiveMdiChild, frmEditor)
+                Assert.IsType(product.Item2, ProgramTests.Ctl(Of TabPage)(again, "tabConfigure").Controls(0))
+                Assert.Equal(type, again.Model.MotorProductType)
+                Assert.Equal(volts.Text, again.Model.EE.ProgramExpectedVoltage(True, ""))
+                Assert.Equal(volts.Text, ConfigurationTests.Find(Of ComboBox)(again, product.Item3).Text)
+                again.Dispose()
                 editor.Dispose()
             Next
         End Using

@@ -2035,8 +2035,10 @@ End Class
 Partial Public Class UserMemory_MPT_35
     Inherits UserMemory
 
+    ''' <summary>A new image expects 120v/240v/277v, the one voltage its screen lists and always shows.</summary>
     Public Sub New(firmware As String)
         MyBase.New(firmware)
+        ProgramExpectedVoltage = "120v/240v/277v"
     End Sub
 
     Public Sub New()
