@@ -203,7 +203,7 @@ Public Class MainFormJobTests
     End Sub
 
     <Fact>
-    Public Sub FileNewShowsTheScreenOfEachLicensedProductAndSaves()
+    Public Sub FileNewShowsTheScreenOfEachLicensedProductThatSavesAndReopens()
         Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-new")
         If Directory.Exists(dataPath) Then Directory.Delete(dataPath, True)
         Using f As frmMain = NewShownMainForm(dataPath, "CR142_ICE", "FENVOVEL", "MPT_28", "MPT_35")
