@@ -1182,7 +1182,7 @@ Partial Public Class UserMemory
         ice59VacumPump = 249
         meta = 250
         multipulse = 251
-        stdX13_3_0 = 252
+        stdX13_3_0 = 49
         stdX13_42fr = 253
         stdX13_5_0 = 80
         stdX13_5_9 = 255
