@@ -28,14 +28,15 @@ Public Class AirflowFormTests
         Return f
     End Function
 
-    ''' <summary>A DEC Star or a 5.0 ("stdX13 5 0", ECMtr's voltages and horsepower) session's nameplate voltage, horsepower and algorithm version come back as chosen; it saves again (a refusal's box is answered, so the save fails instead of hanging).</summary>
+    ''' <summary>A DEC Star, a 5.0 ("stdX13 5 0", ECMtr's voltages and horsepower) or a 3.0 ("stdX13 3 0", ECM3's, with version 1 only) session's nameplate voltage, horsepower and algorithm version come back as chosen; it saves again (a refusal's box is answered, so the save fails instead of hanging).</summary>
     <Theory>
-    <InlineData("DEC Star", "277", "3/4", "AllowCCFM2_DEC_Star")>
-    <InlineData("stdX13 5 0", "240", "1/2", "AllowAirflowFunctions_5_0", "AllowCCFM2_5_0")>
-    Public Sub ASessionIsSavedAndOpenedAgainWithItsNameplate(ByVal product As String, ByVal voltage As String, ByVal horsepower As String, ByVal ParamArray flags() As String)
+    <InlineData("DEC Star", "277", "3/4", "2", "AllowCCFM2_DEC_Star")>
+    <InlineData("stdX13 5 0", "240", "1/2", "2", "AllowAirflowFunctions_5_0", "AllowCCFM2_5_0")>
+    <InlineData("stdX13 3 0", "240", "1/2 (Up to 1200 RPM)", "1", "AllowAirflowFunctions_3_0")>
+    Public Sub ASessionIsSavedAndOpenedAgainWithItsNameplate(ByVal product As String, ByVal voltage As String, ByVal horsepower As String, ByVal version As String, ByVal ParamArray flags() As String)
         Using f As frmMain = NewSession("Blower 7", flags)
             Dim names As String() = {"cboMotorProductType", "cboNameplateVoltage", "cboHorsepower", "cboAlgoVer"}
-            Dim chosen As String() = {product, voltage, horsepower, "2"}
+            Dim chosen As String() = {product, voltage, horsepower, version}
             For i As Integer = 0 To 3
                 Ctl(Of ComboBox)(CType(f.ActiveMdiChild, frmAirflowCalc), names(i)).SelectedItem = chosen(i)
             Next

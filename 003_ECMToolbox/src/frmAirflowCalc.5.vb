@@ -262,7 +262,7 @@ Partial Public Class frmAirflowCalc
     ''' </summary>
     Private Function GetNameplateVoltageString(ByVal voltageOption As Airflow.SessionInfo.VoltageOptions) As String
         Select Case MotorProductType
-            Case UserMemory.ProductTypes.SMD_1K, UserMemory.ProductTypes.ECMtr
+            Case UserMemory.ProductTypes.SMD_1K, UserMemory.ProductTypes.ECMtr, UserMemory.ProductTypes.ECM3
                 Select Case voltageOption
                     Case Airflow.SessionInfo.VoltageOptions.v115
                         Return "120"

@@ -27,7 +27,7 @@ Partial Public Class frmAirflowCalc
     Private Function GetHorsepowerString(ByVal hp As ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions) As String
 
         Select Case MotorProductType
-            Case ProductTypes.BLDC_Commercial  '-- 9 : BPM Brushless DC; 1/5, 1/4, 1/3
+            Case ProductTypes.BLDC_Commercial, ProductTypes.ECM3  '-- 9 : BPM Brushless DC; 1/5, 1/4, 1/3
                 Select Case hp
                     Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Between_1_And_3 : Return "1 (Up to 1200 RPM)"
                     Case ECM_Objects.ZALVOLOR.Airflow.SessionInfo.HorsepowerOptions.Less_Than_1_4 : Return "1/15"
