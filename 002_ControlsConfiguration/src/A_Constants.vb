@@ -231,6 +231,7 @@ Public Class A_Constants
             End If
         Else
             ' An empty box is shown as 0, which the range check always lets through.
+            Me._ConstantA1 = 0
             Me.txtConstantA1.Text = "0"
         End If
 
@@ -252,6 +253,7 @@ Public Class A_Constants
                 e.Cancel = True
             End If
         Else
+            Me._ConstantA2 = 0
             Me.txtConstantA2.Text = "0"
         End If
         RaiseEvent ValueChanged()
@@ -271,6 +273,7 @@ Public Class A_Constants
                 e.Cancel = True
             End If
         Else
+            Me._ConstantA3 = 0
             Me.txtConstantA3.Text = "0"
         End If
         RaiseEvent ValueChanged()
@@ -290,6 +293,7 @@ Public Class A_Constants
                 e.Cancel = True
             End If
         Else
+            Me._ConstantA4 = 0
             Me.txtConstantA4.Text = "0"
         End If
         RaiseEvent ValueChanged()
@@ -311,7 +315,7 @@ Public Class A_Constants
 
         _toolTips.SetToolTip(txtConstantA1, String.Format("{0:F4} to {1:F4}", A1_MIN, A1_MAX))
         _toolTips.SetToolTip(txtConstantA2, String.Format("{0:F4} to {1:F4}", A2_MIN, A2_MAX))
-        _toolTips.SetToolTip(txtConstantA3, String.Format("{0:F4} to {1:F4}", A3_MIN, A3_MAX))
+        _toolTips.SetToolTip(txtConstantA3, String.Format("{0} to {1:F4}, Enter as #.##E-##", A3_MIN, A3_MAX))
         _toolTips.SetToolTip(txtConstantA4, String.Format("{0:F4} to {1:F4}", A4_MIN, A4_MAX))
 
     End Sub
