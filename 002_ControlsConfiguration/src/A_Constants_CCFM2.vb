@@ -255,7 +255,7 @@ Public Class A_Constants_CCFM2
             ' This runs even after the not-numeric branch. By then the text is "0", so the check
             ' passes.
             If CType(Me.txtConstantA0.Text, Double) < DEC_MIN Or CType(Me.txtConstantA0.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA0.Text = "0"
                 e.Cancel = True
             End If
@@ -291,7 +291,7 @@ Public Class A_Constants_CCFM2
             End If
             ' Same checks as A0: a rejected entry is reset to "0", and that "0" is then committed.
             If CType(Me.txtConstantA1.Text, Double) < DEC_MIN Or CType(Me.txtConstantA1.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA1.Text = "0"
                 e.Cancel = True
             End If
@@ -323,7 +323,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA2.Text, Double) < DEC_MIN Or CType(Me.txtConstantA2.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA2.Text = "0"
                 e.Cancel = True
             End If
@@ -352,7 +352,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA3.Text, Double) < DEC_MIN Or CType(Me.txtConstantA3.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA3.Text = "0"
                 e.Cancel = True
             End If
@@ -381,7 +381,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA4.Text, Double) < DEC_MIN Or CType(Me.txtConstantA4.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA4.Text = "0"
                 e.Cancel = True
             End If
@@ -410,7 +410,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA5.Text, Double) < DEC_MIN Or CType(Me.txtConstantA5.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA5.Text = "0"
                 e.Cancel = True
             End If
@@ -440,7 +440,7 @@ Public Class A_Constants_CCFM2
             End If
 
             If CType(Me.txtConstantA6.Text, Double) < DEC_MIN Or CType(Me.txtConstantA6.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA6.Text = "0"
                 e.Cancel = True
             End If
