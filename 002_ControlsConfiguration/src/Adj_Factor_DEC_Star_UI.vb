@@ -281,6 +281,9 @@ Private Sub ReadFromEE()
         Catch ex As Exception
             ' Any failure during the read, including an unexpected factor byte, is wrapped in this
             ' exception.
+            Me._EnableUIUpdates = True
+            Me._readingFromEE = False
+            Me.EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException _
                 ("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
