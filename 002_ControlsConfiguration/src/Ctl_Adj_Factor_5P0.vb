@@ -241,6 +241,9 @@ Public Class Ctl_Adj_Factor_5P0
                 Me.EE.GUIDAutoUpdateAllowed = guidAutoUpdate
             Catch ex As Exception
                 Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
+            Finally
+                _EnableUIUpdates = True
+                _readingFromEE = False
             End Try
         End If
     End Sub
