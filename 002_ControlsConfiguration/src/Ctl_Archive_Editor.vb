@@ -194,6 +194,7 @@ Public Class Ctl_Archive_Editor
             gEditor.Row = curr_Row
             gEditor.Redraw = True
         Catch ex As Exception
+            gEditor.Redraw = True
             MessageBox.Show(ex.ToString)
         End Try
     End Sub
@@ -321,6 +322,11 @@ Public Class Ctl_Archive_Editor
                         End If
                     Next
                     TempVal = CShort(TempEntry)
+                    If TempVal > 255 Then
+                        ErrorProvider1.SetError(gEditor, "Must be a value from 0 to 255.")
+                        e.Cancel = True
+                        Exit Sub
+                    End If
 
 
                 Case Mode.hexval
@@ -382,6 +388,7 @@ Public Class Ctl_Archive_Editor
                 End If
             End With
         Catch ex As Exception
+            Cursor = Cursors.Default
             MessageBox.Show("Problems loading file." & ControlChars.NewLine & ex.ToString, "ECM Archive Data File Load", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -401,6 +408,7 @@ Public Class Ctl_Archive_Editor
                 End If
             End With
         Catch ex As Exception
+            Cursor = Cursors.Default
             MessageBox.Show("Problems saving file." & ControlChars.NewLine & ex.ToString, "ECM Archive Data File Save", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
