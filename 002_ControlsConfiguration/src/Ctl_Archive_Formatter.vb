@@ -98,6 +98,7 @@ Public Class Ctl_Archive_Formatter
                 End If
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems loading file." & vbCrLf & ex.ToString, "ECM Archive Format File Load", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -116,6 +117,7 @@ Public Class Ctl_Archive_Formatter
                 End If
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems saving file." & vbCrLf & ex.ToString, "ECM Archive Format File Save", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
