@@ -253,6 +253,14 @@ Partial Public Class Ctl_Configure_DiscreteSignal_142R
                    Select Case col
                        Case 2
                            changedTap = UserMemory.Tap.Tap1
+                       Case 3
+                           changedTap = UserMemory.Tap.Tap2
+                       Case 4
+                           changedTap = UserMemory.Tap.Tap3
+                       Case 5
+                           changedTap = UserMemory.Tap.Tap4
+                       Case 6
+                           changedTap = UserMemory.Tap.Tap5
                        Case 7
                            changedTap = UserMemory.Tap.Tap6
                        Case 8
