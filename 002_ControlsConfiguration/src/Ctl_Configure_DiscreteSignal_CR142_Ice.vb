@@ -209,10 +209,10 @@ Public Class Ctl_Configure_DiscreteSignal_CR142_Ice
             Else
                 If c = Tap.Tap_1 + 1 Then
                     selectedTap = Tap.Tap_1
-                ElseIf c = Tap.Tap_V + 1 Then
-                    selectedTap = Tap.Tap_V
-                ElseIf c = Tap.Tap_Vb + 1 Then
-                    selectedTap = Tap.Tap_Vb
+                ElseIf c = Tap.Tap_3 + 1 Then
+                    selectedTap = Tap.Tap_3
+                ElseIf c = Tap.Tap_4 + 1 Then
+                    selectedTap = Tap.Tap_4
                 End If
             End If
         Else
@@ -253,7 +253,7 @@ Public Class Ctl_Configure_DiscreteSignal_CR142_Ice
                     ' Zero passes this check, as do values from MinSpeed up to MaxSpeedForMotor.
                     ' Example on a regular speed motor: 150 is rejected, 0 and 1200 are accepted,
                     ' and 1500 is accepted only when the speed range is High_Speed_Motor.
-                    If (CDbl(temp) > 0 AndAlso CDbl(temp) < MinSpeed) Or (CDbl(temp) > MaxSpeedForMotor) Then
+                    If (CDbl(temp) <> 0 AndAlso CDbl(temp) < MinSpeed) Or (CDbl(temp) > MaxSpeedForMotor) Then
                         MsgBox("Speed must be between " & MinSpeed & " RPM and " & MaxSpeedForMotor & " RPM.", MsgBoxStyle.OkOnly, "Input Error")
                         e.Cancel = True
                         Exit Sub
@@ -613,7 +613,7 @@ Public Class Ctl_Configure_DiscreteSignal_CR142_Ice
                 For ColNo = GridCols.T0 To GridCols.T8
                     If tapsgrid.Cols(ColNo).Visible = True Then
                         If Me.EE.TapActive(CType(ColNo - 1, Tap), Me.numtaps) = TapState.On Then
-                            ClearEETapSpecificSettings(ColNo)
+                            ClearEETapSpecificSettings(ColNo - 1)
                         End If
                     End If
                 Next ColNo
