@@ -467,7 +467,7 @@ Public Class Ctl_Configure_DiscreteSignal_CR142_Lorrovex
                     ' Taps that the current count locks are reset in the memory before the grid is
                     ' redrawn.
                     If Me.tapsgrid.Cols(i).Visible AndAlso Me.EE.TapActive(CType(i - 1, UserMemory.Tap), Me.numtaps) = UserMemory.TapState.Locked Then
-                        ClearEETapSpecificSettings(i)
+                        ClearEETapSpecificSettings(i - 1)
                     End If
                 Next
             End If
@@ -583,6 +583,9 @@ Public Class Ctl_Configure_DiscreteSignal_CR142_Lorrovex
             ' The caller's auto-update setting is restored once loading finishes.
             Me.EE.GUIDAutoUpdateAllowed = enabledAutoUpdateFlagInitialValue
         Catch ex As Exception
+            Me.EnableUIUpdates = True
+            Me.ReadingFromEE = False
+            Me.EE.GUIDAutoUpdateAllowed = enabledAutoUpdateFlagInitialValue
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
