@@ -135,6 +135,7 @@ Public Class Ctl_Configure_DiscreteSignal_FENVOVEL
     End Function
 
     Private Function ValidatePercent(ByVal ValueToValidate As Short) As Boolean
+        Dim InRange As Boolean = ValueToValidate >= 0 AndAlso ValueToValidate <= 100
         If ValueToValidate < 0 Then
             ValueToValidate = 0
             MsgBox("Power must be at least 0 %.", vbOKOnly, "Input Error")
@@ -146,7 +147,7 @@ Public Class Ctl_Configure_DiscreteSignal_FENVOVEL
             MsgBox("Power cannot be greater than" + Format(100, VAL_FORMAT) + " %.", vbOKOnly, "Input Error")
         End If
 
-        Return (ValueToValidate)
+        Return InRange
     End Function
 
 
@@ -158,6 +159,7 @@ Public Class Ctl_Configure_DiscreteSignal_FENVOVEL
         Dim row As Integer
         Dim col As Integer
         Dim DemandValidated As Boolean
+        Dim DemandValue As Integer
         'Demand must be validated based on the regulation mode.
 
         str = tapsgrid.Editor.Text
@@ -193,19 +195,22 @@ Public Class Ctl_Configure_DiscreteSignal_FENVOVEL
                 Select Case EE.RegMode
                     Case UserMemoryFENVOVEL.RegulationMode.Power
                         'Display power...
-                        DemandValidated = ValidatePower(Convert.ToInt32(str))
+                        DemandValue = ValidatePower(Convert.ToInt32(Convert.ToDouble(str)))
+                        DemandValidated = True
                     Case UserMemoryFENVOVEL.RegulationMode.Speed
                         ' Convert.ToInt32 rounds fractions to even ("1000.5" gives 1000). Numeric
                         ' text beyond the Int32 range, such as "1e12", throws OverflowException.
-                        DemandValidated = ValidateSpeed(Convert.ToInt32(str))
+                        DemandValue = ValidateSpeed(Convert.ToInt32(Convert.ToDouble(str)))
+                        DemandValidated = True
                     Case UserMemoryFENVOVEL.RegulationMode.Torque
-                        DemandValidated = ValidateTorque(Convert.ToInt32(str))
+                        DemandValue = ValidateTorque(Convert.ToInt32(Convert.ToDouble(str)))
+                        DemandValidated = True
                 End Select
                 If Not DemandValidated Then
                     e.Cancel = True
                 Else
                     ' Normalises the cell text to a whole number, so "2500.0" is stored as "2500".
-                    tapsgrid.Editor.Text = Format(Convert.ToInt32(str), VAL_FORMAT)
+                    tapsgrid.Editor.Text = Format(DemandValue, VAL_FORMAT)
                     DemandUpdated = True
                 End If
 
@@ -217,10 +222,10 @@ Public Class Ctl_Configure_DiscreteSignal_FENVOVEL
                 End If
                 ' Convert.ToInt16 accepts only -32768..32767; larger numeric text throws before
                 ' validation.
-                If Not (ValidatePercent(Convert.ToInt16(str))) Then
+                If Not (ValidatePercent(Convert.ToInt16(Convert.ToDouble(str)))) Then
                     e.Cancel = True
                 Else
-                    tapsgrid.Editor.Text = Format(Convert.ToInt16(str), PCT_FORMAT)
+                    tapsgrid.Editor.Text = Format(Convert.ToInt16(Convert.ToDouble(str)), PCT_FORMAT)
                     DemandUpdated = True
                 End If
             Case GridRows.RotDir
@@ -375,7 +380,7 @@ Public Class Ctl_Configure_DiscreteSignal_FENVOVEL
                         ' Columns reported Active are the ones this control blanks and locks.
                         ' Their stored demand and rotation are reset here.
                         If EE.TapActive(col - 1, numtaps) = UserMemoryFENVOVEL.TapState.Active Then
-                            ClearEETapSpecificSettings(col)
+                            ClearEETapSpecificSettings(col - 1)
                         End If
                     End If
                 Next
@@ -672,6 +677,8 @@ Public Class Ctl_Configure_DiscreteSignal_FENVOVEL
             'Restore auto updates
             EE.GUIDAutoUpdateAllowed = initialAutoUpdate
         Catch ex As Exception
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = initialAutoUpdate
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
 
