@@ -827,6 +827,8 @@ Public Class Ctl_Configure_PWMSignal
             Else
                 chkMotorOff.Checked = False
             End If
+        Else
+            chkInvertedSignal.Checked = False
         End If
         VarSpeedMin = GetSpeed(PWMDemandLevel.MinDemand)
         VarSpeedMax = GetSpeed(PWMDemandLevel.MaxDemand)
