@@ -155,7 +155,7 @@ Public Class Ctl_Configure_PWMSignal_3P0
                 AllowMaxDemandAdj = False
             End If
 
-            If (NewMinDemand > Me.EE.DemandMax) Then
+            If (NewMinDemand > Me.EE.ConvertDemand(Me.EE.DemandMax, ECM_Objects.UserMemory.UnitsType.Internal, Me.EE.DemandUnits)) Then
                 AllowMaxDemandAdj = False
             End If
 
@@ -173,6 +173,8 @@ Public Class Ctl_Configure_PWMSignal_3P0
                 ' matching box.
                 AddHandler AdjustDemandForm.OnSelection, AddressOf AdjustDemandInv
                 AdjustDemandForm.ShowDialog()
+                RemoveHandler AdjustDemandForm.OnSelection, AddressOf AdjustDemandInv
+                AdjustDemandForm.Dispose()
             Else
                 MessageBox.Show("Min demand puts min duty and max demand values out of spec.", "ECM Toolbox - Input Error", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -345,6 +347,8 @@ Public Class Ctl_Configure_PWMSignal_3P0
                         AdjustDemandForm.AllowMaxDemand = AllowMaxDutyAdj
                         AddHandler AdjustDemandForm.OnSelection, AddressOf AdjustDemand
                         AdjustDemandForm.ShowDialog()
+                        RemoveHandler AdjustDemandForm.OnSelection, AddressOf AdjustDemand
+                        AdjustDemandForm.Dispose()
                         Exit Sub
                     Else
                         MessageBox.Show("Min duty cycle puts min and max demand values out of spec.", "ECM Toolbox - Input Error", _
@@ -505,9 +509,6 @@ Public Class Ctl_Configure_PWMSignal_3P0
             Me.txtOnDC.Text = CType((100.0 - (Double.Parse(Me.txtOnDC.Text))), String)
 
             Me.chkMotorOff.Visible = False
-            ' Clearing the box raises chkMotorOff_CheckedChanged, which writes MotorOffAtZeroDC as
-            ' false.
-            Me.chkMotorOff.Checked = False
         Else
             Me.txtMinDC.Text = CType((100.0 - Double.Parse(Me.txtMinDC.Text)), String)
             Me.txtOnDC.Text = CType((100.0 - Double.Parse(Me.txtOnDC.Text)), String)
@@ -518,6 +519,9 @@ Public Class Ctl_Configure_PWMSignal_3P0
         End If
 
         Me.StoreValues()
+        ' Clearing the box raises chkMotorOff_CheckedChanged, which writes MotorOffAtZeroDC as
+        ' false.
+        If (Me.chkInvertedSignal.Checked = False) Then Me.chkMotorOff.Checked = False
         Me.UpdateUserInterface()
 
     End Sub
@@ -714,7 +718,7 @@ Public Class Ctl_Configure_PWMSignal_3P0
         Dim HighDemandInDisp As Integer = Me.DemandInDisplay(CShort(HighDemandConvert))
 
         ' Inversion is not kept as a flag; it is inferred when the high-level demand shows lower
-        ' than the low-level one. This branch only ever ticks the box. Ticking it raises
+        ' than the low-level one. This branch ticks the box, otherwise it is cleared. Changing it raises
         ' chkInvertedSignal_CheckedChanged, which mirrors the duty cycle boxes and calls
         ' StoreValues.
         If HighDemandInDisp < LowDemandInDisp Then
@@ -723,7 +727,11 @@ Public Class Ctl_Configure_PWMSignal_3P0
             Me.chkMotorOff.Visible = True
             If Me.EE.MotorOffAtZeroDC = True Then
                 Me.chkMotorOff.Checked = True
+            Else
+                Me.chkMotorOff.Checked = False
             End If
+        Else
+            Me.chkInvertedSignal.Checked = False
         End If
         'End Hack
 
@@ -770,6 +778,7 @@ Public Class Ctl_Configure_PWMSignal_3P0
         Else
             Me.txtMinDemand.Text = CStr(Math.Round(Me.GetIntercetion(0, Me.DemandInDisplay(Me.EE.PWMDemand(ECM_Objects.UserMemory.PWMDemandLevel.Low)), 100, 0, Original_MinDutyCycle), 0))
         End If
+        Original_MinDemand = CType(Me.txtMinDemand.Text, Double)
 
         If (Me.chkInvertedSignal.Checked = False) Then
             Me.txtOnDC.Text = Format(Me.ValueAsPct(Me.EE.PWMTurnOnPoint), PCT_FORMAT)
