@@ -191,10 +191,12 @@ Partial Public Class Ctl_Configure_PWMSignal_5P0
             Dim _MinDCVal As Double = Convert.ToDouble(txtMinDC.Text)
 
             If _MaxDemandPreviousValue <> _MaxDemandVal Then ' <-- Only validate if the value was changed.  (Don't want looped errors to occur)
-                ' The upper limit is the memory's DemandMax converted into the units the user
-                ' sees.
-                If _MaxDemandVal > EE.ConvertDemand(EE.DemandMax, UserMemory.UnitsType.Disp, EE.DemandUnits) Then
-                    MessageBox.Show("Max demand must be a number <= " & EE.ConvertDemand(EE.DemandMax, UserMemory.UnitsType.Disp, EE.DemandUnits).ToString, "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ' The upper limit is the memory's AirflowDemandMax in airflow mode, or DemandMax
+                ' otherwise, converted into the units the user sees.
+                Dim _DemandLimit As Double = EE.DemandMax
+                If Mode = UserMemory.RegulationMode.Airflow Then _DemandLimit = EE.AirflowDemandMax
+                If _MaxDemandVal > EE.ConvertDemand(_DemandLimit, UserMemory.UnitsType.Disp, EE.DemandUnits) Then
+                    MessageBox.Show("Max demand must be a number <= " & EE.ConvertDemand(_DemandLimit, UserMemory.UnitsType.Disp, EE.DemandUnits).ToString, "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     _MaxDemandCancelled = True
                     e.Cancel = True
                 ElseIf _MinDemandVal >= _MaxDemandVal - (_MaxDemandVal * 0.004) Then
