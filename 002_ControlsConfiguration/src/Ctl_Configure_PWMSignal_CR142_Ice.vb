@@ -127,11 +127,11 @@ Public Class Ctl_Configure_PWMSignal_CR142_Ice
         End If
         VarSpeedMin = CDbl(txtLBSpeed.Text)
         VarSpeedMax = CDbl(txtUBSpeed.Text)
-        ' 300 * 1.004 = 301.2, shown and written back as "301".
+        ' 300 * 1.004 = 301.2, shown as "301" and written back rounded up as "302".
         Dim mimimumSpeed = 300 * MinSpeedDifferenceMultiplier
         If VarSpeedMax < mimimumSpeed Then
             MsgBox("Speed must be at least " & Strings.Format(mimimumSpeed, SP_FORMAT) & " RPM.", , "Input Error")
-            txtUBSpeed.Text = mimimumSpeed.ToString("F0")
+            txtUBSpeed.Text = Ceiling(mimimumSpeed).ToString("F0")
             txtUBSpeed.SelectAll()
             ' Cancelling with the corrected text keeps focus in the box until the value passes.
             e.Cancel = True
