@@ -90,9 +90,9 @@ Public Class Ctl_Configure_PWMSignal_CR142_Lorrovex
             'override these settings
             Dim LBSpeed As Double = Convert.ToDouble(txtLBSpeed.Text)
             Dim UBSpeed As Double = Convert.ToDouble(txtUBSpeed.Text)
-            ' The floor is 200 * 1.004 = 200.8 RPM, so the max can always sit above the lowest
-            ' allowed min.
-            txtUBSpeed.Text = Format(ValidateSpeed(UBSpeed, MinSpeed * MinSpeedDifferenceMultiplier, MaxSpeed), PCT_FORMAT)
+            ' The floor is 0.4% above the current min (at least 200 * 1.004 = 200.8 RPM), so the
+            ' max always sits above the min.
+            txtUBSpeed.Text = Format(ValidateSpeed(UBSpeed, Math.Max(MinSpeed, LBSpeed) * MinSpeedDifferenceMultiplier, MaxSpeed), PCT_FORMAT)
         End If
     End Sub
 
