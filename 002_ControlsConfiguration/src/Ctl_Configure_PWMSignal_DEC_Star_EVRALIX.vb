@@ -149,7 +149,7 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
             If MinDemand >= (NewDemandMax - (NewDemandMax * 0.004R)) Then
                 demandAllow = False
             End If
-            If NewDemandMax > CType(EE, UserMemory5P0).DemandMax Then
+            If NewDemandMax > CType(EE, UserMemory5P0).ConvertDemand(CType(EE, UserMemory5P0).DemandMax, UserMemory.UnitsType.Float, EE.DemandUnits) Then
                 demandAllow = False
             End If
 
@@ -172,6 +172,8 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
                 ' Display the dialog
                 AddHandler dlg.OnSelection, AddressOf AdjustDemandInv
                 dlg.ShowDialog()
+                RemoveHandler dlg.OnSelection, AddressOf AdjustDemandInv
+                dlg.Dispose()
             Else
                 MessageBox.Show("Min demand puts min duty and max demand values out of spec.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -227,8 +229,10 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
         End If
 
         ' The upper limit is DemandMax converted from Float units into the current display units.
-        If MaxDemand > CType(EE, UserMemory5P0).ConvertDemand(CType(EE, UserMemory5P0).DemandMax, UserMemory.UnitsType.Float, EE.DemandUnits) Then
-            MessageBox.Show("Max demand must be a number <= " & CType(EE, UserMemory5P0).ConvertDemand(CType(EE, UserMemory5P0).DemandMax, UserMemory.UnitsType.Float, EE.DemandUnits).ToString, "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Dim DemandLimit As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(EE, UserMemory5P0).DemandMax, UserMemory.UnitsType.Float, EE.DemandUnits)
+        If Mode = UserMemory.RegulationMode.Airflow Then DemandLimit = CType(EE, UserMemory5P0).ConvertDemand(CType(EE, UserMemory5P0).AirflowDemandMax, UserMemory.UnitsType.Float, EE.DemandUnits)
+        If MaxDemand > DemandLimit Then
+            MessageBox.Show("Max demand must be a number <= " & DemandLimit.ToString, "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             _MaxDemandCancelled = True
             e.Cancel = True
             Exit Sub
@@ -347,6 +351,8 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
                     ' Display the dialog
                     AddHandler dlg.OnSelection, AddressOf AdjustDemand
                     dlg.ShowDialog()
+                    RemoveHandler dlg.OnSelection, AddressOf AdjustDemand
+                    dlg.Dispose()
                 Else
                     MessageBox.Show("Min duty cycle puts min and max demand values out of spec.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -589,8 +595,8 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
     New PointF(Convert.ToSingle(txtMinDC.Text), Convert.ToSingle(txtMinDemand.Text)), _
     New PointF(Convert.ToSingle(txtMinDC.Text), 0.0F)}
             pointsOn = New PointF() _
-                {New PointF(1.0F, 0.0F), _
-                New PointF(1.0F, Convert.ToSingle(txtMaxDemand.Text)), _
+                {New PointF(MaxDutyCycle, 0.0F), _
+                New PointF(MaxDutyCycle, Convert.ToSingle(txtMaxDemand.Text)), _
                 New PointF(Convert.ToSingle(txtOnDC.Text), Convert.ToSingle(txtOnDemand.Text)), _
                 New PointF(Convert.ToSingle(txtOnDC.Text), 0.0F)}
         End If
@@ -682,11 +688,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
     Public Sub UpdateUserInterface()
 
         ' Inversion is read from the memory image alone: a max-demand slot below the min-demand
-        ' slot turns the box on. Nothing here turns it back off. Setting Checked raises
+        ' slot turns the box on, and any other order turns it off. Setting Checked raises
         ' CheckedChanged, which re-enters this method. When that happens under the EE setter,
         ' _IsLoading keeps StoreValues from writing.
         If DemandInDisplay(EE.PWMDemand(UserMemory.PWMDemandLevel.MaxDemand)) < DemandInDisplay(EE.PWMDemand(UserMemory.PWMDemandLevel.MinDemand)) Then
             chkInvertedSignal.Checked = True
+        Else
+            chkInvertedSignal.Checked = False
         End If
         If Not chkInvertedSignal.Checked Then
             ' In inverted mode the max demand sits in the min-demand slot because of the swap in
@@ -724,6 +732,7 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
         Else
             txtMinDemand.Text = Math.Round(GetIntercetion(0, DemandInDisplay(EE.PWMDemand(UserMemory.PWMDemandLevel.MinDemand)), 100, 0, Original_MinDutyCycle), 0)
         End If
+        Original_MinDemand = CDbl(txtMinDemand.Text)
 
         If Not chkInvertedSignal.Checked Then
             txtOnDC.Text = Format(ValueAsPct(EE.PWMTurnOnPoint), PCT_FORMAT)
@@ -943,7 +952,7 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
 
         If Not EE Is Nothing Then
 
-            If IsNumeric(txtDefaultDmd.Text) Then
+            If IsNumeric(txtDefaultDmd.Text) AndAlso Math.Round(CDbl(txtDefaultDmd.Text)) <= Short.MaxValue AndAlso Math.Round(CDbl(txtDefaultDmd.Text)) >= Short.MinValue Then
                 EE.RescueModeSpeed = DemandInByte(CShort(txtDefaultDmd.Text))
             End If
             Call UpdateUserInterface()
