@@ -244,7 +244,7 @@ Partial Class Ctl_Configure_PWMSignal_Endura_Pro
         '
         'ChartDemand
         '
-        Me.ChartDemand.ChartType = C1.Win.C1Chart.Chart2DTypeEnum.Pie
+        Me.ChartDemand.ChartType = C1.Win.C1Chart.Chart2DTypeEnum.XYPlot
         Me.ChartDemand.ControlPanelVisible = False
         Me.ChartDemand.Inverted = False
         Me.ChartDemand.LegendVisible = True
