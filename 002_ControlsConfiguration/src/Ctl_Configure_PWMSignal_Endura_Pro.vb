@@ -233,11 +233,13 @@ Public Class Ctl_Configure_PWMSignal_Endura_Pro
                     fDemandAdj.AllowMaxDemand = AllowMaxDemand
                     AddHandler fDemandAdj.OnSelection, AddressOf AdjustDemand
                     fDemandAdj.ShowDialog()
+                    RemoveHandler fDemandAdj.OnSelection, AddressOf AdjustDemand
+                    fDemandAdj.Dispose()
                 Else
                     ' With no usable suggestion the edit is rejected and focus stays in the box.
                     MessageBox.Show("Min duty cycle puts min and max demand values out of spec.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
-                    Me.txtMinDC.Text = Me.Original_MinDutyCycle.ToString
+                    Me.txtMinDC.Text = Format(Me.EE.TurnOffPointAsPercent, PCT_FORMAT)
                     _MinDCCancelled = True
                     e.Cancel = True
                 End If
