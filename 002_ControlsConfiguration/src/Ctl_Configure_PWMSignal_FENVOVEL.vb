@@ -373,9 +373,9 @@ Public Class Ctl_Configure_PWMSignal_FENVOVEL
     'Description: This function will update the user interface fields with the values
     'from the user memory map
     Private Sub UpdateUserInterface()
-        ' The list is rebuilt from the combo's current text, not from EE.OutputState, which is
-        ' applied to that combo further down. From the pulse type handler, the text is already the
-        ' new selection.
+        ' The list is rebuilt from EE.OutputState, which is applied to the pulse type combo
+        ' further down. From the pulse type handler, EE.OutputState is already the new
+        ' selection.
         Call UpdatePPRList()
 
         ' Every combo box assignment below raises that control's change event. While this flag is
@@ -468,7 +468,7 @@ Public Class Ctl_Configure_PWMSignal_FENVOVEL
 
     Private Sub UpdatePPRList()
         cboPulsesPerRevolution.Items.Clear()
-        If cboOutputPulseType.Text = "Tach" Then
+        If EE.OutputState = UserMemory.Output_Mode.eTach Then
             ' For Tach the offered counts are 4, 6, 8, 10 and 12. Any other output type offers
             ' every count from 2 to 36.
             For i As Int16 = 4 To 12 Step 2
