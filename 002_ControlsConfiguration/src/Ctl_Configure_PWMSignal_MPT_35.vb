@@ -111,6 +111,13 @@ Public Class Ctl_Configure_PWMSignal_MPT_35
 
         If _OnDCPreviousValue <> MinDuty Then
 
+            If MinDuty > MaxDutyCycle Then
+                MessageBox.Show(String.Format("On duty cycle must not be greater than {0}%.", MaxDutyCycle), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                _OnDCCancelled = True
+                e.Cancel = True
+                Exit Sub
+            End If
+
             If On_Duty >= MinDuty - (MinDuty * (MINIMUM_PERCENTAGE / 100)) Then
                 MessageBox.Show(String.Format("Maximum duty cycle must be less than ON duty cycle by more than {0}%.", MINIMUM_PERCENTAGE), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 _OnDCCancelled = True
@@ -230,6 +237,9 @@ Public Class Ctl_Configure_PWMSignal_MPT_35
 
                     DemForm.ShowDialog()
 
+                    RemoveHandler DemForm.OnSelection, AddressOf AdjustDemand
+                    DemForm.Dispose()
+
                 Else
 
                     MessageBox.Show("Minimum duty cycle puts min and max demand values out of spec.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -294,7 +304,7 @@ Public Class Ctl_Configure_PWMSignal_MPT_35
 
         'Check if the value changed. If not exit the sub.
         If _MinDemandPreviousValue = New_Demand Then
-            _MinDemandCancelled = True
+            _MinDemandCancelled = False
             Exit Sub
         End If
 
@@ -344,6 +354,7 @@ Public Class Ctl_Configure_PWMSignal_MPT_35
                     Else
                         New_Demand = UpperLimit
                     End If
+                    txtMinDemand.Text = New_Demand.ToString(PCT_FORMAT)
                 End If
 
             End If
