@@ -378,6 +378,8 @@ Partial Public Class Ctl_Diagnostic
               If (.EnterX13TestMode(False)) Then Return True
             End If
           End If
+        Else
+          Return True
         End If
       End With
     Catch ex As Exception
