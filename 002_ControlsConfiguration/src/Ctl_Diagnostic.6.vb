@@ -119,7 +119,7 @@ Partial Public Class Ctl_Diagnostic
             ' print overwrites the previous images.
             Dim chartLocation As String = Path.Combine(Application.StartupPath, "LDP.jpeg")
             Me.ChartLDPMain.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
-            rptLDPChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
+            rptLDPChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(chartLocation)))
             rptLDPChart.Render()
 
             'Watts vs Time Chart
@@ -127,7 +127,7 @@ Partial Public Class Ctl_Diagnostic
             rptWattsChart.Load(FullOutputPath, "Chart")
             chartLocation = Path.Combine(Application.StartupPath, "Watts.jpeg")
             Me.ChartLDPWatts.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
-            rptWattsChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
+            rptWattsChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(chartLocation)))
             rptWattsChart.Render()
 
             'Speed vs Time Chart
@@ -135,7 +135,7 @@ Partial Public Class Ctl_Diagnostic
             rptSpeedChart.Load(FullOutputPath, "Chart")
             chartLocation = Path.Combine(Application.StartupPath, "Speed.jpeg")
             Me.ChartLDPSpeed.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
-            rptSpeedChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
+            rptSpeedChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(chartLocation)))
             rptSpeedChart.Render()
 
             'Volts vs Time Chart
@@ -143,7 +143,7 @@ Partial Public Class Ctl_Diagnostic
             rptVoltsChart.Load(FullOutputPath, "Chart")
             chartLocation = Path.Combine(Application.StartupPath, "Volts.jpeg")
             Me.ChartLDPVolts.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
-            rptVoltsChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
+            rptVoltsChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(chartLocation)))
             rptVoltsChart.Render()
 
             'Temp vs Time Chart
@@ -151,7 +151,7 @@ Partial Public Class Ctl_Diagnostic
             rptTempChart.Load(FullOutputPath, "Chart")
             chartLocation = Path.Combine(Application.StartupPath, "Temp.jpeg")
             Me.ChartLDPTemp.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
-            rptTempChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
+            rptTempChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(chartLocation)))
             rptTempChart.Render()
 
             'Torque vs Time Chart
@@ -159,7 +159,7 @@ Partial Public Class Ctl_Diagnostic
             rptTorqueChart.Load(FullOutputPath, "Chart")
             chartLocation = Path.Combine(Application.StartupPath, "Torque.jpeg")
             Me.ChartLDPTorque.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
-            rptTorqueChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
+            rptTorqueChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(chartLocation)))
             rptTorqueChart.Render()
 
             'Ratios vs Time Chart
@@ -167,7 +167,7 @@ Partial Public Class Ctl_Diagnostic
             rptRatiosChart.Load(FullOutputPath, "Chart")
             chartLocation = Path.Combine(Application.StartupPath, "TRP.jpeg")
             Me.ChartRatiosTime.Chart.SaveImage(chartLocation, System.Drawing.Imaging.ImageFormat.Jpeg)
-            rptRatiosChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Bitmap.FromFile(chartLocation)
+            rptRatiosChart.Sections.Detail.Fields("imgChart").Picture = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(chartLocation)))
             rptRatiosChart.Render()
 
             'Diagnostic Report
@@ -379,10 +379,11 @@ Partial Public Class Ctl_Diagnostic
         Dim MPT As UserMemory.ProductTypes
         Try
             motortype_file = Path.Combine(Application.StartupPath, "MotorTypeList.xml")
-            Dim xtr As XmlTextReader = New XmlTextReader(motortype_file)
-            ' Resources that the XML file points to are not fetched.
-            xtr.XmlResolver = Nothing
-            ds.ReadXml(xtr)
+            Using xtr As XmlTextReader = New XmlTextReader(motortype_file)
+                ' Resources that the XML file points to are not fetched.
+                xtr.XmlResolver = Nothing
+                ds.ReadXml(xtr)
+            End Using
             Dim dv As New DataView
             ' Only the first table in the file is searched.
             dv.Table = ds.Tables(0)
