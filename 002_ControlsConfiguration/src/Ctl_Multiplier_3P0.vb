@@ -449,7 +449,7 @@ Public Class Ctl_Multiplier_3P0
     ''' </summary>
     Private Sub ReadConstantAirflowFromEE()
         ' Udpated the airflow ansd speed ranges.
-        Dim tempDouble As Double = Me.EE.ConvertDemand(Me.EE.DemandMax, UserMemory.UnitsType.Imperial, Me.EE.DemandUnits)
+        Dim tempDouble As Double = Me.EE.ConvertDemand(Me.EE.AirflowDemandMax, UserMemory.UnitsType.Imperial, Me.EE.DemandUnits)
         Me._maxAirflowTxt.Text = tempDouble.ToString("F0")
 
         Me._airFlowConstCtrl.ConstantA1 = Me.EE.DemandConstant_Airflow(UserMemory.ConstantLetter.A1)
@@ -461,14 +461,15 @@ Public Class Ctl_Multiplier_3P0
     Private Sub OnHiLimitSpeedValidating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles _hiLimitSpeedTxt.Validating
         Dim parseResult As Int16
 
-        ' A failed TryParse leaves parseResult at 0. That also fails the range check below, so two
-        ' messages appear and the text becomes "0".
+        ' A failed TryParse leaves parseResult at 0, so the handler returns before the range check
+        ' and the text is left as typed.
         If Not Int16.TryParse(Me._hiLimitSpeedTxt.Text, parseResult) Then
             MessageBox.Show("High Limit Speed Multiplier must be an integer value.", _
                             "ECM Toolbox - Input Error", _
                             MessageBoxButtons.OK, _
                             MessageBoxIcon.Error)
             e.Cancel = True
+            Exit Sub
         End If
 
         If parseResult < MinMultHiLimitSpeed Or parseResult > MaxMultHiLimitSpeed Then
