@@ -71,6 +71,7 @@ Public Class Ctl_Multiplier_59
 
     Private Sub UpdateControlVisibility()
         UpdateConstantAirflowVisibility()
+        UpdateOutputChannelVisibility()
     End Sub
 
 
@@ -191,12 +192,13 @@ Public Class Ctl_Multiplier_59
             ReadOutputChannelFromEE()
             ReadConstantAirflowFromEE()
 
+        Catch ex As Exception
+            Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
+        Finally
             'Restore the GUI Paramters.
             _EnableUIUpdates = True
             _readingFromEE = False
             EE.GUIDAutoUpdateAllowed = True
-        Catch ex As Exception
-            Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
 
@@ -253,7 +255,7 @@ Public Class Ctl_Multiplier_59
         Dim DisplayMaxFlow As Double
 
         'Read the Airflow demand max
-        DisplayMaxFlow = EE.ConvertDemand(EE.DemandMax, UserMemory.UnitsType.CFM_uS, EE.DemandUnits)
+        DisplayMaxFlow = EE.ConvertDemand(EE.AirflowDemandMax, UserMemory.UnitsType.CFM_uS, EE.DemandUnits)
         _maxAirflowTxt.Text = DisplayMaxFlow.ToString("F0")
 
 
