@@ -878,11 +878,12 @@ Public Class Ctl_Multiplier_5P0
         ' Prevents a nested read. While this flag is True, the zone and 2.3 emulation handlers
         ' skip writing the values this read is loading back into EE.
         If _readingFromEE Then Exit Sub
+        Dim EEGUIDState As Boolean
         Try
 
             ' Disable GUID auto update
             ' Store original state
-            Dim EEGUIDState As Boolean = EE.GUIDAutoUpdateAllowed()
+            EEGUIDState = EE.GUIDAutoUpdateAllowed()
             ' Disable auto updating
             EE.GUIDAutoUpdateAllowed = False
             ' Stop calling and updating UI
@@ -915,6 +916,12 @@ Public Class Ctl_Multiplier_5P0
             EE.GUIDAutoUpdateAllowed = EEGUIDState
 
         Catch ex As Exception
+            ' _readingFromEE is only set after the original GUID state has been saved.
+            If _readingFromEE Then
+                EE.GUIDAutoUpdateAllowed = EEGUIDState
+            End If
+            _EnableUIUpdates = True
+            _readingFromEE = False
             ' Any failure in the read steps reaches the caller as a CustomerConfigException, with
             ' the original exception kept as the inner exception.
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
@@ -1233,6 +1240,8 @@ Public Class Ctl_Multiplier_5P0
             _auxOutBlinkTxt.Text = EE.ConvertDemand(EE.MultAuxOutBlink, UnitsType.NativeUnits, EE.DemandUnits).ToString("F1")
             valueChanged = False
             UpdateUserInterface(EE.OpMode)
+        Else
+            valueValidated = False
         End If
     End Sub
 
