@@ -229,8 +229,8 @@ Public Class Ctl_Multiplier_DEC_Star
             cmbAlgVer.Text = DirectCast(EE, UserMemory5P0).CCFM_Version.ToString
         End If
 
-        ' App must be set by this point, even when EE is not.
-        If App.AllowCCFM2_DEC_Star Then
+        ' The version row is shown only when an application is set and allows it.
+        If App IsNot Nothing AndAlso App.AllowCCFM2_DEC_Star Then
             lblAlgVer.Visible = True
             cmbAlgVer.Visible = True
         End If
@@ -552,12 +552,19 @@ Public Class Ctl_Multiplier_DEC_Star
     Private Sub OnCopyAFConstantsClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles _copyConstBtn.Click
         If Not (Me.App Is Nothing) Then
             With Me.App.Clipboard()
-                ' Copy fills only constants A to D and the maximum. Paste also reads
-                ' DemandConstant2 Z to F, so those come from whatever the clipboard already held.
+                ' Copy fills constants A to D, the version 2 constants Z to F and the maximum,
+                ' which paste reads back.
                 .DemandConstant(UserMemory.ConstantLetter.A) = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.A, False)
                 .DemandConstant(UserMemory.ConstantLetter.B) = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.B, False)
                 .DemandConstant(UserMemory.ConstantLetter.C) = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.C, False)
                 .DemandConstant(UserMemory.ConstantLetter.D) = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.D, False)
+                .DemandConstant2(UserMemory.ConstantLetter.Z) = CType(EE, UserMemory5P0).AirflowConstant_CCFM2(UserMemory.ConstantLetter.Z)
+                .DemandConstant2(UserMemory.ConstantLetter.A) = CType(EE, UserMemory5P0).AirflowConstant_CCFM2(UserMemory.ConstantLetter.A)
+                .DemandConstant2(UserMemory.ConstantLetter.B) = CType(EE, UserMemory5P0).AirflowConstant_CCFM2(UserMemory.ConstantLetter.B)
+                .DemandConstant2(UserMemory.ConstantLetter.C) = CType(EE, UserMemory5P0).AirflowConstant_CCFM2(UserMemory.ConstantLetter.C)
+                .DemandConstant2(UserMemory.ConstantLetter.D) = CType(EE, UserMemory5P0).AirflowConstant_CCFM2(UserMemory.ConstantLetter.D)
+                .DemandConstant2(UserMemory.ConstantLetter.E) = CType(EE, UserMemory5P0).AirflowConstant_CCFM2(UserMemory.ConstantLetter.E)
+                .DemandConstant2(UserMemory.ConstantLetter.F) = CType(EE, UserMemory5P0).AirflowConstant_CCFM2(UserMemory.ConstantLetter.F)
                 .AirFlowDemandMax = CType(EE, UserMemory5P0).AirflowDemandMax
             End With
             Me.UpdatePasteFromClipBoardEnabled()
@@ -627,6 +634,9 @@ Public Class Ctl_Multiplier_DEC_Star
         Catch ex As Exception
             ' Any read failure reaches the caller as a CustomerConfigException that wraps the
             ' original exception.
+            Me._EnableUIUpdates = True
+            Me._readingFromEE = False
+            Me.EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
@@ -1066,9 +1076,9 @@ Public Class Ctl_Multiplier_DEC_Star
             CType(EE, UserMemory5P0).DemandFloor = cboMinTorque.SelectedIndex
 
             ' The index is the floor in 1/32 steps of DemandMax. Index 4 with DemandMax 60 gives
-            ' Int(0.125 * 60) = 7, shown as "7.00".
+            ' Int(0.125 * 60) = 7, shown as "7.00" in oz-ft.
             Dim demandPer As Double = Me.cboMinTorque.SelectedIndex / 32
-            Dim UnitNum As Double = CType(EE, UserMemory5P0).ConvertDemand(Int(demandPer * CType(EE, UserMemory5P0).DemandMax), UserMemory.UnitsType.OZ_FT, UserMemory.UnitsType.OZ_FT)
+            Dim UnitNum As Double = CType(EE, UserMemory5P0).ConvertDemand(Int(demandPer * CType(EE, UserMemory5P0).DemandMax), UserMemory.UnitsType.OZ_FT, EE.DemandUnits)
             Me._MinTorqueValue.Text = UnitNum.ToString("F2")
         End If
     End Sub
