@@ -219,7 +219,7 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
                             End Select
                     End Select
 
-                    Me._auxOutBlinkTxt.Text = CType(EE, UserMemory5P0).ConvertDemand(Double.Parse(Me._auxOutBlinkTxt.Text), UnitsType.Foot_lb, EE.DemandUnits).ToString("F0")
+                    Me._auxOutBlinkTxt.Text = CType(EE, UserMemory5P0).ConvertDemand(Double.Parse(Me._auxOutBlinkTxt.Text), If(EE.RegMode = RegulationMode.Airflow_CFM, UnitsType.CFM, UnitsType.Foot_lb), EE.DemandUnits).ToString("F0")
 
                     _auxOutBlinkTxt.Visible = True
                 End If
@@ -396,6 +396,8 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
                 _readingFromEE = False
                 EE.GUIDAutoUpdateAllowed = True
             Catch ex As Exception
+                _EnableUIUpdates = True
+                _readingFromEE = False
                 ' Any failure while reading is rethrown as CustomerConfigException, with the
                 ' original exception as the inner exception.
                 Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
@@ -466,7 +468,7 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
 
     Private Sub ReadConstantAirflowFromEE()
         'convert max flow in selected unit before passing it to control.
-        Dim intValue As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(CType(EE, UserMemory5P0).DemandMax, Double), UnitsType.CFM, EE.DemandUnits)
+        Dim intValue As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(CType(EE, UserMemory5P0).AirflowDemandMax, Double), UnitsType.CFM, If(EE.DemandUnits = UnitsType.Percentage, UnitsType.CFM, EE.DemandUnits))
         _maxAirflowTxt.Text = intValue.ToString("F0")
         _airFlowConstCtrl.ConstantA1 = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.A1)
         _airFlowConstCtrl.ConstantA2 = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.A2)
@@ -481,6 +483,7 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
         If Not Int16.TryParse(_hiLimitSpeedTxt.Text, setting) Then
             MessageBox.Show("High Limit Speed Multiplier must be an integer value.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
+            Exit Sub
         End If
 
         'Added new limitation on input value for High Limit Speed 200 - 2000 01/10/07 
@@ -584,12 +587,10 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
         End If
         ' The upper limit is DemandMax converted into the display units, so the entry and the
         ' limit are compared in the same units.
-        Dim maxOut As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(CType(EE, UserMemory5P0).DemandMax, Double), UnitsType.CFM, EE.DemandUnits)
+        Dim maxOut As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(CType(EE, UserMemory5P0).DemandMax, Double), UnitsType.CFM, If(EE.DemandUnits = UnitsType.Percentage, UnitsType.CFM, EE.DemandUnits))
         Dim maxOutStr As String = "ft^3/m"
         If EE.DemandUnits = UnitsType.CMH Then
             maxOutStr = "m^3/h"
-        ElseIf EE.DemandUnits = UnitsType.Percentage Then
-            maxOutStr = "%"
         End If
         If setting > maxOut Then
             MessageBox.Show(String.Format("Airflow Max must be less than or equal to {0} {1}.", maxOut, maxOutStr), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -600,7 +601,7 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
 
     Private Sub OnMaxAirflowValidated(ByVal sender As Object, ByVal e As System.EventArgs) Handles _maxAirflowTxt.Validated
         'first convert the value in cfm, which is actually needed for calulations.
-        CType(EE, UserMemory5P0).AirflowDemandMax = Convert.ToInt16(CType(EE, UserMemory5P0).ConvertDemand(Double.Parse(_maxAirflowTxt.Text), EE.DemandUnits, UnitsType.CFM))
+        CType(EE, UserMemory5P0).AirflowDemandMax = Convert.ToInt16(CType(EE, UserMemory5P0).ConvertDemand(Double.Parse(_maxAirflowTxt.Text), If(EE.DemandUnits = UnitsType.Percentage, UnitsType.CFM, EE.DemandUnits), UnitsType.CFM))
 
         RaiseEvent ControlValuesUpdate()
         ' Rewrites the max airflow box from EE in the display units.
