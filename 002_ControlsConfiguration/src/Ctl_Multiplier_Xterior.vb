@@ -164,8 +164,6 @@ Public Class Ctl_Multiplier_Xterior
                 ReadOutputChannelFromEE()
                 ReadPIDSettingsFromEE()
 
-                _EnableUIUpdates = True
-                _readingFromEE = False
                 ' Unlike UpdateUserInterface, this leaves GUIDAutoUpdateAllowed True whatever it
                 ' was before.
                 EE.GUIDAutoUpdateAllowed = True
@@ -173,6 +171,9 @@ Public Class Ctl_Multiplier_Xterior
                 ' Any failure during the read, including an unsupported output state, is rethrown
                 ' as CustomerConfigException.
                 Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
+            Finally
+                _EnableUIUpdates = True
+                _readingFromEE = False
             End Try
         End If
     End Sub
@@ -203,6 +204,11 @@ Public Class Ctl_Multiplier_Xterior
         Else
             _PIDCmb.SelectedIndex = PIDPreset.Custom
         End If
+
+        Dim isCustom As Boolean = (_PIDCmb.SelectedIndex = PIDPreset.Custom)
+        _feedbackCoeffPTxt.ReadOnly = Not isCustom
+        _feedbackCoeffITxt.ReadOnly = Not isCustom
+        _feedbackCoeffDTxt.ReadOnly = Not isCustom
     End Sub
 
     Private Sub _auxOutCmb_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _auxOutCmb.SelectedIndexChanged
