@@ -122,7 +122,7 @@ Public Class Ctl_Profile_Editor
 
 
     Private Sub Initialize()
-        m_EE = New UserMemorySpa("")
+        If m_EE Is Nothing Then m_EE = New UserMemorySpa("")
 
         Call InitializeChart()
         Call UpdateDisplay()
@@ -371,13 +371,13 @@ Public Class Ctl_Profile_Editor
             AvailableSpace = Convert.ToInt64(AVALSPACECUSTOMER / NUMDATACOLS)
         End If
 
-        ' Every profile in m_EE counts against the space, whatever its PreLoad, and a matching
-        ' name ends the check at once.
+        ' Profiles with the same PreLoad count against the space, and a matching name in any
+        ' profile ends the check at once.
         For Each ProfItem As Profile In m_EE.Profiles
             If ProfItem.Name = pfl.Name Then
                 ErrorMessage = "A profile of this name already exist in this program."
                 Return (False)
-            Else
+            ElseIf ProfItem.PreLoad = pfl.PreLoad Then
                 ' The test uses the unrounded Size/16 but subtracts the rounded row count, and
                 ' clamps at 0 instead of going negative.
                 If AvailableSpace > Convert.ToInt64(ProfItem.Size) / NUMDATACOLS Then
@@ -647,6 +647,7 @@ Public Class Ctl_Profile_Editor
 
     End Sub
     Private Sub btnRename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRename.Click
+        If lstProfiles.SelectedItem Is Nothing Then Exit Sub
         Dim dlgProfileRename As New dlgRenameProfile
         Dim Pfl As Profile = Nothing
         For Each Pfl In m_EE.Profiles
@@ -686,8 +687,8 @@ Public Class Ctl_Profile_Editor
         UpdateProfilesList()
     End Sub
     ''' <summary>
-    ''' Load runs Initialize again, which replaces m_EE with a new UserMemorySpa, so an EE assigned
-    ''' before Load is replaced. GridInitialized stays True, so the grid styles are not added twice.
+    ''' Load runs Initialize again, which keeps an EE assigned before Load. GridInitialized stays
+    ''' True, so the grid styles are not added twice.
     ''' </summary>
     Private Sub Ctl_Profile_Editor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Initialize()
@@ -706,6 +707,14 @@ Public Class Ctl_Profile_Editor
                     Me.Cursor = Cursors.WaitCursor
 
                     pfl.LoadData(.FileName)
+
+                    For Each ProfItem As Profile In m_EE.Profiles
+                        If ProfItem.Name = pfl.Name Then
+                            Me.Cursor = Cursors.Default
+                            MessageBox.Show("A profile of this name already exist in this program.", "ECM Profile Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            Exit Sub
+                        End If
+                    Next
 
                     ' The imported profile appears in the list only if its PreLoad equals
                     ' ZALVOLORProfiles.
