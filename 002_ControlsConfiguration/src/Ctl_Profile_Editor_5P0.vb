@@ -250,16 +250,18 @@ Public Class Ctl_Profile_Editor_5P0
         End If
 
         ' Update Chart and Table
-        UpdateProfilesChart()
-        UpdateProfilesTable()
+        Try
+            UpdateProfilesChart()
+            UpdateProfilesTable()
+        Finally
+            ' Enable Updates
+            _EnableUIUpdates = True
 
-        ' Enable Updates
-        _EnableUIUpdates = True
-
-        'Restore AutoUpdateAllowed Property
-        If EE IsNot Nothing Then
-            EE.GUIDAutoUpdateAllowed = tmpAUA
-        End If
+            'Restore AutoUpdateAllowed Property
+            If EE IsNot Nothing Then
+                EE.GUIDAutoUpdateAllowed = tmpAUA
+            End If
+        End Try
     End Sub
 
     ' Configure
@@ -730,7 +732,11 @@ Public Class Ctl_Profile_Editor_5P0
         Dim tmpY As Single = 0.0F
 
         ' Clear Alerts
-        profileChart.ChartGroups.Group0.ChartData.SeriesList(CInt(SeriesG0.Alerts)).PointData.Clear()
+        With profileChart.ChartGroups.Group0.ChartData.SeriesList(CInt(SeriesG0.Alerts))
+            .PointData.Clear()
+            .Display = SeriesDisplayEnum.Exclude
+            .LegendEntry = False
+        End With
 
         Dim labelPointIndex As Integer
 
