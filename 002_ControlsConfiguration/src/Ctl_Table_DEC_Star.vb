@@ -181,7 +181,7 @@ Partial Public Class Ctl_Table_DEC_Star
                 MsgBox("KEm value must be in the range 0 to 2", MsgBoxStyle.OkOnly, "Input Error")
                 e.Cancel = True
             End If
-        ElseIf Not IsValidDemand(CShort(demand)) Then
+        ElseIf Not IsValidDemand(CShort(Math.Max(Short.MinValue, Math.Min(Short.MaxValue, demand)))) Then
             e.Cancel = True
         End If
     End Sub
@@ -532,8 +532,8 @@ Partial Public Class Ctl_Table_DEC_Star
             End If
 
             ' The multiplier is stored as a fixed-point count of 1/128 steps, rounded to nearest.
-            ' For example, 1.5 gives 1.5 * 128 + 0.5 = 192.5, which becomes 192.
-            Dim EEValue As Short = Convert.ToInt16(demand * 128 + 0.5)
+            ' For example, 1.5 gives 1.5 * 128 = 192.
+            Dim EEValue As Short = Convert.ToInt16(demand * 128)
             ' An entry of 2 would give 256, so it is held at 255. It then reads back as 255 / 128,
             ' about 1.99.
             If EEValue = 256 Then EEValue = 255
