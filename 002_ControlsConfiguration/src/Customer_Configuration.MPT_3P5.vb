@@ -320,14 +320,14 @@ Public Class Customer_Configuration_MPT_35
             '----------------------------------------------------------------------------------------------------------
             _PWMSignalMPT35Ctl.EE = CType(EE, ECM_Objects.UserMemory_MPT_35)
 
+        Catch ex As Exception
+            Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
+        Finally
             _ReadingFromEE = False
             '-----------------------------------
             'Reset the guid auto update flag.
             '-----------------------------------
             EE.GUIDAutoUpdateAllowed = guidOrigVal
-
-        Catch ex As Exception
-            Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
 
     End Sub
