@@ -334,7 +334,7 @@ Partial Public Class Customer_Configuration_3P0
                             DirectCast(EE, ECM_Objects.UserMemory3P0).SpeedRange = Speed_Range.Low
                         Case HorsepowerChoice.OneHalf
                             EE.Horsepower = HP.ThreeQuarterShortStack
-                            DirectCast(EE, ECM_Objects.UserMemory3P0).SpeedRange = Speed_Range.High
+                            DirectCast(EE, ECM_Objects.UserMemory3P0).SpeedRange = Speed_Range.Low
                         Case HorsepowerChoice.OneHalfSpecial
                             EE.Horsepower = HP.ThreeQuarterUpTo1200
                             DirectCast(EE, ECM_Objects.UserMemory3P0).SpeedRange = Speed_Range.Low
@@ -483,6 +483,8 @@ Partial Public Class Customer_Configuration_3P0
             Catch ex As Exception
                 ' Any failure is rethrown as CustomerConfigException with the original as the
                 ' inner exception.
+                _ReadingFromEE = False
+                EE.GUIDAutoUpdateAllowed = CurState
                 Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
             End Try
         End If
@@ -574,7 +576,9 @@ Partial Public Class Customer_Configuration_3P0
     Private Sub ReadRegMode()
         Select Case EE.RegMode
             Case RegulationMode.Speed
-                _regModeCmb.SelectedIndex = RegModeChoice.Speed
+                If _regModeCmb.Items.Count > RegModeChoice.Speed Then
+                    _regModeCmb.SelectedIndex = RegModeChoice.Speed
+                End If
             Case RegulationMode.Airflow
                 _regModeCmb.SelectedIndex() = RegModeChoice.Airflow
             Case RegulationMode.Torque
