@@ -379,6 +379,9 @@ Public Class Customer_Configuration_5P0
             ElseIf Me.EE.RegMode = RegulationMode.Speed Then
                 _unitsEnglishOpt.Text = "Ounce-Feet (oz-ft)"
                 _unitsMetricOpt.Text = "Newton Meters (Nm)"
+                _toolTips.SetToolTip(_unitsPctOpt, "Edit Torque Demand values in Percent of the motor's Max Demand based on configured Horsepower")
+                _toolTips.SetToolTip(_unitsEnglishOpt, "Edit Torque Demand values in English units of Ounce-Feet (oz-ft)")
+                _toolTips.SetToolTip(_unitsMetricOpt, "Edit Torque Demand values in Metric units of Newton Meters (Nm)")
             End If
         End If
     End Sub
@@ -390,10 +393,11 @@ Public Class Customer_Configuration_5P0
             Case OpModeChoice.VSpd_5P0
                 EE.OpMode = OperatingMode.Variable_Without_Enable
 
-                ' The stored cool slew rate is used directly as the _srCoolCmb index, 0 to 3 for
-                ' the four items. This fires OnCoolSlewRateChanged, which stores the index back
-                ' and refreshes.
-                _srCoolCmb.SelectedIndex = CType(EE, UserMemory5P0).SlewRate(Profile_Slew_Rate_Mode.Cool_Mode)
+                ' The stored cool slew rate is used directly as the _srCoolCmb index when it is 0
+                ' to 3 for the four items. This fires OnCoolSlewRateChanged, which stores the index
+                ' back and refreshes.
+                Dim intCoolSlewRate As Integer = CType(EE, UserMemory5P0).SlewRate(Profile_Slew_Rate_Mode.Cool_Mode)
+                If intCoolSlewRate >= 0 AndAlso intCoolSlewRate < 4 Then _srCoolCmb.SelectedIndex = intCoolSlewRate
             Case OpModeChoice.AutoSwitch
 
                 EE.OpMode = OperatingMode.Autoswitch
