@@ -332,7 +332,7 @@ Public Class Customer_Configuration_CR142_Lorrovex
     End Sub
 
     Private Sub cboReportSpeedOutput_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboReportSpeedOutput.SelectedValueChanged
-        If cboReportSpeedOutput.Text = "Yes" Then EE.OutputState = ECM_Objects.UserMemory.Output_Mode.OutputMode_Disabled Else EE.OutputState = ECM_Objects.UserMemory.Output_Mode.OutputMode_Tach
+        If cboReportSpeedOutput.Text = "Yes" Then EE.OutputState = ECM_Objects.UserMemory.Output_Mode.OutputMode_Tach Else EE.OutputState = ECM_Objects.UserMemory.Output_Mode.OutputMode_Disabled
     End Sub
 
     ''' <summary>
