@@ -542,10 +542,9 @@ Partial Public Class Customer_Configuration_CR59_ICE
         ConfigureChart()
         Select Case cboMode.Text
             Case "Discrete Speeds"
-                ' The array has three slots for a four-column table, so each row fills the first
-                ' three columns. Rows.Add copies the values, which is why the same array can be
-                ' reused for every row.
-                Dim thisRow(2) As [Object]
+                ' The array has four slots, one for each column of the table. Rows.Add copies
+                ' the values, which is why the same array can be reused for every row.
+                Dim thisRow(3) As [Object]
                 Dim myDataView As DataView
                 myDataTable.Columns.Add("Demand", System.Type.GetType("System.String"))
                 myDataTable.Columns.Add("No Signal", System.Type.GetType("System.String"))
@@ -567,7 +566,8 @@ Partial Public Class Customer_Configuration_CR59_ICE
                 If EE.Taps >= 2 Then
                     thisRow(0) = "Tap 2"
                     thisRow(1) = ""
-                    thisRow(2) = DemandInDisplay(EE.Demand(2))
+                    thisRow(2) = ""
+                    thisRow(3) = DemandInDisplay(EE.Demand(2))
                     myDataTable.Rows.Add(thisRow)
                 End If
 
@@ -579,7 +579,7 @@ Partial Public Class Customer_Configuration_CR59_ICE
                 End If
 
                 If EE.Taps >= 2 Then
-                    Me.ChartDemand.BindSeries(1, myDataView, "Tap 2", System.Drawing.Color.DarkViolet)
+                    Me.ChartDemand.BindSeries(2, myDataView, "Tap 2", System.Drawing.Color.DarkViolet)
                 End If
 
             Case "Variable Speed"
@@ -972,6 +972,12 @@ Partial Public Class Customer_Configuration_CR59_ICE
                 LowerDemand = Me.DemandInDisplay(EE.PWMDemand(UserMemory.PWMDemandLevel.Low))
                 UpperDemand = Me.DemandInDisplay(EE.PWMDemand(UserMemory.PWMDemandLevel.High))
 
+                ' MinDutyCycle is read by MinDCSpeed and MinVarSpeed below, so it has to be refreshed
+                ' from the EE turn-on point before those calls. Format rounds to one decimal before
+                ' the implicit conversion back to Double. For example, a turn-on point of 26 gives
+                ' 26/255*100 = 10.196, stored as 10.2.
+                MinDutyCycle = Format(ValueAsPct(EE.PWMTurnOnPoint), PCT_FORMAT)
+
                 ' InitMMap is true only on the first read after construction, or after BlankMap is
                 ' set to True. In that case, if the demand at minimum duty cycle is below
                 ' MinSpeed, the stored low demand is moved so the minimum-duty point lands on
@@ -980,12 +986,6 @@ Partial Public Class Customer_Configuration_CR59_ICE
                 If InitMMap AndAlso Me.MinDCSpeed(UpperDemand, LowerDemand) < Me.MinSpeed Then
                     LowerDemand = Me.MinVarSpeed(UpperDemand, Me.MinSpeed)
                 End If
-
-                ' MinDutyCycle is read by MinDCSpeed on the next line, so it has to be refreshed
-                ' from the EE turn-on point before that call. Format rounds to one decimal before
-                ' the implicit conversion back to Double. For example, a turn-on point of 26 gives
-                ' 26/255*100 = 10.196, stored as 10.2.
-                MinDutyCycle = Format(ValueAsPct(EE.PWMTurnOnPoint), PCT_FORMAT)
 
                 txtLBSpeed1.Text = Format(Me.MinDCSpeed(UpperDemand, LowerDemand), SP_FORMAT)
                 txtUBSpeed1.Text = Format(UpperDemand, SP_FORMAT)
@@ -1138,7 +1138,7 @@ Partial Public Class Customer_Configuration_CR59_ICE
         End If
         Select Case cboMode.Text
             Case "Discrete Speeds"
-                For i As Integer = 1 To 2
+                For i As Integer = 1 To 3
                     Select Case DirectCast(tapsgrid.Item(GridRows.RotDir, i), String)
                         Case "CCW"
                             rot = UserMemory.Rotation_Direction.ccw
@@ -1148,13 +1148,15 @@ Partial Public Class Customer_Configuration_CR59_ICE
                             rot = UserMemory.Rotation_Direction.ccw
                     End Select
                     Select Case i
-                        ' Grid column 1 ("No Signal") is stored on motorstart and column 2 ("Tap
-                        ' 1") on tap 1. Whether the tap is active is checked against Tap i - 1,
+                        ' Grid column 1 ("No Signal") is stored on motorstart, column 2 ("Tap
+                        ' 1") on tap 1 and column 3 ("Tap 2") on tap 2. Whether the tap is active is checked against Tap i - 1,
                         ' and inactive taps are forced to ccw.
                         Case GridCols.T0
                             tap = UserMemory.Tap.motorstart
                         Case GridCols.T1
                             tap = CType(1, UserMemory.Tap)
+                        Case GridCols.T2
+                            tap = CType(2, UserMemory.Tap)
 
                     End Select
                     If EE.TapActive(DirectCast(i - 1, UserMemory.Tap), ActualNumTaps) = UserMemory.TapState.active Then
