@@ -84,10 +84,10 @@ Public Class Customer_Configuration_CR59_Lorrovex
 
         App = ecmApp
 
+        ConfigureChart()
+
         'Add any initialization after the InitializeComponent() call.
         EE = memoryMap
-
-        ConfigureChart()
 
     End Sub
 
@@ -708,8 +708,8 @@ Public Class Customer_Configuration_CR59_Lorrovex
         ' Validate Speed and Rotation Direction.   
         If lastTapIdx = 2 Then
             If tapsgrid(1, 1) IsNot "" And tapsgrid(1, 2) IsNot "" Then
-                If tapsgrid(1, 1) Is tapsgrid(1, 2) Then
-                    If tapsgrid(3, 1) Is tapsgrid(3, 2) Then
+                If Object.Equals(tapsgrid(1, 1), tapsgrid(1, 2)) Then
+                    If Object.Equals(tapsgrid(3, 1), tapsgrid(3, 2)) Then
                         System.Windows.Forms.MessageBox.Show(
                          "The Speed and Rotation Direction values for Speed 1 and 2 are Identical." +
                          vbCrLf + "Consider changing one of the values. If you do not change them, those values will be saved.", "Operating Points are Identical", Windows.Forms.MessageBoxButtons.OK,
@@ -795,7 +795,7 @@ Public Class Customer_Configuration_CR59_Lorrovex
                 tapsgrid(GridRows.RotDir, 1) = "CCW"
             End If
             ' Column 2 is filled only for an active Tap 1; otherwise it keeps its previous text.
-            If EE.TapActive(ECM_Objects.UserMemory.Tap.Tap_1, 0) = ECM_Objects.UserMemory.TapState.Active Then
+            If EE.TapActive(ECM_Objects.UserMemory.Tap.Tap_1, EE.Taps) = ECM_Objects.UserMemory.TapState.Active Then
                 If EE.Rotation(ECM_Objects.UserMemory.Tap.Tap_1) = ECM_Objects.UserMemory.Rotation_Direction.Direction_CW Then
                     tapsgrid(GridRows.RotDir, 2) = "CW"
 
