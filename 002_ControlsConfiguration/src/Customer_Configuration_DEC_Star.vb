@@ -362,6 +362,9 @@ Public Class Customer_Configuration_DEC_Star
                 _tabsCtl.TabPages.Remove(_tabProfiles)
             End If
         Else
+            If _tabsCtl.TabPages.Contains(_tabPWM) Then
+                _tabsCtl.TabPages.Remove(_tabPWM)
+            End If
             ' Inserted in ascending position so each tab lands after those already placed.
             If Not _tabsCtl.TabPages.Contains(_tabTables) Then
                 _tabsCtl.TabPages.Insert(0, _tabTables)
@@ -374,9 +377,6 @@ Public Class Customer_Configuration_DEC_Star
             End If
             If Not _tabsCtl.TabPages.Contains(_tabProfiles) Then
                 _tabsCtl.TabPages.Insert(3, _tabProfiles)
-            End If
-            If _tabsCtl.TabPages.Contains(_tabPWM) Then
-                _tabsCtl.TabPages.Remove(_tabPWM)
             End If
 
         End If
@@ -400,6 +400,10 @@ Public Class Customer_Configuration_DEC_Star
                 _unitsEnglishOpt.Text = "Ounce-Feet (oz-ft)"
                 _unitsMetricOpt.Text = "Newton Meters (Nm)"
 
+                _toolTips.SetToolTip(_unitsPctOpt, "Edit Torque Demand values in Percent of the motor's Max Demand based on configured Horsepower")
+                _toolTips.SetToolTip(_unitsEnglishOpt, "Edit Torque Demand values in English units of Ounce-Feet (oz-ft)")
+                _toolTips.SetToolTip(_unitsMetricOpt, "Edit Torque Demand values in Metric units of Newton Meters (Nm)")
+
 
             End If
         End If
@@ -420,7 +424,12 @@ Public Class Customer_Configuration_DEC_Star
             Case OpModeChoice.Tstat
                 EE.OpMode = ECM_Objects.UserMemory.OperatingMode.TSTAT_CONTROLLED
                 'Cool Mode Slew Rate
-                _srCoolCmb.SelectedIndex = CType(EE, ECM_Objects.UserMemoryDECStar).SlewRate(ECM_Objects.Profile.Profile_Slew_Rate_Mode.COOL_MODE)
+                Dim coolSlewRate As Integer = CInt(CType(EE, ECM_Objects.UserMemoryDECStar).SlewRate(ECM_Objects.Profile.Profile_Slew_Rate_Mode.COOL_MODE))
+                If coolSlewRate >= 0 AndAlso coolSlewRate < 4 Then
+                    _srCoolCmb.SelectedIndex = coolSlewRate
+                Else
+                    _srCoolCmb.SelectedIndex = 0
+                End If
 
             Case OpModeChoice.VSpd_5P0
                 EE.OpMode = ECM_Objects.UserMemory.OperatingMode.VSPD_EN_3P0
@@ -626,6 +635,8 @@ Public Class Customer_Configuration_DEC_Star
                 _readingFromEE = False
                 EE.GUIDAutoUpdateAllowed = defaultAction
             Catch ex As ECM_Toolbox_Exception_Lib.FeatureNotSupportedException
+                _readingFromEE = False
+                EE.GUIDAutoUpdateAllowed = defaultAction
                 Throw
             Catch ex As Exception
                 ' The guard is cleared here so a failed read does not block all later reads.
@@ -893,16 +904,16 @@ Public Class Customer_Configuration_DEC_Star
     End Sub
 
     Private Sub OnSelectedTabChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _tabsCtl.SelectedIndexChanged
-        Select Case Me._tabsCtl.SelectedIndex
-            Case 0
+        Select Case True
+            Case Me._tabsCtl.SelectedTab Is _tabTables
                 Me._tableDECStarCtl.UpdateUserInterface(Me.EE.OpMode)
-            Case 1
+            Case Me._tabsCtl.SelectedTab Is _tabPWM
                 Me._pwmDECStarCtl.UpdateUserInterface()
-            Case 2
+            Case Me._tabsCtl.SelectedTab Is _tabMult
                 Me._multDECStarCtl.UpdateUserInterface(Me.EE.OpMode)
-            Case 3
+            Case Me._tabsCtl.SelectedTab Is _tabAdjFactors
                 Me._adjFactorsDECStarCtl.UpdateUserInterface()
-            Case 4
+            Case Me._tabsCtl.SelectedTab Is _tabProfiles
                 Me.profileEditorDECStarCtl.UpdateUserInterface()
         End Select
 
