@@ -251,7 +251,7 @@ Public Class Customer_Configuration_DEC_Star_EVRALIX
 	Protected Overrides Sub ReadFromEE()
 		If _ReadingFromEE Then Exit Sub
 
-		' The state is captured before the Try and restored only on success. Any failure is
+		' The state is captured before the Try and restored in the Finally block. Any failure is
 		' wrapped in CustomerConfigException.
 		Dim GUIDAutoUpdateCurState As Boolean = EE.GUIDAutoUpdateAllowed
 		Try
@@ -269,10 +269,11 @@ Public Class Customer_Configuration_DEC_Star_EVRALIX
 			_MultCtl.EE = CType(EE, ECM_Objects.UserMemoryDECStarEVRALIX)
 			_PWMSignalCtl.EE = CType(EE, ECM_Objects.UserMemoryDECStarEVRALIX)
 
-			_ReadingFromEE = False
-			EE.GUIDAutoUpdateAllowed = GUIDAutoUpdateCurState
 		Catch ex As Exception
 			Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
+		Finally
+			_ReadingFromEE = False
+			EE.GUIDAutoUpdateAllowed = GUIDAutoUpdateCurState
 		End Try
 	End Sub
 	Private Sub ReadDemandUnits()
