@@ -170,25 +170,28 @@ Public Class Customer_Configuration_Endura
                 Me.EE.GUIDAutoUpdateAllowed = False
             End If
 
-            ' The low speed combo is reloaded from EE on every refresh. Its handler writes the
-            ' same flag back, and the refresh it starts is a no-op under the guard.
-            If CType(CType(Me.EE, UserMemoryEndura), UserMemoryX13).LowSpeedLimitFlag Then
-                cboLowSpdLim.Text = "400 RPM"
-            Else
-                cboLowSpdLim.Text = "600 RPM"
-            End If
+            Try
+                ' The low speed combo is reloaded from EE on every refresh. Its handler writes the
+                ' same flag back, and the refresh it starts is a no-op under the guard.
+                If CType(CType(Me.EE, UserMemoryEndura), UserMemoryX13).LowSpeedLimitFlag Then
+                    cboLowSpdLim.Text = "400 RPM"
+                Else
+                    cboLowSpdLim.Text = "600 RPM"
+                End If
 
-            Select Case cboMode.Text
-                Case "Discrete Speeds"
-                    Me.UpdateUIForDiscreteSpeedMode()
-                Case Else
-                    Me.UpdateUIForVariableSpeedMode()
-            End Select
+                Select Case cboMode.Text
+                    Case "Discrete Speeds"
+                        Me.UpdateUIForDiscreteSpeedMode()
+                    Case Else
+                        Me.UpdateUIForVariableSpeedMode()
+                End Select
 
-            EnableUIUpdates = True
-            If EE Is Nothing = False Then
-                Me.EE.GUIDAutoUpdateAllowed = GUIDFlag
-            End If
+            Finally
+                EnableUIUpdates = True
+                If EE Is Nothing = False Then
+                    Me.EE.GUIDAutoUpdateAllowed = GUIDFlag
+                End If
+            End Try
         End If
 
     End Sub
@@ -713,7 +716,7 @@ Public Class Customer_Configuration_Endura
 
         'Attempt to validate the Voltage Vs Horsepower combination
         Dim objPrevHp As UserMemory.HP
-        If (cboPgmVolts.Text = "460v") AndAlso (cboHP.Text = "1/3") Then
+        If (cboPgmVolts.Text = "460v") AndAlso cboHP.Text.StartsWith("1/3 ") Then
             System.Windows.Forms.MessageBox.Show("The current program has a Horse Power value (1/3) which is not valid for the chosen Voltage (460v)." + vbNewLine +
                                                  "Please select a valid HP value first, and then change the voltage.", "ECM Toolbox - Invalid HP and Voltage combination", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             cboPgmVolts.Text = EE.ProgramExpectedVoltage
@@ -1270,7 +1273,7 @@ Public Class Customer_Configuration_Endura
                 If EE.TapActive(CType(i, UserMemory.Tap), numtaps) = UserMemory.TapState.Configurable Then
                     If IsNumeric(tapsgrid(GridRows.Torque, i)) Then
 
-                        Dim tq As Single = CSng(tapsgrid(GridRows.PctFullOutput, i))
+                        Dim tq As Single = If(IsNumeric(tapsgrid(GridRows.PctFullOutput, i)), CSng(tapsgrid(GridRows.PctFullOutput, i)), 0.0F)
                         ' Demand is a 0-255 scale built from the percent row, not from the torque
                         ' row. For example, 50% gives 0.5 * 255 = 127.5, and Convert.ToInt16
                         ' rounds half to even, giving 128.
