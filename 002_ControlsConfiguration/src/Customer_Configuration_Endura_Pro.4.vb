@@ -215,7 +215,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
                                     ' combo box list and is a legal value. If it is, set the cell value to that 
                                     ' value. If not, set the cell to 0.
 
-                                    If InStr(CellListLastOnDelay, loadedDataStrLastOndelay) <> 0 Then
+                                    If InStr("|" & CellListLastOnDelay & "|", "|" & loadedDataStrLastOndelay & "|") <> 0 Then
                                         tapsgrid(taprow, i) = loadedDataStrLastOndelay
                                     Else
                                         tapsgrid(taprow, i) = "0"
@@ -243,7 +243,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
 
                                     'Set cell as combo box, and show previously loaded value
                                     SetCellAsCombo(taprow, i, CellListLastOffDelay)
-                                    If InStr(CellListLastOffDelay, loadedDataStrLastOffDelay) <> 0 Then
+                                    If InStr("|" & CellListLastOffDelay & "|", "|" & loadedDataStrLastOffDelay & "|") <> 0 Then
                                         tapsgrid(taprow, i) = loadedDataStrLastOffDelay
                                     Else
                                         tapsgrid(taprow, i) = "0"
@@ -421,11 +421,16 @@ Partial Public Class Customer_Configuration_Endura_Pro
 
     'Function that sets a cell style to be a combo
     Private Sub SetCellAsCombo(ByVal row As Integer, ByVal col As Integer, ByVal list As String)
-        ' The "MyList" style is one shared object, so setting its ComboList changes the drop-down
-        ' of every cell that already uses "MyList". The last call decides the list for all of
-        ' them.
-        Dim style1 As CellStyle = tapsgrid.Styles("MyList")
-        style1.ComboList = list
+        ' Each distinct list gets its own style based on "MyList", so cells using different
+        ' lists keep their own drop-down.
+        Dim styleName As String = "MyList" & list
+        Dim style1 As CellStyle
+        If tapsgrid.Styles.Contains(styleName) Then
+            style1 = tapsgrid.Styles(styleName)
+        Else
+            style1 = tapsgrid.Styles.Add(styleName, tapsgrid.Styles("MyList"))
+            style1.ComboList = list
+        End If
         Dim rg1 As CellRange = tapsgrid.GetCellRange(row, col)
         rg1.Style = style1
     End Sub

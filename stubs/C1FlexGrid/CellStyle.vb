@@ -122,6 +122,10 @@ Public Class CellStyleCollection
         End Get
     End Property
 
+    Public Function Contains(ByVal name As String) As Boolean
+        Return _styles.ContainsKey(name)
+    End Function
+
     Public Function Add(ByVal name As String) As CellStyle
         Return Add(name, Nothing)
     End Function
