@@ -295,7 +295,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
                 ' Example: an entry of 60 with a stored Max Off Delay of 255 gives 60*2048/255 =
                 ' 481.9, then /60 = 8.03, floored to 8, which falls in the "> 5" band and writes
                 ' code 2. A larger Max Off Delay shrinks this value and lowers the code.
-                TimeFor1Degree = Math.Floor((((tapsgrid(4, TapCount) * 256) * 8) / (CType(m_EE, UserMemoryX13)).MaxOffDelay) / 60)  ''This is how it's done here, no need to use App.GetDelayCode
+                If (CType(m_EE, UserMemoryX13)).MaxOffDelay = 0 Then TimeFor1Degree = 0 Else TimeFor1Degree = Math.Floor((((tapsgrid(4, TapCount) * 256) * 8) / (CType(m_EE, UserMemoryX13)).MaxOffDelay) / 60)  ''This is how it's done here, no need to use App.GetDelayCode
                 ' The thresholds are checked from the top down, so the first match wins. Off delay
                 ' codes run 0 to 15, and anything 0 or below writes 0.
                 If TimeFor1Degree > 193 Then
@@ -334,7 +334,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
                 CType(m_EE, UserMemoryX13).OffDelay(TapNum) = 0
             End If
             If IsNumeric(DirectCast(tapsgrid(3, TapCount), String)) = True Then
-                TimeFor1Degree = Math.Floor((((tapsgrid(3, TapCount) * 256) * 8) / (CType(m_EE, UserMemoryX13)).MaxOffDelay) / 60)  ''This is how it's done here, no need to use App.GetDelayCode
+                If (CType(m_EE, UserMemoryX13)).MaxOffDelay = 0 Then TimeFor1Degree = 0 Else TimeFor1Degree = Math.Floor((((tapsgrid(3, TapCount) * 256) * 8) / (CType(m_EE, UserMemoryX13)).MaxOffDelay) / 60)  ''This is how it's done here, no need to use App.GetDelayCode
                 ' On delay uses its own coarser table with codes 0 to 7, but the same scaling as
                 ' the off delay.
                 If TimeFor1Degree > 63 Then
