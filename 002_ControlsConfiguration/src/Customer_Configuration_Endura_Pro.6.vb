@@ -79,7 +79,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
             End Select
 
             If EE.TapActive(CType(index, UserMemory.Tap), actualnumtaps) = UserMemory.TapState.Active Then
-                If IsNumeric(tapsgrid.Item(5, index)) = True Then
+                If IsNumeric(tapsgrid.Item(6, index)) = True Then
                     Dim demand As Single = CSng(tapsgrid.Item(6, index))
                     ' Percent is scaled to 0-255, and Convert.ToInt16 rounds halves to even: 50%
                     ' gives 127.5, stored as 128.
