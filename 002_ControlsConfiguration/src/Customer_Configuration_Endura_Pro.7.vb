@@ -536,6 +536,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
                         ' back through AdjustDemand.
                         AddHandler frmAdj.OnSelection, AddressOf AdjustDemand
                         frmAdj.ShowDialog()
+                        frmAdj.Dispose()
                     Else
                         MessageBox.Show("Min duty cycle puts min and max demand values out of spec.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         txtMinDC.Text = Original_MinDutyCycle.ToString()
