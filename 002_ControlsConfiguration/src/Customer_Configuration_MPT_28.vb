@@ -246,7 +246,7 @@ Public Class Customer_Configuration_MPT_28
             tapsgrid.Cols(GridCols.Hdr).Width = 150
             tapsgrid.Rows(GridRows.Hdr).AllowEditing = False
 
-            tapsgrid(GridRows.Hdr, GridCols.T1) = "Parameters"
+            tapsgrid(GridRows.Hdr, GridCols.Hdr) = "Parameters"
 
             If cboInputType.Text <> "DC" Then
                 tapsgrid(GridRows.Hdr, GridCols.T1) = "Tap 1"
@@ -1521,8 +1521,8 @@ Public Class Customer_Configuration_MPT_28
         Try
             ' ReadingFromEE stops the change handlers from writing slews, torques, delays and
             ' rotation back into EE. Without it, setting each combo's text below would do those
-            ' writes while the values are only half loaded. Both flags are reset only at the end
-            ' of the Try block.
+            ' writes while the values are only half loaded. Both flags are reset at the end of
+            ' the Try block, or in the Catch block when loading fails.
             EE.GUIDAutoUpdateAllowed = False
             EnableUIUpdates = False
             ReadingFromEE = True
@@ -1728,6 +1728,9 @@ Public Class Customer_Configuration_MPT_28
             ReadingFromEE = False
             EE.GUIDAutoUpdateAllowed = True
         Catch myException As Exception
+            EnableUIUpdates = True
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = True
             Throw (New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", myException))
         End Try
 
