@@ -121,6 +121,7 @@ Public Class Customer_Configuration_Spa
 
     Private Sub cboHP_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboHP.SelectedValueChanged
 
+        If ReadingFromEE Then Exit Sub
         Select Case cboHP.Text
             Case "1.8"
                 EE.Horsepower = UserMemory.HP.THREEQ_G_B
