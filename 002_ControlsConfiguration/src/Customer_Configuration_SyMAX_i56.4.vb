@@ -150,9 +150,9 @@ Partial Public Class Customer_Configuration_SyMAX_i56
                     If Not _interactionDisabled Then cboRegulationMode.Enabled = False
             End Select
 
-            UpdateTabVisibilities(DirectCast(EE, UserMemorySyMAXi56).OpMode)
+            If EE IsNot Nothing Then UpdateTabVisibilities(DirectCast(EE, UserMemorySyMAXi56).OpMode)
 
-            WriteSpeedstoEE()
+            If EE IsNot Nothing Then WriteSpeedstoEE()
 
             EnableUIUpdates = True
 
@@ -240,11 +240,13 @@ Partial Public Class Customer_Configuration_SyMAX_i56
             Else
                 chkMotorOff.Checked = False
             End If
+        Else
+            chkInvertedSignal.Checked = False
         End If
 
         ' Both levels are converted from bytes into the current regulation mode's display units.
-        Dim TurnOffDemand As Int16 = CShort(CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.First)))
-        Dim TurnOnDemand As Int16 = CShort(CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.Second)))
+        Dim TurnOffDemand As Double = CDbl(CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.First)))
+        Dim TurnOnDemand As Double = CDbl(CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.Second)))
 
         If chkInvertedSignal.Checked Then
             ' Inverted mapping mirrors the byte before scaling to percent. For example, point 51
@@ -354,7 +356,7 @@ Partial Public Class Customer_Configuration_SyMAX_i56
                                 If InStr(slewList, slewrate) > 0 Then
                                     tapsgrid.Item(r, Index) = slewrate
                                 Else
-                                    tapsgrid.Item(r, Index) = slewList(0)
+                                    tapsgrid.Item(r, Index) = slewList.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)(0)
                                 End If
                             Case 3  'Off Delay values
                                 offdelay = CType(EE, UserMemorySyMAXi56).OffDelay(tap)
@@ -365,7 +367,7 @@ Partial Public Class Customer_Configuration_SyMAX_i56
                                     tapsgrid.Item(r, Index) = offdelayString
                                 Else
                                     'Set the first value in the combobox
-                                    tapsgrid.Item(r, Index) = offdelayList(0)
+                                    tapsgrid.Item(r, Index) = offdelayList.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)(0)
                                 End If
                         End Select
                     Next
@@ -444,8 +446,8 @@ Partial Public Class Customer_Configuration_SyMAX_i56
         ' Nothing is written while the panel is loading.
         If _IsLoading Then Exit Sub
 
-        Dim DemMin As Int16 = CType(EE, UserMemorySyMAXi56).ProperDemandInByte(Double.Parse(txtMinSpeed.Text))
-        Dim DemMax As Int16 = CType(EE, UserMemorySyMAXi56).ProperDemandInByte(Double.Parse(txtMaxSpeed.Text))
+        Dim DemMin As Int16 = DemandInByte(Double.Parse(txtMinSpeed.Text))
+        Dim DemMax As Int16 = DemandInByte(Double.Parse(txtMaxSpeed.Text))
         Dim DemTurnOffByte As Double
 
         If Not chkInvertedSignal.Checked Then
