@@ -449,8 +449,7 @@ Partial Public Class Customer_Configuration_SyMAX_i56
 
     Private Sub SetDefaultSlews()
         Dim x As Integer
-        For x = 1 To 5
-            Me.tapsgrid(1, x) = GetSlewTime(Slew_Rate.S0)
+        For x = 1 To 9
             Me.txtOnSlew.Text = Format(GetSlewTime(Slew_Rate.S0), "0.00")
             Me.tapsgrid(2, x) = GetSlewTime(Slew_Rate.S0)
             Me.txtOffSlew.Text = Format(GetSlewTime(Slew_Rate.S0), "0.00")
