@@ -223,6 +223,9 @@ Partial Public Class Customer_Configuration_SyMAX_i56
             txtPCoeff.Text = se_i56.FeedbackCoeffP.ToString()
             txtICoeff.Text = se_i56.FeedbackCoeffI.ToString()
             txtDCoeff.Text = se_i56.FeedbackCoeffD.ToString()
+            txtPCoeff.Enabled = True
+            txtICoeff.Enabled = True
+            txtDCoeff.Enabled = True
             AddHandler cmbPresets.SelectedIndexChanged, AddressOf cmbPresets_SelectedIndexChanged
         End If
 
@@ -324,14 +327,14 @@ Partial Public Class Customer_Configuration_SyMAX_i56
     End Property
 
     Private Sub txtMaxAirflow_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxAirflow.Validating
-        ' Cancel keeps focus in the box until the entry passes IsNumeric. Short.Parse then limits
-        ' the value to -32768..32767.
+        ' Cancel keeps focus in the box until the entry passes IsNumeric. The value is then rounded
+        ' and limited to -32768..32767.
         If Not IsNumeric(txtMaxAirflow.Text) Then
             e.Cancel = True
             MsgBox("Entry for Max Airflow must be numeric.", MsgBoxStyle.OkOnly, "Entry Error")
             Return
         End If
-        CType(EE, UserMemorySyMAXi56).AirflowDemandMax = Short.Parse(txtMaxAirflow.Text)
+        CType(EE, UserMemorySyMAXi56).AirflowDemandMax = CShort(Math.Max(CDbl(Short.MinValue), Math.Min(CDbl(Short.MaxValue), CDbl(txtMaxAirflow.Text))))
     End Sub
 
     Private Sub _airFlowConstCtrl_ValueChanged() Handles ctlAirflowConstants.ValueChanged
