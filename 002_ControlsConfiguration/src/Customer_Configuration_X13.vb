@@ -1208,7 +1208,7 @@ Public Class Customer_Configuration_X13
             For tap = 1 To 5
                 If EE.TapActive(tap, numtaps) = ECM_Objects.UserMemory.TapState.ActiveTap Then
 
-                    If IsNumeric(tapsgrid(4, tap)) Then
+                    If IsNumeric(tapsgrid(4, tap)) AndAlso IsNumeric(tapsgrid(5, tap)) Then
                         temptq = CType(tapsgrid(5, tap), Single)
 
                         ' Percent of full output becomes a demand byte from 0 to 255.
