@@ -166,7 +166,7 @@ Public Class Customer_Configuration_Xterior
                     UpdateUIForVariableSpeedMode()
             End Select
 
-            If m_EE.Constant_Torque_Mode Then
+            If Not m_EE Is Nothing AndAlso m_EE.Constant_Torque_Mode Then
                 Me.TorqueGroupBox.Visible = True
                 Me.lblRescueModeUnits.Text = "oz-in"
             Else
