@@ -145,17 +145,20 @@ Partial Public Class K_Constants
                 e.Cancel = True
             Else
                 ' Fractional text passes IsNumeric and is stored rounded, so "2.5" gives 2.
-                _ConstantKp = CDbl(txtConstantKp.Text)
+                Dim dblKp As Double = Math.Round(CDbl(txtConstantKp.Text))
 
                 ' Zero is always accepted. Any other value must lie between Kp_MIN and Kp_MAX.
-                If _ConstantKp <> 0 And (_ConstantKp < Kp_MIN Or _ConstantKp > Kp_MAX) Then
+                If dblKp <> 0 And (dblKp < Kp_MIN Or dblKp > Kp_MAX) Then
                     MsgBox("This value cannot be less than " & Kp_MIN & " or greater than " & Kp_MAX & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                     e.Cancel = True
+                Else
+                    _ConstantKp = dblKp
                 End If
             End If
         Else
             ' A blank entry is shown as 0 and accepted without a message.
             txtConstantKp.Text = "0"
+            _ConstantKp = 0
         End If
         RaiseEvent ValueChanged()
     End Sub
@@ -172,15 +175,18 @@ Partial Public Class K_Constants
                         & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 e.Cancel = True
             Else
-                _ConstantKi = CDbl(txtConstantKi.Text)
+                Dim dblKi As Double = Math.Round(CDbl(txtConstantKi.Text))
 
-                If _ConstantKi <> 0 And (_ConstantKi < Ki_MIN Or _ConstantKi > Ki_MAX) Then
+                If dblKi <> 0 And (dblKi < Ki_MIN Or dblKi > Ki_MAX) Then
                     MsgBox("This value cannot be less than " & Ki_MIN & " or greater than " & Ki_MAX & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                     e.Cancel = True
+                Else
+                    _ConstantKi = dblKi
                 End If
             End If
         Else
             txtConstantKi.Text = "0"
+            _ConstantKi = 0
         End If
         RaiseEvent ValueChanged()
     End Sub
@@ -197,15 +203,18 @@ Partial Public Class K_Constants
                         & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 e.Cancel = True
             Else
-                _ConstantKd = CDbl(txtConstantKd.Text)
+                Dim dblKd As Double = Math.Round(CDbl(txtConstantKd.Text))
 
-                If _ConstantKd <> 0 And (_ConstantKd < Kd_MIN Or _ConstantKd > Kd_MAX) Then
+                If dblKd <> 0 And (dblKd < Kd_MIN Or dblKd > Kd_MAX) Then
                     MsgBox("This value cannot be less than " & Kd_MIN & " or greater than " & Kd_MAX & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                     e.Cancel = True
+                Else
+                    _ConstantKd = dblKd
                 End If
             End If
         Else
             txtConstantKd.Text = "0"
+            _ConstantKd = 0
         End If
         RaiseEvent ValueChanged()
     End Sub
