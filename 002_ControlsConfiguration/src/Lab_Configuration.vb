@@ -46,7 +46,7 @@ Partial Public Class Lab_Configuration
 
     ''' <summary>
     ''' This must match the radio button checked in the designer (rbDecimal). InitializeGrid unlocks
-    ''' the column of whichever radio button is checked, while ValidateEdit parses by CurrentMode.
+    ''' the column for CurrentMode, and ValidateEdit parses by CurrentMode.
     ''' </summary>
     Private CurrentMode As Mode = Mode.decval
 
@@ -294,6 +294,7 @@ Partial Public Class Lab_Configuration
                 g1.Cols(4).Style = gstyle
                 g1.Cols(5).Style = nstyle
             End If
+            ConfigureEditingMode()
 
             ' This is set only once every row is added. If anything throws, it stays False and the
             ' next PopulateEditorGrid rebuilds from scratch.
@@ -599,7 +600,7 @@ Partial Public Class Lab_Configuration
 
         offset = CUShort(dr("Offset_Dec"))
 
-        ' With no internal limits the allowed range is 0 to 65535 whatever the parameter size, so
+        ' With no internal limits the allowed range is 0 to 65535 (a byte stays within 255), so
         ' a long word without Internal_Max_Value cannot be set above 65535 here.
         If Not dr.IsNull("Internal_Max_Value") Then
             imax = CInt(dr("Internal_Max_Value"))
@@ -668,11 +669,14 @@ Partial Public Class Lab_Configuration
                 ' being edited.
                 PopulateEditorGrid()
             Case Mode.decval
-                intValue = Integer.Parse(strValue)
+                If Not Integer.TryParse(strValue, intValue) Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
 
                 ' Limits are inclusive. With imin 0 and imax 255, 255 is accepted and 256 is
                 ' rejected.
-                If intValue > imax Or intValue < imin Then
+                If intValue > imax Or intValue < imin Or (psize = MemoryChangeInfo.mem_type.Unk_Size And intValue > Byte.MaxValue) Then
                     e.Cancel = True
                     Exit Sub
                 End If
@@ -693,9 +697,12 @@ Partial Public Class Lab_Configuration
             Case Mode.hexval
                 ' AllowHexSpecifier takes bare hex digits with no "0x" prefix. "1F" gives 31, and
                 ' "FFFFFFFF" gives -1, which then fails an imin of 0.
-                intValue = Integer.Parse(strValue, Globalization.NumberStyles.AllowHexSpecifier)
+                If Not Integer.TryParse(strValue, Globalization.NumberStyles.AllowHexSpecifier, Globalization.CultureInfo.InvariantCulture, intValue) Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
 
-                If intValue > imax Or intValue < imin Then
+                If intValue > imax Or intValue < imin Or (psize = MemoryChangeInfo.mem_type.Unk_Size And intValue > Byte.MaxValue) Then
                     e.Cancel = True
                     Exit Sub
                 End If
