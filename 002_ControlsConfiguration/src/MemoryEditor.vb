@@ -103,10 +103,11 @@ Public Class MemoryEditor
 
             Try
                 txtFirmware.Text = m_EE.Firmware
-                ' Rows are only ever added here, never removed, so a smaller memory leaves any
-                ' extra rows as they were.
+                ' Rows are added or removed here so the row count matches the current memory.
                 If GridRowCount > g1.Rows.Count Then
                     g1.Rows.Add(GridRowCount - g1.Rows.Count)
+                ElseIf GridRowCount < g1.Rows.Count Then
+                    g1.Rows.Count = GridRowCount
                 End If
 
 
