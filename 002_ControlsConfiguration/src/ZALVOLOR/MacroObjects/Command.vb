@@ -318,6 +318,7 @@ Namespace Global.ZALVOLOR.MacroObjects
                     If PromptArgs = True And Arguments.Count > 0 Then
                         Dim poForm As New Controls_Configuration.frmPromptValues
                         Dim aArgument As Argument
+                        expressionArgs.Clear()
                         For Each aArgument In Arguments
                             Dim aArg As New NamedValue
                             aArg.Name = aArgument.Name
@@ -326,6 +327,7 @@ Namespace Global.ZALVOLOR.MacroObjects
                         poForm.Args = expressionArgs
                         poForm.ShowDialog()
                         poForm.Close()
+                        poForm.Dispose()
                     End If
                 End If
                 iChecksumStartPos = -1
