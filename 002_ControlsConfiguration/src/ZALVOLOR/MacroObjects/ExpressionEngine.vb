@@ -141,7 +141,7 @@ Public Class ExpressionEngine
                         token = token & c
                         c = Me.NextChar()
                     End If
-                    fUnary = token <> ")"
+                    fUnary = Array.IndexOf(validOperators, token) >= 0 AndAlso token <> ")"
                     fSave = True                ' this token is ready to be saved
                 ElseIf Char.IsWhiteSpace(c) Then
                     ' White space 
@@ -243,7 +243,7 @@ Public Class ExpressionEngine
             End While
         End If
 
-        Return token
+        Return token.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
     End Function
 
     Private Function GetHexSequence(ByVal start As String, ByRef c As Char) As String
@@ -263,8 +263,8 @@ Public Class ExpressionEngine
     End Function
 
     ''' <summary>
-    ''' Each operator whose precedence is at least lastPrec evaluates its right side in a nested
-    ''' call; a lower one makes this call return. Each partial result is written back into token as
+    ''' Each operator whose precedence is above lastPrec (or equal to it, for '^') evaluates its right
+    ''' side in a nested call; any other makes this call return. Each partial result is written back into token as
     ''' text and read again as the next operand. For "2*3+4", "2*3" gives "6", then "6+4" gives 10.
     ''' </summary>
     Private Function Evaluate(ByVal lastPrec As PrecedenceOptions) As Double
@@ -298,7 +298,7 @@ Public Class ExpressionEngine
             ElseIf IsNumeric(token) Then
                 evalNumber = CDbl(token)
                 evalPos += 1
-            ElseIf _args.ContainsKey(token) Then
+            ElseIf _args IsNot Nothing AndAlso _args.ContainsKey(token) Then
                 ' contains an argument that should be treated as a variable
                 evalNumber = DirectCast(_args(token), Double)
                 evalPos += 1
@@ -322,7 +322,7 @@ Public Class ExpressionEngine
                     Else
                         Throw New Exception("Mismatched parenthesis")
                     End If
-                ElseIf prec >= lastPrec OrElse lastPrec = PrecedenceOptions.none OrElse prec = 0 Then
+                ElseIf prec > lastPrec OrElse (prec = lastPrec AndAlso prec = PrecedenceOptions.power) OrElse lastPrec = PrecedenceOptions.none OrElse prec = 0 Then
                     ' Operator precedence grants evaluation
                     evalPos += 1
                     If token = "+" Then
@@ -594,11 +594,11 @@ Public Class ExpressionEngine
 
     ''' <summary>
     ''' BYTE(&amp;H1234, 1) masks with &amp;HFF00 and shifts right by 8, giving &amp;H12 = 18;
-    ''' BYTEL(&amp;H1234) gives &amp;H34 = 52. The mask comes from an Integer shift, whose count is
-    ''' taken modulo 32.
+    ''' BYTEL(&amp;H1234) gives &amp;H34 = 52. The mask comes from a Long shift, whose count is
+    ''' taken modulo 64.
     ''' </summary>
     Private Function BinBytePosition(ByVal num As Double, ByVal position As Integer) As Double
-        Dim bitmask As Double = 255 << (8 * position)
+        Dim bitmask As Double = 255L << (8 * position)
         Return CLng(CDbl(CLng(num) And CLng(bitmask))) >> (8 * position)
     End Function
 
