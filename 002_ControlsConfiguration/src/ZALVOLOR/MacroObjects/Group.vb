@@ -18,7 +18,7 @@ Namespace Global.ZALVOLOR.MacroObjects
 #Region "Private Instance Variables"
         Private _name As String
         Private _notes As String
-        Private _lastEdited As String
+        Private _lastEdited As Date
         Private _editedBy As String
         Private myItems As New GroupItemsCollection
 #End Region
