@@ -300,10 +300,10 @@ Public Class MacroFileManager
     Public Sub SaveGroup(ByVal grp As Group)
         Try
             ' File.CreateText overwrites any existing file for a group with the same name.
-            Dim myWriter As StreamWriter = File.CreateText(IIf(Right(UserFilesPath, 1) = "\", UserFilesPath & grp.Name & GroupExtension, UserFilesPath & "\" & grp.Name & GroupExtension))
+            Using myWriter As StreamWriter = File.CreateText(IIf(Right(UserFilesPath, 1) = "\", UserFilesPath & grp.Name & GroupExtension, UserFilesPath & "\" & grp.Name & GroupExtension))
             Dim serializer As New XmlSerializer(grp.GetType)
             serializer.Serialize(myWriter, grp)
-            myWriter.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -329,10 +329,10 @@ Public Class MacroFileManager
 
         ' The file is named after the macro's current name. Renaming and then saving leaves the
         ' file under the old name in place.
-        Dim myWriter As StreamWriter = File.CreateText(IIf(Right(appPath, 1) = "\", appPath & mc.Name & extPath, appPath & "\" & mc.Name & extPath))
+        Using myWriter As StreamWriter = File.CreateText(IIf(Right(appPath, 1) = "\", appPath & mc.Name & extPath, appPath & "\" & mc.Name & extPath))
         Dim serializer As New XmlSerializer(mc.GetType)
         serializer.Serialize(myWriter, mc)
-        myWriter.Close()
+        End Using
     End Sub
 
 
@@ -402,7 +402,7 @@ Public Class MacroFileManager
 
     Private Function DeserializeMacro(ByVal fname As String) As Macro
         Dim x As New XmlSerializer(GetType(Macro))
-        Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read, FileShare.Read)
+        Using fs As New FileStream(fname, FileMode.Open, FileAccess.Read, FileShare.Read)
         fs.Position = 0
         Dim xtr As New XmlTextReader(fs)
         ' With no resolver, external DTDs or entities referenced by the file are not fetched.
@@ -410,6 +410,7 @@ Public Class MacroFileManager
         Dim myMacro As Macro = CType(x.Deserialize(xtr), Macro)
         xtr.Close()
         Return myMacro
+        End Using
     End Function
 
     Public Function GetGroup(ByVal fname As String) As Group
@@ -417,13 +418,14 @@ Public Class MacroFileManager
     End Function
     Private Function DeserializeGroup(ByVal fname As String) As Group
         Dim x As New XmlSerializer(GetType(Group))
-        Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read, FileShare.Read)
+        Using fs As New FileStream(fname, FileMode.Open, FileAccess.Read, FileShare.Read)
         fs.Position = 0
         Dim xtr As New XmlTextReader(fs)
         xtr.XmlResolver = Nothing
         Dim mygroup As Group = CType(x.Deserialize(xtr), Group)
         xtr.Close()
         Return mygroup
+        End Using
     End Function
 
 
