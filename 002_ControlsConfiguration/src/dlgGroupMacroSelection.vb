@@ -89,6 +89,10 @@ Public Class dlgGroupMacroSelection
     End Sub
 
     Private Sub lstItems_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstItems.SelectedIndexChanged
+        If lstItems.SelectedItem Is Nothing Then
+            Exit Sub
+        End If
+
         If rbGroup.Checked Then
             m_NameOfSelectedMacro = ""
             m_NameOfSelectedGroup = CType(lstItems.SelectedItem, Group).Name
