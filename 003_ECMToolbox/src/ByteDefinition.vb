@@ -169,7 +169,7 @@ Public Class ByteDefinition
         If f.ShowDialog() = DialogResult.OK Then
             Me.txtByteValue.Text = f.Expression
         End If
-        f.Close()
+        f.Dispose()
     End Sub
 
     ''' <summary>
