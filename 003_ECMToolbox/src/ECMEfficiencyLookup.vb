@@ -163,10 +163,11 @@ Partial Public Class ECMEfficiencyLookup
                 xmlfile = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, efficiencyDataFilename)
 
                 ds = New DataSet("ECMEffData")
-                Dim xmlFil As New System.Xml.XmlTextReader(xmlfile)
-                ' The schema is read before the data, so columns such as TqPct get their declared
-                ' types instead of strings.
-                ds.ReadXmlSchema(xmlFil)
+                Using xmlFil As New System.Xml.XmlTextReader(xmlfile)
+                    ' The schema is read before the data, so columns such as TqPct get their declared
+                    ' types instead of strings.
+                    ds.ReadXmlSchema(xmlFil)
+                End Using
 
                 For Each dt As DataTable In ds.Tables
                     ' BeginLoadData suspends notifications, index upkeep and constraints during
@@ -371,7 +372,7 @@ Partial Public Class ECMEfficiencyLookup
                 ' 60) * 0.2 + 60 = 62.
                 value = CType((value2 - value1) * TorquePct + value1, Double)
             Else
-                value = CType((value1 - value2) * TorquePct + value2, Double)
+                value = CType(value1 - (value1 - value2) * TorquePct, Double)
             End If
             Return value
         Catch ex As Exception
