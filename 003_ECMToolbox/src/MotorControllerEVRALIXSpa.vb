@@ -555,12 +555,18 @@ Public Class MotorControllerEVRALIXSpa
         'Allow thread to complete for up to 20 seconds
         Dim maxThreadLife As Integer = CInt(GetTicks() + 20)
 
-        ' Waits up to 20 s for ThreadMain to leave the Running state, pumping messages so the form
+        ' Waits up to 20 s for ThreadMain to finish, pumping messages so the form
         ' stays responsive. CInt rounds the deadline, so 100.7 + 20 gives 121.
-        While (tState = ThreadStateOptions.Running) AndAlso (GetTicks() < maxThreadLife)
+        While (commThread IsNot Nothing AndAlso commThread.IsAlive) AndAlso (GetTicks() < maxThreadLife)
             Thread.Sleep(tTimerInterval)
             Application.DoEvents()
         End While
+
+        ' A worker still busy after the wait is ended before the comm manager is released.
+        If commThread IsNot Nothing AndAlso commThread.IsAlive Then
+            commThread.Abort()
+            commThread.Join()
+        End If
 
         FinalizeCommManager()
 
@@ -640,7 +646,7 @@ Public Class MotorControllerEVRALIXSpa
                 ' A pending stop for any motor ends the whole pass, and motors later in the list
                 ' are not polled.
                 If StopMotor(mtrAddress) Then
-                    Exit Sub
+                    Exit For
                 End If
 
                 'Set motor to poll
@@ -709,6 +715,8 @@ Public Class MotorControllerEVRALIXSpa
                                         Me.lastSpeedPolled = .RequestSpeedV1()
                                     Case 2
                                         Me.lastSpeedPolled = .RequestSpeedV2(mtrAddress)
+                                    Case 3
+                                        Me.lastSpeedPolled = .RequestSpeedClimateTalk()
                                 End Select
 
                                 'roll speed back up to rpm
@@ -779,6 +787,8 @@ Public Class MotorControllerEVRALIXSpa
 
     End Sub
     Private Function ThreadStopMotorRequired() As Boolean
+        StopReq = AddressesToMonitor.Count > 1
+
         For Each mtrAddress As Byte In AddressesToMonitor
             If Me.StopMotor(mtrAddress) Then
                 RaiseEvent OnStatus(Me, "Stopping.")
@@ -786,7 +796,7 @@ Public Class MotorControllerEVRALIXSpa
             End If
 
             ' With one address, the stop flag alone decides the result. With more, the result
-            ' stays true only if StopReq was already true and every motor asked to stop.
+            ' is true only if every motor asked to stop.
             If AddressesToMonitor.Count > 1 Then
                 StopReq = StopReq And Me.StopMotor(mtrAddress)
             Else
@@ -808,7 +818,7 @@ Public Class MotorControllerEVRALIXSpa
         Dim blnStopped As Boolean
 
         Try
-            ' Any failure while sending the stop is ignored. The motor state changes only when the
+            ' Any failure while sending the stop is reported. The motor state changes only when the
             ' stop is confirmed.
             Select Case Me.MotorVersion(MotorAddress)
                 Case 1
@@ -824,7 +834,7 @@ Public Class MotorControllerEVRALIXSpa
                 Me.MotorState(MotorAddress) = frmMotorControlSPA.MotorStates.stopped
             End If
         Catch ex As Exception
-
+            RaiseEvent OnStatus(Me, "Unable to stop motor at address " & MotorAddress & ". " & ex.Message)
         End Try
 
         ' Always closes the port and drops the whole queue, including commands for the other
@@ -938,7 +948,8 @@ Public Class MotorControllerEVRALIXSpa
                                     val = 9999
                             End Select
 
-                            RaiseEvent OnPollValue(Me, LineIndex.Speed, val, MotorAddress)
+                            'roll speed back up to rpm
+                            RaiseEvent OnPollValue(Me, LineIndex.Speed, val * 2, MotorAddress)
 
                             If val <= speed Then
                                 RaiseEvent OnStatus(Me, "Speed dropped below threshold of " & speed & ".")
