@@ -53,7 +53,7 @@ Public Class MotorControllerPWM
 
     Private tStartTime As Double = 0
 
-    Private jobQ As New Queue
+    Private jobQ As Queue = Queue.Synchronized(New Queue)
     Private qIsEmpty As Boolean = True
 
     Private mtrState As frmMacros.MotorStates = frmMacros.MotorStates.stopped
@@ -123,7 +123,7 @@ Public Class MotorControllerPWM
             ' Assigning a queue restarts the timing, and the empty flag is cleared only when the
             ' new queue has items.
             tStartTime = GetTicks()
-            jobQ = value
+            jobQ = If(value Is Nothing, value, Queue.Synchronized(value))
             If Not value Is Nothing Then
                 If value.Count > 0 Then qIsEmpty = False
             End If
@@ -187,7 +187,7 @@ Public Class MotorControllerPWM
         Dim mystop As Integer = CInt(GetTicks() + 20)
         ' Waits up to about 20 seconds, since GetTicks counts in seconds, for the worker to finish
         ' its stop sequence. DoEvents keeps the UI thread pumping events during the wait.
-        While tState = ThreadStateOptions.Running And GetTicks() < mystop
+        While tState <> ThreadStateOptions.Complete And GetTicks() < mystop
             System.Threading.Thread.Sleep(tTimerInterval)
             Application.DoEvents()
         End While
@@ -230,8 +230,9 @@ Public Class MotorControllerPWM
         ' Drains every queued request on each tick, in queue order, so only the last one sets the
         ' remaining duty cycle. For example, 20, 40 and 60 queued together give three commands and
         ' a demand of 60. Entries must convert to Short.
-        While JobQueue.Count > 0
-            Dim newSpeed As Short = CShort(JobQueue.Dequeue)
+        Dim q As Queue = JobQueue
+        While q.Count > 0
+            Dim newSpeed As Short = CShort(q.Dequeue)
             SendXCommand(newSpeed)
         End While
         If qIsEmpty = False And JobQueue.Count = 0 Then qIsEmpty = True
