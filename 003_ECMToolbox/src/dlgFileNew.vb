@@ -16,7 +16,7 @@ Public Class dlgFileNew
     Public Shared bCheckSaveasClick As Boolean
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        If txtAppName.Text = "" Then
+        If txtAppName.Text.Trim() = "" Then
             MsgBox("Please provide an application name.", MsgBoxStyle.OkOnly, "App Name Required")
             Exit Sub
         End If
