@@ -272,7 +272,7 @@ Public Class dlgFileOpen
             Me.txtPgmNotes.Text = ""
             Me.txtPubStatus.Text = ""
 
-        ElseIf Me.tvApps.SelectedNode.Tag.GetType Is GetType(ECM_Model) Then
+        ElseIf TypeOf Me.tvApps.SelectedNode.Tag Is ECM_Model Then
             ' The parent was upgraded when this node was first selected, so its Tag is an
             ' ECM_Application here.
             oApp = CType(Me.tvApps.SelectedNode.Parent.Tag, ECM_Application)
@@ -379,6 +379,7 @@ Public Class dlgFileOpen
             AndAlso mpTp <> UserMemory.ProductTypes.ENMDet _
             AndAlso mpTp <> UserMemory.ProductTypes.MultiAxis Then
                 AddApplicationNode(MainForm.MotorTypeDictionary(mpTp), ndTemp, fiFilesInDirectoryToScan, lstFailedToLoadFilenames)
+                ndTemp = tvApps.Nodes(tvApps.Nodes.Count - 1)
             End If
         Next
 
@@ -747,6 +748,7 @@ CheckFailed:
                 ' Exact, case-sensitive comparison against names already in the application.
                 If mdl.MdlName = NewObject.txtMtrPgmName.Text Then
                     MsgBox("Motor Program by that name already exists.  No new motor program created.", , "Name Error")
+                    NewObject.Dispose()
                     Exit Sub
                 End If
             Next
@@ -802,6 +804,13 @@ CheckFailed:
 
             If oMdl.MdlName <> NewObject.txtMtrPgmName.Text Then
                 ' Model name changed.  Change key on model in the collection to match.
+                For Each mdlOther As ECM_Model In oApp.Models
+                    If mdlOther.MdlName = NewObject.txtMtrPgmName.Text Then
+                        MsgBox("Motor Program by that name already exists.  Motor program not changed.", , "Name Error")
+                        NewObject.Dispose()
+                        Exit Sub
+                    End If
+                Next
                 oApp.Models.Remove(oMdl)
                 oMdl.MdlName = NewObject.txtMtrPgmName.Text
                 oApp.Models.Add(oMdl)
@@ -854,8 +863,8 @@ CheckFailed:
             Exit Sub
         End If
 
-        ' Only applications under the first root node in the tree are searched.
-        For Each nd As TreeNode In tvApps.Nodes.Item(0).Nodes
+        ' Only applications under the selected program's root node, which share its product type, are searched.
+        For Each nd As TreeNode In Me.tvApps.SelectedNode.Parent.Parent.Nodes
             If nd.Tag.GetType Is GetType(ECM_Application) Then
                 objTgtApp = CType(nd.Tag, ECM_Application)
                 If objTgtApp.Info.AppName <> newAppName Then Continue For
