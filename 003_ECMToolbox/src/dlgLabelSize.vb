@@ -42,11 +42,14 @@ Public Class dlgLabelSize
 
             End If
         Catch ex As Exception
-            Dim pd As New Printing.PrintDocument
-            pd.DefaultPageSettings.PrinterSettings.PrinterName = ECM_Toolbox.Globals.Settings.PRINTER
-            ' Resets to the paper's plain width in inches, without the longer-side swap used in
-            ' the constructor.
-            txtWidth.Text = pd.DefaultPageSettings.PaperSize.Width / 100
+            Try
+                Dim pd As New Printing.PrintDocument
+                pd.DefaultPageSettings.PrinterSettings.PrinterName = ECM_Toolbox.Globals.Settings.PRINTER
+                ' Resets to the longer side of the paper in inches, as the constructor does.
+                txtWidth.Text = Math.Max(pd.DefaultPageSettings.PaperSize.Width, pd.DefaultPageSettings.PaperSize.Height) / 100
+            Catch ex2 As Exception
+                txtWidth.Text = "5.5"
+            End Try
         End Try
 
     End Sub
@@ -59,9 +62,13 @@ Public Class dlgLabelSize
 
             End If
         Catch ex As Exception
-            Dim pd As New Printing.PrintDocument
-            pd.DefaultPageSettings.PrinterSettings.PrinterName = ECM_Toolbox.Globals.Settings.PRINTER
-            txtHeight.Text = pd.DefaultPageSettings.PaperSize.Height / 100
+            Try
+                Dim pd As New Printing.PrintDocument
+                pd.DefaultPageSettings.PrinterSettings.PrinterName = ECM_Toolbox.Globals.Settings.PRINTER
+                txtHeight.Text = pd.DefaultPageSettings.PaperSize.Height / 100
+            Catch ex2 As Exception
+                txtHeight.Text = "1.5"
+            End Try
         End Try
     End Sub
 
