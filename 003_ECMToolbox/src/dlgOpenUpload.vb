@@ -254,6 +254,7 @@ Public Class dlgOpenUpload
                 ' user entered.
                 If m.MdlName = dlg.txtMtrPgmName.Text Then
                     MsgBox("Motor Program by that name already exists.  No new motor program created.", , "Name Error")
+                    dlg.Dispose()
                     Return
                 End If
             Next
