@@ -91,8 +91,8 @@ Partial Public Class frmAirflowCalc
 
                     'Give motor time to react to its new setpoint before commanding a new setupoint
                     StartWaitTime = Now.AddMilliseconds(500)
-                    ' Waits up to 500 ms, in 50 ms steps, for another handler to release the port.
-                    ' After the timeout it goes ahead anyway.
+                    ' Waits up to 500 ms, in 50 ms steps, for the port to be released. The timer
+                    ' raises this handler on the form's thread, so no other handler holds the port.
                     Do While CommState <> CommStates.ReadyToSend And Now <= StartWaitTime
                         Threading.Thread.Sleep(50)
                     Loop
@@ -172,14 +172,19 @@ Partial Public Class frmAirflowCalc
                                     End SyncLock
                                     Return
                             End Select
-                            ' No torque is read for this group. Output is derived from speed and
+                            ' No torque is read for this group. In constant torque mode the
+                            ' requested output is used. Otherwise output is derived from speed and
                             ' the demanded airflow fraction, using the current step's original
                             ' constants, and scaled by 100 to a percent. For example, a demand of
                             ' 800 with MaxAirFlow 1600 gives a fraction of 0.5. CutbackTempReached
                             ' is never set for this group.
                             With Session.SessionSteps(Session.CurrentSessionStepIndex).OriginalConstants
                                 Dim cci As New EcmMath.ZALVOLOR.Math.CurveConstants(.A1, .A2, .A3, .A4, 0.0, False, False)
-                                MotorActualTq = 100 * EcmMath.ZALVOLOR.Math.AirflowHelper.AirflowToTorque(MotorSpd, (cfnMtrOpPoint.Value / Session.CurrentSessionStep.MaxAirFlow), cci)
+                                If Session.CurrentSessionStep.OperatingMode = ECM_Objects.ZALVOLOR.Airflow.SessionStep.OperatingModeOptions.ConstantTorque Then
+                                    MotorActualTq = CSng(cfnMtrOpPoint.Value)
+                                Else
+                                    MotorActualTq = 100 * EcmMath.ZALVOLOR.Math.AirflowHelper.AirflowToTorque(MotorSpd, (_afUnitConverter.Convert(cfnMtrOpPoint.Value, AirflowUnits, _afUnitConverter.RefUnits) / Session.CurrentSessionStep.MaxAirFlow), cci)
+                                End If
                             End With
                             CutbackSpdReached = flagID And 16 ' Cutback Speed reached
                         End If
@@ -251,7 +256,7 @@ Partial Public Class frmAirflowCalc
                                     If Session.CurrentSessionStep.OperatingMode = ECM_Objects.ZALVOLOR.Airflow.SessionStep.OperatingModeOptions.ConstantTorque And
                                             TqDifference > 0.05 Then
                                         messages &= vbNewLine & "Requested Output(%): " & cfnMtrOpPoint.Value.ToString("##0.0") & "%" & vbNewLine &
-                                            "Difference (%): " & TqDifference.ToString("##0.0") & "%"
+                                            "Difference (%): " & (TqDifference * 100).ToString("##0.0") & "%"
                                     End If
                                     messages &= vbNewLine & "Speed: " & MotorPoint.Speed & vbNewLine &
                                         $"Airflow({UnitConverter.UnitString(AirflowUnits)}): {af.ToString()}"
@@ -374,6 +379,7 @@ Partial Public Class frmAirflowCalc
         Loop
 
         CommState = CommStates.WaitForReply
+        Dim blnSent As Boolean
 
         ' Give new point to the motor
         With MotorController
@@ -381,14 +387,14 @@ Partial Public Class frmAirflowCalc
             ' is sent.
             If Session.CurrentSessionStep.OperatingMode = ECM_Objects.ZALVOLOR.Airflow.SessionStep.OperatingModeOptions.ConstantTorque Then
                 Dim tq As Double = _tqUnitConverter.Convert(cfnMtrOpPoint.Value, TorqueUnits, UnitConverter.UnitOfMeasure.RefTorque)
-                .SetTorqueDemand(tq)
+                blnSent = .SetTorqueDemand(tq)
                 ' Column 14 of the current row records the last command sent.
-                grdECMData(grdECMData.Row, 14) = "Set Torque Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
+                If blnSent Then grdECMData(grdECMData.Row, 14) = "Set Torque Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
             Else
                 Dim af As Double = _afUnitConverter.Convert(cfnMtrOpPoint.Value, AirflowUnits, UnitConverter.UnitOfMeasure.ActualAirflow)
                 ' The airflow demand is sent as a 16-bit integer.
-                .SetAirFlowDemand(System.Convert.ToInt16(af))
-                grdECMData(grdECMData.Row, 14) = "Set Air Flow Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
+                blnSent = .SetAirFlowDemand(System.Convert.ToInt16(af))
+                If blnSent Then grdECMData(grdECMData.Row, 14) = "Set Air Flow Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
             End If
         End With
 
@@ -738,6 +744,7 @@ Partial Public Class frmAirflowCalc
 
         ' Set up the timers
         ReadMotorTimer = New Timers.Timer(200)
+        ReadMotorTimer.SynchronizingObject = Me
         ' Each Start fires once, and the read handler re-arms the timer itself.
         ReadMotorTimer.AutoReset = False
         ReadMotorTimer.Enabled = False
