@@ -37,7 +37,7 @@ Partial Public Class frmAirflowCalc
         ' version uses the four-constant control (A1 to A4). The copy and reset steps below follow
         ' the same split.
         If Session.Info.AlgorithmVersion = 2 OrElse Session.Info.AlgorithmVersion = 3 Then
-            If Not CheckMotorConstants(ActiveConstants2.ConstantA0, ActiveConstants2.ConstantA1, ActiveConstants2.ConstantA2, ActiveConstants2.ConstantA3, ActiveConstants2.ConstantA4, ActiveConstants2.ConstantA5, ActiveConstants2.ConstantA6) Then
+            If Not CheckMotorConstants(CalcConstants2.ConstantA0, CalcConstants2.ConstantA1, CalcConstants2.ConstantA2, CalcConstants2.ConstantA3, CalcConstants2.ConstantA4, CalcConstants2.ConstantA5, CalcConstants2.ConstantA6) Then
                 MessageBox.Show("The Active Constants are invalid.  Please provide valid values and try again.", "Active Constants Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
             End If
@@ -453,8 +453,8 @@ Partial Public Class frmAirflowCalc
             mySelect.BackColor = Color.Yellow
         End If
 
-        ' Column 2 gets no highlight.
-        If grdECMData.Col <> 2 Then 'not have background for check colum cells
+        ' Column 1 gets no highlight.
+        If grdECMData.Col <> 1 Then 'not have background for check colum cells
             With grdECMData.GetCellRange(grdECMData.Row, grdECMData.Col) 'add selection fro  B to L
                 .Style = mySelect
             End With
