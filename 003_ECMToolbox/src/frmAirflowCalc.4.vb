@@ -209,13 +209,15 @@ Partial Public Class frmAirflowCalc
 
             ' The report must be rendered before its Document is given to the preview.
             rpt.Render()
-            Dim dlg As New PrintPreviewDialog
+            Using dlg As New PrintPreviewDialog
             dlg.ClientSize = New System.Drawing.Size(800, 600)
             dlg.Document = rpt.Document
             ' The cursor is reset before the modal preview opens, so the wait cursor does not stay
             ' up while the dialog is shown.
             Me.Cursor = Cursors.Default
             dlg.ShowDialog()
+            End Using
+            rpt.Dispose()
 
         Catch ex As Exception
             ' Any failure while loading, filling or rendering is only shown to the user. Nothing
@@ -256,6 +258,7 @@ Partial Public Class frmAirflowCalc
         ' Timers.Timer.Stop does not wait for an Elapsed handler that is already running on a pool
         ' thread. This pause lets such a read finish before the speed demand goes to the motor.
         System.Threading.Thread.Sleep(250)
+        Try
 
         ' The ElseIf test is the exact complement of this one, so exactly one settings flag
         ' decides whether constant speed is attempted. Unknown and ECMSRPM_BLDC use the _5P0 flag,
@@ -271,8 +274,10 @@ Partial Public Class frmAirflowCalc
                 blnSuccess = MotorController.SetSpeedDemand(FMSpeed)
             End If
         End If
+        Finally
         ' The timer restarts even when no demand was sent or the demand failed.
         ReadMotorTimer.Start()
+        End Try
         Return blnSuccess
     End Function
 
