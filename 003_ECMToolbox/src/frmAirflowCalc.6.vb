@@ -152,6 +152,7 @@ Partial Public Class frmAirflowCalc
     ''' </summary>
     Private Sub UpdateImage(ByVal mpt As UserMemory.ProductTypes)
 
+        Dim oldImage As System.Drawing.Image = PictureBox1.Image
         If mpt <> ProductTypes.NoCommModule Then
             ' Any type other than NoCommModule needs an entry in MotorTypeDictionary.
             lblMotorType.Text = Globals.MainForm.MotorTypeDictionary(mpt).Name
@@ -168,6 +169,7 @@ Partial Public Class frmAirflowCalc
             lblMotorType.Text = String.Empty
             PictureBox1.Image = Nothing
         End If
+        If oldImage IsNot Nothing AndAlso oldImage IsNot PictureBox1.Image Then oldImage.Dispose()
 
     End Sub    'Sub : UpdateImage
 
@@ -337,6 +339,7 @@ Partial Public Class frmAirflowCalc
 
 
             CalcConstants.ctlEnabled = False
+            CalcConstants2.ctlEnabled = False
 
 
             cfnMtrOpPoint.Enabled = False
@@ -357,7 +360,7 @@ Partial Public Class frmAirflowCalc
 
         '-- enable/disable Edit | Paste button
         If Globals.App.Clipboard.IsEmpty Then
-            _afPasteBtn.Enabled = True
+            _afPasteBtn.Enabled = False
         Else
             _afPasteBtn.Enabled = True
         End If
