@@ -193,7 +193,7 @@ Partial Public Class frmAirflowCalc
 
                         Try
                             ' ''Attempt to pass the data
-                            strVar = grdECMData(i, 9).ToString().ToLower()
+                            strVar = Convert.ToString(grdECMData(i, 9)).ToLower()
 
                             ' The cell text is lower-cased before matching. Anything other than
                             ' "high" or "low", including an empty cell, counts as Normal.
@@ -382,7 +382,7 @@ Partial Public Class frmAirflowCalc
                 End If
             End If
         Next
-        If intCount < 9 Then
+        If intCount < 9 AndAlso Session.CurrentSessionStep.OriginalPoints.Count >= 9 Then
             If MessageBox.Show("Accurate calculation of airflow constants requires at least 9 data points." & ControlChars.NewLine & ControlChars.NewLine & "These data points should be as widely distributed throughout the applicable static pressures and airflows as possible." & ControlChars.NewLine & ControlChars.NewLine & "There are less than 9 points. Do you want to calculate the airflow constants?", "Data Points Warning", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
                 Return False
             End If
