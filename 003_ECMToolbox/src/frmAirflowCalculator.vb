@@ -178,11 +178,11 @@ Partial Public Class frmAirflowCalc
                             cboHorsepower.Items.Add("1")
                     End Select
                 End If
-            ' Only v120 and v277 produce entries, so any other voltage leaves the list empty for
-            ' both DECStar types.
+            ' Only v120, v240 and v277 produce entries, so any other voltage leaves the list empty
+            ' for both DECStar types.
             Case UserMemory.ProductTypes.DECStar, UserMemory.ProductTypes.DECStarZH
                 Select Case volts
-                    Case UserMemory.MotorVoltageType.v120
+                    Case UserMemory.MotorVoltageType.v120, UserMemory.MotorVoltageType.v240
                         cboHorsepower.Items.Add("1/2")
                         cboHorsepower.Items.Add("3/4")
                     Case UserMemory.MotorVoltageType.v277
