@@ -111,6 +111,8 @@ Public Class frmMacroProtocol
             FillCommandList()
             ClearFields()
         Else
+            Protocol = Nothing
+            CmdEditMode = CmdEditModes.Add
             listCommands.Items.Clear()
             ClearFields()
         End If
@@ -315,6 +317,8 @@ Public Class frmMacroProtocol
 
         If CmdEditMode = CmdEditModes.Add Then
             Protocol.Commands.Add(cmd)
+            SelectedCommand = cmd
+            CmdEditMode = CmdEditModes.Edit
         End If
         FillCommandList()
 
@@ -388,17 +392,21 @@ Public Class frmMacroProtocol
             f.ShowDialog()
             f.Close()
             f.Dispose()
-            ' Requires SelectedCommand, which only FillFields sets. The dialog edits the Argument
+            ' In Edit mode this updates SelectedCommand. The dialog edits the Argument
             ' object in place and its result is not checked, so the command is updated from the
             ' list either way, before Save Command is pressed.
-            SelectedCommand.Arguments.Clear()
-            For i As Integer = 0 To listArguments.Items.Count - 1
-                SelectedCommand.Arguments.Add(DirectCast(listArguments.Items(i), Argument))
-            Next
+            If CmdEditMode = CmdEditModes.Edit Then
+                SelectedCommand.Arguments.Clear()
+                For i As Integer = 0 To listArguments.Items.Count - 1
+                    SelectedCommand.Arguments.Add(DirectCast(listArguments.Items(i), Argument))
+                Next
+            End If
 
             ' Clearing and re-adding the items makes the list show the edited argument's new text.
+            Dim items(listArguments.Items.Count - 1) As Object
+            listArguments.Items.CopyTo(items, 0)
             listArguments.Items.Clear()
-            For Each a As Argument In SelectedCommand.Arguments
+            For Each a As Object In items
                 listArguments.Items.Add(a)
             Next
 
@@ -461,15 +469,19 @@ Public Class frmMacroProtocol
 
             f.Close()
             f.Dispose()
-            ' Requires SelectedCommand, as with arguments. The command's responses are replaced
+            ' In Edit mode, as with arguments, the command's responses are replaced
             ' from the list before Save Command is pressed.
-            SelectedCommand.CommandReponses.Clear()
-            For i As Integer = 0 To listResponses.Items.Count - 1
-                SelectedCommand.CommandReponses.Add(DirectCast(listResponses.Items(i), CommandResponse))
-            Next
+            If CmdEditMode = CmdEditModes.Edit Then
+                SelectedCommand.CommandReponses.Clear()
+                For i As Integer = 0 To listResponses.Items.Count - 1
+                    SelectedCommand.CommandReponses.Add(DirectCast(listResponses.Items(i), CommandResponse))
+                Next
+            End If
 
+            Dim items(listResponses.Items.Count - 1) As Object
+            listResponses.Items.CopyTo(items, 0)
             listResponses.Items.Clear()
-            For Each c As CommandResponse In SelectedCommand.CommandReponses
+            For Each c As Object In items
                 listResponses.Items.Add(c)
             Next
         End If
@@ -489,6 +501,7 @@ Public Class frmMacroProtocol
         ' pnlBytes.Controls, which would break this enumeration.
         For Each c As ByteDefinition In pnlBytes.Controls
             If c.DeleteMe = True Then
+                SaveCtlToByteArray()
                 ByteCtlArray.RemoveAt(i)
                 txtLength.Text = CDbl(txtLength.Text) - 1
                 RebuildByteCtls()
@@ -570,6 +583,7 @@ Public Class frmMacroProtocol
         Finally
             f.ShowDialog()
             f.Close()
+            f.Dispose()
         End Try
     End Sub
 
@@ -680,6 +694,8 @@ Public Class frmMacroProtocol
     End Sub
 
     Private Sub RebuildByteCtls()
+        Dim oldCtls(pnlBytes.Controls.Count - 1) As Control
+        pnlBytes.Controls.CopyTo(oldCtls, 0)
         pnlBytes.Controls.Clear()
         Dim i As Integer = 0
         ' New controls are built from copies of each entry's text, and positions are renumbered 0
@@ -696,10 +712,13 @@ Public Class frmMacroProtocol
             ctl.txtBytePOS.Text = CStr(i)
             ctl.cmbByteType.Text = b.cmbByteType.Text
             ctl.txtByteValue.Text = b.txtByteValue.Text
-            ctl.cmbArgs.Text = b.txtByteValue.Text
+            ctl.cmbArgs.Text = b.cmbArgs.Text
             AddHandler ctl.CloseByte, AddressOf ctl_CloseByte
             pnlBytes.Controls.Add(ctl)
             i += 1
+        Next
+        For Each oc As Control In oldCtls
+            oc.Dispose()
         Next
     End Sub
 
@@ -719,7 +738,12 @@ Public Class frmMacroProtocol
     End Function
 
     Private Sub ClearByteDefinitions()
+        Dim oldCtls(pnlBytes.Controls.Count - 1) As Control
+        pnlBytes.Controls.CopyTo(oldCtls, 0)
         pnlBytes.Controls.Clear()
+        For Each oc As Control In oldCtls
+            oc.Dispose()
+        Next
         ByteCtlArray.Clear()
         pnlBytes.Refresh()
     End Sub
@@ -790,6 +814,7 @@ Public Class frmMacroProtocol
     ''' Loads the selected command for editing and switches later saves to update it in place.
     ''' </summary>
     Private Sub FillFields()
+        If listCommands.SelectedItem Is Nothing Then Exit Sub
         CmdEditMode = CmdEditModes.Edit
 
         btnUnfriendlyString.Enabled = True
