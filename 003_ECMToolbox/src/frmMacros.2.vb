@@ -140,9 +140,11 @@ Partial Public Class frmMacros
                         wrkMacro.Commands.Add(SelectedCommand)
                     End If
                     ' print all commands in a macro
-                    For Each c As Command In wrkMacro.Commands
-                        AddRowToTable(wrkTable, wrkGroup, wrkMacro, c)
-                    Next
+                    If wrkMacro IsNot Nothing Then
+                        For Each c As Command In wrkMacro.Commands
+                            AddRowToTable(wrkTable, wrkGroup, wrkMacro, c)
+                        Next
+                    End If
                 ElseIf TypeOf grpItem Is Command Then
                     ' print single commands
                     Dim cmd As Command = grpItem
@@ -570,6 +572,7 @@ Partial Public Class frmMacros
                             If arg.CommandType = Argument.ArgumentTranslations.Value Then
                                 Value = arg.Value
                             Else
+                                Value = ""
                                 For Each e As ArgumentEnum In arg.ArgumentEnums
                                     If arg.Value = e.Value Then
                                         Value = e.Name
