@@ -251,6 +251,7 @@ Partial Public Class frmMacros
           .UserFilesPath = Globals.Settings.MACRO_DATA_FILE_PATH
           .DeleteGroupFile(GroupOrMacroName)
         End With
+        Save()
       End If
 
     ElseIf TypeOf ItemToEdit Is ZALVOLOR.MacroObjects.Macro Then
@@ -387,7 +388,7 @@ Partial Public Class frmMacros
 
 
   Private Sub ListBox2_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox2.DoubleClick
-    If ListBox2.SelectedIndex > -1 AndAlso TypeOf ListBox2.SelectedItem Is ZALVOLOR.MacroObjects.Macro Then btnEdit2_Click(Me, New EventArgs())
+    If ListBox2.SelectedIndex > -1 AndAlso TypeOf ListBox2.SelectedItem Is ZALVOLOR.MacroObjects.GroupMacroName Then btnEdit2_Click(Me, New EventArgs())
   End Sub
 
 
