@@ -80,9 +80,9 @@ Partial Public Class frmMacros
                     WarningMessage = CType(TheNewMacro.GroupOrMacro, Macro).Name
                     ''Save new item and update list
                     Macros.Add(CType(TheNewMacro.GroupOrMacro, Macro))
+                    FillMacros()
+                    Listbox1.SelectedItem = TheNewMacro.GroupOrMacro
                 End If
-                FillMacros()
-                Listbox1.SelectedItem = TheNewMacro.GroupOrMacro
                 TheNewMacro.Close()
                 TheNewMacro.Dispose()
             End If
@@ -735,22 +735,23 @@ Partial Public Class frmMacros
 
             If sdlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim file As New IO.FileInfo(sdlg.FileName)
+                Dim saveStream As IO.StreamWriter
                 ' An existing file is appended to, otherwise a new one is created. The timestamp
                 ' header separates each save within the file.
                 If Not file.Exists Then
-                    commLogStream = file.CreateText
+                    saveStream = file.CreateText
                 Else
-                    commLogStream = file.AppendText
+                    saveStream = file.AppendText
                 End If
 
-                commLogStream.WriteLine("Entries below saved at " & Now.ToShortDateString & " " & Now.ToLongTimeString & ".")
-                commLogStream.Write(txtComLog.Text)
+                saveStream.WriteLine("Entries below saved at " & Now.ToShortDateString & " " & Now.ToLongTimeString & ".")
+                saveStream.Write(txtComLog.Text)
 
-                ' A one-off save closes the stream and clears it at once, so real-time logging
-                ' does not see an open stream.
-                commLogStream.Flush()
-                commLogStream.Close()
-                commLogStream = Nothing
+                ' A one-off save uses its own stream and closes it at once, leaving any
+                ' real-time logging stream untouched.
+                saveStream.Flush()
+                saveStream.Close()
+                saveStream = Nothing
             End If
 
         ElseIf e.Button.ToolTipText.ToLower.IndexOf("realtime") >= 0 Then
