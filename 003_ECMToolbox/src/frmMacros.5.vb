@@ -343,6 +343,7 @@ Partial Public Class frmMacros
 				' The partly built field is cleared at the start of each line, so characters after
 				' the last space of a line are not carried into the next line.
 				TempStringLoop = ""
+				bCellsPossiblyNext = 0
 				'read line
 				'
 				TempString = ICM2FileString(SngCounter)
