@@ -35,7 +35,7 @@ Partial Public Class frmMacros
             Dim LowDelayPostPoint As Double
             Dim HighDelayPostPoint As Double
             ' Starts False and is passed to CalculateCFM or CalculateTorque. After that call it
-            ' alone decides whether ErrorCode becomes 5 or 1.
+            ' decides whether a successful ErrorCode stays 5 or becomes 1.
             Dim CustomTransferMode As Boolean
 
             'Declare Variables
@@ -536,12 +536,14 @@ Partial Public Class frmMacros
                 If ErrorCode = 5 Then FullDemand = CalculateTorque(CustomTransferMode, 0, LowPreDelayPoint, Val(ICM2SheetCells(TargetTapCell)), FullDemand, ICM2SheetCells(BlowerConstantCell1))
             End If
 
-            ' This replaces whatever the setters above returned. A True here makes every
+            ' This replaces ErrorCode only when the setters above all succeeded. A True here makes every
             ' ErrorCode-gated step below skip and the function return 1.
-            If CustomTransferMode = False Then
-                ErrorCode = 5
-            Else
-                ErrorCode = 1
+            If ErrorCode = 5 Then
+                If CustomTransferMode = False Then
+                    ErrorCode = 5
+                Else
+                    ErrorCode = 1
+                End If
             End If
 
             ' Check for error code
