@@ -72,7 +72,7 @@ Partial Public Class frmMacros
         If FileContents Is Nothing Then 'This is the first time executing.
             ReDim FileContents(0)
         Else
-            ReDim FileContents(UBound(FileContents) + 1)
+            ReDim Preserve FileContents(UBound(FileContents) + 1)
         End If
 
         'Grab the right command
@@ -89,7 +89,7 @@ Partial Public Class frmMacros
             Return 2
         End If
         importmacro.Commands.Add(MyCommand)
-        FileContents(0) &= ArrayToCommaDelimitedString(InputArray)
+        FileContents(UBound(FileContents)) &= ArrayToCommaDelimitedString(InputArray)
         Return 5
     End Function
 #End Region
@@ -236,8 +236,8 @@ Partial Public Class frmMacros
             Case 1
                 If ICM2SheetCells.Item(CutBackSlope_loc) = "80" Then
                     InputArray(5) = 60  'This value corresponds to a slope of 15 Oz-FT/RPM.
-                ElseIf ICM2SheetCells.Item(CutBackSlope_loc) >= "0" And _
-                    ICM2SheetCells.Item(CutBackSlope_loc) <= "2.24" Then
+                ElseIf Val(ICM2SheetCells.Item(CutBackSlope_loc)) >= 0 And _
+                    Val(ICM2SheetCells.Item(CutBackSlope_loc)) <= 2.24 Then
                     InputArray(5) = 4 * (Val(ICM2SheetCells.Item(CutBackSlope_loc)) / 0.16)
                 Else : Return 1 'Value out of range, so don't send command.
                 End If
@@ -364,8 +364,8 @@ Partial Public Class frmMacros
             InputArray(6) = Int(Val(ICM2SheetCells.Item(A2_loc)) * 255 + 0.5)
             MyCommand.Arguments(1).Value = ICM2SheetCells.Item(A2_loc)
 
-            InputArray(7) = Int(Log(1 / Val(ICM2SheetCells.Item(A3_loc))) / Log(2) / 2 * 4096) And &HFF00 / 256
-            InputArray(8) = Int(Log(1 / Val(ICM2SheetCells.Item(A3_loc))) / Log(2) / 2 * 4096) And &HF
+            InputArray(7) = (Int(Log(1 / Val(ICM2SheetCells.Item(A3_loc))) / Log(2) / 2 * 4096) And &HFF00) / 256
+            InputArray(8) = Int(Log(1 / Val(ICM2SheetCells.Item(A3_loc))) / Log(2) / 2 * 4096) And &HFF
             MyCommand.Arguments(2).Value = ICM2SheetCells.Item(A3_loc)
 
             'Here, A10 DOESN'T get written to EEPROM, so you don't need it to be the 
