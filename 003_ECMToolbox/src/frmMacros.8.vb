@@ -69,7 +69,7 @@ Partial Public Class frmMacros
     ' The cell value is multiplied by 60 and rounded to one decimal, after a leading space. A
     ' value of 1.5 gives " 90", and the space is also written into the array.
     Delay = " " & Format(Math.Round(Val(ICM2SheetCells(Delay_loc)) * 60, 1), "")
-    If Delay = "0" Then Delay = "0.1"
+    If Delay = " 0" Then Delay = " 0.1"
     RunCmd = GetV2OrMetaCommandByKeyword("mdelay", , , "rsp")
     ' The argument gets the plain number, without the leading space.
     RunCmd.Arguments(0).Value = CStr(Convert.ToDouble(Delay))
