@@ -146,7 +146,7 @@ Partial Public Class frmMain
         ' Bitmap throws on a zero or negative size, and a minimized form reports a zero client
         ' size. The resize is skipped then, and also until SetBackgroundImage has loaded a
         ' picture.
-        If Me.ClientSize.Width > 0 AndAlso Not (m_BackgroundImage Is Nothing) Then
+        If Me.ClientSize.Width > vlbMainToolbar.Width AndAlso Not (m_BackgroundImage Is Nothing) Then
             If Me.ClientSize.Height > 0 Then
                 ' 24 bits per pixel with no alpha channel, since the picture fills the area
                 ' completely.
@@ -158,9 +158,11 @@ Partial Public Class frmMain
                 g.InterpolationMode = InterpolationMode.HighQualityBicubic
                 g.DrawImage(m_BackgroundImage, 0, 0, bmpResized.Width, bmpResized.Height)
 
-                ' Only the Graphics is released below. The bitmap stays in use as the form
-                ' background.
+                ' The previous background and the Graphics are released below. The new bitmap
+                ' stays in use as the form background.
+                Dim oldImage As Image = Me.BackgroundImage
                 Me.BackgroundImage = bmpResized
+                If oldImage IsNot Nothing AndAlso oldImage IsNot m_BackgroundImage Then oldImage.Dispose()
 
                 g.Dispose()
             End If
