@@ -88,8 +88,8 @@ Partial Public Class frmMain
                     ' If there's no visible children, or if there is no active child, then simply set new child at (0, 0)
                     Return New Point(0, 0)
                 ElseIf aryVisibleChildren.Count = 1 Then
-                    ' If active child then only put the new child directly diagonal from the active child.
-                    Return New Point(ActiveMdiChild.Location.X + nMargin, ActiveMdiChild.Location.Y + nMargin)
+                    ' If only one visible child, put the new child directly diagonal from that child.
+                    Return New Point(CType(aryVisibleChildren(0), Form).Location.X + nMargin, CType(aryVisibleChildren(0), Form).Location.Y + nMargin)
                 ElseIf Not ActiveMdiChild Is Nothing AndAlso _
                         (ActiveMdiChild.GetType Is GetType(frmEditor) Or ActiveMdiChild.GetType Is GetType(frmAirflowCalc)) AndAlso _
                         ActiveMdiChild.WindowState <> FormWindowState.Minimized Then
@@ -488,7 +488,7 @@ Partial Public Class frmMain
         Dim ofrm As New dlgFileNew
         Dim ifrmMdiChildActive As frmEditor = Nothing
         Dim wfrmMdiChildActive As frmWPFEditor = Nothing
-        Dim intCurrentRow As Integer
+        Dim intCurrentRow As Integer = -1
 
         ' set the optionvalue
         If GetType(frmEditor) Is ActiveMdiChild.GetType Then
@@ -554,7 +554,7 @@ Partial Public Class frmMain
                 Next
 
                 'DELETE the old model
-                App.Models.RemoveAt(intCurrentRow)
+                If intCurrentRow >= 0 Then App.Models.RemoveAt(intCurrentRow)
                 App.Models.Remove(ECMCurrentModel)
 
                 ECMCurrentModel.MdlName = ofrm.txtMtrPgmName.Text
