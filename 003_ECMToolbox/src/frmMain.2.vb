@@ -32,7 +32,10 @@ Partial Public Class frmMain
         ' InvariantCulture keeps the dot as the decimal separator on any system locale.
         Dim frameworkVersion As Double = Convert.ToDouble(subKeyNames(subKeyNames.Length - 1).Remove(0, 1), CultureInfo.InvariantCulture)
         ' A missing SP value counts as service pack 0.
-        Dim servicePack As Integer = Convert.ToInt32(ndpKey.OpenSubKey(subKeyNames(subKeyNames.Length - 1)).GetValue("SP", 0))
+        Dim versionKey As RegistryKey = ndpKey.OpenSubKey(subKeyNames(subKeyNames.Length - 1))
+        Dim servicePack As Integer = Convert.ToInt32(versionKey.GetValue("SP", 0))
+        versionKey.Close()
+        ndpKey.Close()
         ' Versions below 3.5, and 3.5 without SP1, get the dialog. Startup then continues either
         ' way.
         If (frameworkVersion = 3.5 AndAlso servicePack < 1) OrElse frameworkVersion < 3.5 Then
@@ -165,7 +168,7 @@ Partial Public Class frmMain
         If App.License.InternalUse Or App.License.CustomerID = "LAB" Then
             App.LogControl = New ComPortLogControl.ComPortLogControl()
             App.LogControl = IOLog.txtLog
-            IOLog.MdiParent = MainForm
+            IOLog.MdiParent = Me
         End If
 
         ' The model file compiler settings are static and are taken from the loaded license before
