@@ -108,7 +108,7 @@ Partial Public Class frmMain
 
 		Cursor = Cursors.WaitCursor
 
-		frmChildForm = CType(ActiveMdiChild, frmAirflowCalc)
+		frmChildForm = TryCast(ActiveMdiChild, frmAirflowCalc)
 		' Nothing is saved when no child window is active.
 		If Not IsNothing(frmChildForm) Then frmChildForm.Save(Settings.AIRFLOW_DATA_FILE_PATH)
 
@@ -451,7 +451,7 @@ Partial Public Class frmMain
         UpdateStatusBarProgress(50)
 
         Try
-            If ActiveMdiChild.GetType Is GetType(frmEditor) Then
+            If ActiveMdiChild IsNot Nothing AndAlso ActiveMdiChild.GetType Is GetType(frmEditor) Then
                 With CType(ActiveMdiChild, frmEditor)
                     If Not IsNothing(ActiveMdiChild) Then
                         .UpdateLabel()
@@ -475,8 +475,8 @@ Partial Public Class frmMain
                 End With
 
             Else
-                With CType(ActiveMdiChild, frmWPFEditor)
-                    If Not IsNothing(ActiveMdiChild) Then
+                With TryCast(ActiveMdiChild, frmWPFEditor)
+                    If TypeOf ActiveMdiChild Is frmWPFEditor Then
                         If .Model.PublicationStatus <> ECM_Model.PubState.Current Then
                             Cursor = Cursors.Default
                             MsgBox("Active window publication status is not 'Current', and cannot be saved.", , "Save Error")
@@ -513,8 +513,8 @@ Partial Public Class frmMain
 		Cursor = Cursors.WaitCursor
 
 		' Save the normal file.
-		With CType(ActiveMdiChild, frmEditor)
-			If Not IsNothing(ActiveMdiChild) Then
+		With TryCast(ActiveMdiChild, frmEditor)
+			If TypeOf ActiveMdiChild Is frmEditor Then
 				app = .ECMApplication
 				mdl = .Model
 				mfc = New ECM_ModelFileCompiler
