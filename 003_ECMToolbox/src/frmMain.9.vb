@@ -345,6 +345,13 @@ Partial Public Class frmMain
         Me.isDragging = True
     End Sub
 
+    Private Sub vlbMainToolbar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles vlbMainToolbar.MouseDown
+        ' A drag that is cancelled or dropped outside the list bar never reaches the drop handler,
+        ' so its state is cleared by the press that starts the next drag.
+        Me.isDragging = False
+        Me.originalGroup = ""
+    End Sub
+
     Private Sub vlbMainToolbar_Drop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles vlbMainToolbar.DragDrop
 
         'If we are droping into a different group than my shortcuts
@@ -352,10 +359,14 @@ Partial Public Class frmMain
             If Me.originalGroup = "My Shortcuts" Then
                 Dim objAlreadyInGroup As Boolean = False
                 Dim objIndex As Integer = -1
-                For i As Integer = 0 To Me.vlbMainToolbar.SelectedGroup.Items.Count() - 1
+                Dim shortcutGroup As vbAccelerator.Components.ListBarControl.ListBarGroup = Nothing
+                For Each grp As vbAccelerator.Components.ListBarControl.ListBarGroup In Me.vlbMainToolbar.Groups
+                    If grp.Caption = "My Shortcuts" Then shortcutGroup = grp
+                Next
+                For i As Integer = 0 To shortcutGroup.Items.Count() - 1
                     ' The dragged item is read in Serializable format and matched by Key only, not
                     ' by caption.
-                    If Me.vlbMainToolbar.SelectedGroup.Items(i).Key = CType(e.Data.GetData(DataFormats.Serializable), vbAccelerator.Components.ListBarControl.ListBarItem).Key Then
+                    If shortcutGroup.Items(i).Key = CType(e.Data.GetData(DataFormats.Serializable), vbAccelerator.Components.ListBarControl.ListBarItem).Key Then
                         objIndex = i
                         objAlreadyInGroup = True
                         'End: Get the already existing item.
@@ -366,7 +377,7 @@ Partial Public Class frmMain
                 ' shortcuts.
                 e.Effect = DragDropEffects.None
                 If objAlreadyInGroup Then
-                    Me.vlbMainToolbar.SelectedGroup.Items.RemoveAt(objIndex)
+                    shortcutGroup.Items.RemoveAt(objIndex)
                 End If
                 'End: Already in Group.
             Else
@@ -490,7 +501,7 @@ Partial Public Class frmMain
             If System.IO.File.Exists(Me.toolbarShortcutFilePath) Then
                 strToolbarShortcutFile = Me.toolbarShortcutFilePath
             End If
-            Dim xmlr As New Xml.XmlTextReader(strToolbarShortcutFile)
+            Using xmlr As New Xml.XmlTextReader(strToolbarShortcutFile)
             Me.dsToolbarShortcut.ReadXmlSchema(xmlr)
             For Each dt As DataTable In dsToolbarShortcut.Tables
                 ' Suspends notifications, index maintenance and constraints while the rows are
@@ -504,7 +515,7 @@ Partial Public Class frmMain
                 dt.EndLoadData()
             Next
 
-            xmlr.Close()
+            End Using
             ToolbarDatasetLoaded = True
         Catch ex As Exception
 
