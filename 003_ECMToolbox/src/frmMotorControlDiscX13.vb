@@ -131,10 +131,10 @@ Public Class frmMotorControlDiscX13
 
     Private Function TorqueIsValid() As Boolean
 
-        ' Only the upper bound is checked, so negative values pass. For example, 100 passes and
-        ' 100.5 fails. Empty or non-numeric text makes Convert.ToSingle throw rather than return
-        ' False.
-        If Convert.ToSingle(txtSignal.Text) <= Max Then
+        ' The value must lie between Min and Max. For example, 100 passes and 100.5 fails. Empty
+        ' or non-numeric text returns False.
+        Dim a_Torque As Single
+        If Single.TryParse(txtSignal.Text, a_Torque) AndAlso a_Torque >= Min AndAlso a_Torque <= Max Then
             Return True
         Else
             Return False
@@ -368,9 +368,17 @@ Public Class frmMotorControlDiscX13
         ' change the cursor
         Me.Cursor = Cursors.WaitCursor
 
-        ' Resends torque without the checks in btnSend_Click, and a False return from Go is not
-        ' reported.
-        App.ComPort.Go(Convert.ToSingle(txtSignal.Text), False)
+        ' Resends torque after checking its value, and reports a False return from Go.
+        If Not TorqueIsValid() Then
+            MessageBox.Show("The value entered cannot be greater than " & Max, "endura Series Motor Controller", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            txtSignal.Focus()
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
+
+        If Not App.ComPort.Go(Convert.ToSingle(txtSignal.Text), False) Then
+            MessageBox.Show("The motor failed to respond to a command. If this issue persists, contact a Northwind representative.", "endura Series Motor Controller", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
 
         ' change the cursor
         Me.Cursor = Cursors.Default
