@@ -723,7 +723,7 @@ Public Class frmMotorControlSPA
 
                     .Disconnect(False)
 
-                    ECM_Objects.Globals.App.MotorIsRunningInEVRALIXSpaController = m_Mtr1Running And m_Mtr2Running And m_Mtr3Running
+                    ECM_Objects.Globals.App.MotorIsRunningInEVRALIXSpaController = m_Mtr1Running Or m_Mtr2Running Or m_Mtr3Running
                     btnStopMotor.Enabled = True
                     btnSend.Enabled = True
                     btnRefresh.Enabled = True
