@@ -1940,9 +1940,18 @@ Partial Public Class xsdMPT28_Config
             End Select
 
             If btmSrc IsNot Nothing Then
-                Dim memoryImage(btmSrc.Length) As Byte
-                btmSrc.Read(memoryImage, 0, btmSrc.Length)
-                Me.imgConnect = memoryImage
+                Try
+                    Dim memoryImage(CInt(btmSrc.Length) - 1) As Byte
+                    Dim bytesRead As Integer = 0
+                    Do While bytesRead < memoryImage.Length
+                        Dim n As Integer = btmSrc.Read(memoryImage, bytesRead, memoryImage.Length - bytesRead)
+                        If n <= 0 Then Exit Do
+                        bytesRead += n
+                    Loop
+                    Me.imgConnect = memoryImage
+                Finally
+                    btmSrc.Close()
+                End Try
             End If
             Return Me
         End Function
