@@ -179,12 +179,14 @@ Partial Class xsdX13_Config
             ' branch assigned it, such as a tap count outside 1 to 5 or a control source other
             ' than AC or DC. In those cases imgConnect stays DBNull.
             If strmImage IsNot Nothing Then
-                Dim data() As Byte
-                ' This reads the whole embedded bitmap into the row as raw bytes. The length is
-                ' converted with CInt, so the resource must fit in an Integer.
-                ReDim data(CInt(strmImage.Length))
-                strmImage.Read(data, 0, CInt(strmImage.Length))
-                imgConnect = data
+                Using strmImage
+                    Dim data() As Byte
+                    ' This reads the whole embedded bitmap into the row as raw bytes. The length is
+                    ' converted with CInt, so the resource must fit in an Integer.
+                    ReDim data(CInt(strmImage.Length) - 1)
+                    strmImage.Read(data, 0, CInt(strmImage.Length))
+                    imgConnect = data
+                End Using
             End If
 
             Return Me
