@@ -215,25 +215,28 @@ Public Class MotorProgrammingInterface
 
     Private Sub Update(ByVal dll As String)
         Try
-            Dim sResp As Net.HttpWebResponse = CType(CType(Net.WebRequest.Create(CONNECTION_URL & UPDATE_EXTENSION & dll), Net.HttpWebRequest).GetResponse, Net.HttpWebResponse)
-            Dim sResponseStream As IO.Stream = sResp.GetResponseStream
-            Dim buffer As Byte() = New Byte(sResp.ContentLength) {}
-            Dim sizeLeft As Integer = buffer.Length
-            Dim bytesReadSoFar As Integer = 0
-            Dim thisByteCount As Integer
-            While sizeLeft > 0
-                thisByteCount = sResponseStream.Read(buffer, bytesReadSoFar, sizeLeft)
-                If thisByteCount = 0 Then Exit While
+            Using sResp As Net.HttpWebResponse = CType(CType(Net.WebRequest.Create(CONNECTION_URL & UPDATE_EXTENSION & dll), Net.HttpWebRequest).GetResponse, Net.HttpWebResponse)
+                Dim sResponseStream As IO.Stream = sResp.GetResponseStream
+                Dim buffer As Byte() = New Byte(sResp.ContentLength) {}
+                Dim sizeLeft As Integer = buffer.Length
+                Dim bytesReadSoFar As Integer = 0
+                Dim thisByteCount As Integer
+                While sizeLeft > 0
+                    thisByteCount = sResponseStream.Read(buffer, bytesReadSoFar, sizeLeft)
+                    If thisByteCount = 0 Then Exit While
 
-                bytesReadSoFar = bytesReadSoFar + thisByteCount
-                sizeLeft = sizeLeft - thisByteCount
-            End While
-            Dim localDLL As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName) & "\"
-            Dim FL As IO.FileStream = New IO.FileStream(localDLL & dll, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
-            FL.Write(buffer, 0, bytesReadSoFar)
-            sResponseStream.Close()
-            FL.Close()
+                    bytesReadSoFar = bytesReadSoFar + thisByteCount
+                    sizeLeft = sizeLeft - thisByteCount
+                End While
+                Dim localDLL As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName) & "\"
+                Using FL As IO.FileStream = New IO.FileStream(localDLL & dll, IO.FileMode.Create, IO.FileAccess.Write)
+                    FL.Write(buffer, 0, bytesReadSoFar)
+                    sResponseStream.Close()
+                    FL.Close()
+                End Using
+            End Using
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 #End Region
@@ -507,7 +510,10 @@ Public Class MotorProgrammingInterface
                     Req = Nothing
                     resp = True
                 Catch ex As Exception
-                    Req = Nothing
+                    Req = System.Net.WebRequest.Create(New Uri("http://programmer.example/production/stringoperations.asmx"))
+                    Req.Proxy = System.Net.WebRequest.DefaultWebProxy()
+                    Req.Credentials = System.Net.CredentialCache.DefaultCredentials
+                    Req.Proxy.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
                     resp = False
                 End Try
             End If
