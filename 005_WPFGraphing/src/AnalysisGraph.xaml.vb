@@ -116,8 +116,9 @@ Public Class AnalysisGraph
 
         ' create the series
         Do While series >= ChartData.Children.Count
-            ChartData.Children.Add(c1s)
+            ChartData.Children.Add(New DataSeries)
         Loop
+        ChartData.Children(series).SymbolFill = c1s.SymbolFill
 
         ' short arrays
         Dim count As Integer = list.Count
