@@ -143,8 +143,8 @@ Public Class ColumnGraph
 
 #Region "BindSeries"
     ''' <summary>
-    ''' Appends one pair per readable item, keyed by the field name, to the pairs already held in
-    ''' DataContext.
+    ''' Appends one pair per readable item, keyed by the item's label (or its position when no
+    ''' labels field is given), to the pairs already held in DataContext.
     ''' </summary>
     Public Sub BindSeries(ByVal series As Integer, ByVal dataSource As Object, ByVal field As String, ByVal labels As String, ByVal seriesColor As Color, Optional ByVal labelsRotation As Integer = 0)
         ' A Nothing dataSource passes these casts and hits the check below; a source lacking
@@ -172,6 +172,12 @@ Public Class ColumnGraph
 
         Dim i As Integer
 
+        ' The labels field, when given, supplies each item's category key.
+        Dim labelPd As PropertyDescriptor = Nothing
+        If labels IsNot Nothing AndAlso labels.Length > 0 Then
+            labelPd = pdcoll(labels)
+        End If
+
         Dim rValues As New List(Of KeyValuePair(Of String, Integer))
         ' Earlier pairs are kept, so repeated calls add to what is shown. An array comes from a
         ' previous call; a List may be set by the caller.
@@ -187,7 +193,8 @@ Public Class ColumnGraph
             Try
                 values(i) = Single.Parse(pd.GetValue(collection(i)).ToString())
                 ' CInt rounds half to even, so 2.5 gives 2 and 3.5 gives 4.
-                rValues.Add(New KeyValuePair(Of String, Integer)(field, CInt(values(i))))
+                Dim key As String = If(labelPd IsNot Nothing, labelPd.GetValue(collection(i)).ToString(), (i + 1).ToString())
+                rValues.Add(New KeyValuePair(Of String, Integer)(key, CInt(values(i))))
             Catch
                 ' An unparsable value adds no pair, so that item is not charted.
                 values(i) = 0  ' A missing value
