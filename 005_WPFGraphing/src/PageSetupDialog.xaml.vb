@@ -74,16 +74,23 @@ Public Class PageSetupDialog
 
 
     Private Sub btnOK_Click(sender As Object, e As RoutedEventArgs)
+        Dim leftMargin, rightMargin, topMargin, bottomMargin As Double
+        If Not (Double.TryParse(txtLeft.Text, leftMargin) AndAlso Double.TryParse(txtRight.Text, rightMargin) _
+            AndAlso Double.TryParse(txtTop.Text, topMargin) AndAlso Double.TryParse(txtBottom.Text, bottomMargin)) Then
+            MessageBox.Show("Margins must be numbers.")
+            Return
+        End If
+
         Me.PrinterSettings.DefaultPageSettings.PaperSize = CType(cboSize.SelectedItem, PaperSize)
         Me.PrinterSettings.DefaultPageSettings.PaperSource = CType(cboSource.SelectedItem, PaperSource)
         ' Loading always checks exactly one orientation button, so IsChecked has a value here.
         Me.PrinterSettings.DefaultPageSettings.Landscape = rbLandscape.IsChecked.Value
 
         ' Save margins
-        Me.PrinterSettings.DefaultPageSettings.Margins.Left = Convert.ToInt32(Convert.ToDouble(txtLeft.Text) * 100)
-        Me.PrinterSettings.DefaultPageSettings.Margins.Right = Convert.ToInt32(Convert.ToDouble(txtRight.Text) * 100)
-        Me.PrinterSettings.DefaultPageSettings.Margins.Top = Convert.ToInt32(Convert.ToDouble(txtTop.Text) * 100)
-        Me.PrinterSettings.DefaultPageSettings.Margins.Bottom = Convert.ToInt32(Convert.ToDouble(txtBottom.Text) * 100)
+        Me.PrinterSettings.DefaultPageSettings.Margins.Left = Convert.ToInt32(leftMargin * 100)
+        Me.PrinterSettings.DefaultPageSettings.Margins.Right = Convert.ToInt32(rightMargin * 100)
+        Me.PrinterSettings.DefaultPageSettings.Margins.Top = Convert.ToInt32(topMargin * 100)
+        Me.PrinterSettings.DefaultPageSettings.Margins.Bottom = Convert.ToInt32(bottomMargin * 100)
 
         Close()
     End Sub
