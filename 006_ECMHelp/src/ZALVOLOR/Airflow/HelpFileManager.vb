@@ -24,7 +24,7 @@ Namespace ZALVOLOR.Airflow
             ' documents folder.
             If Trim(strFilepath) = "" Then strFilepath = Globals.DocumentPath
 
-            Dim fs As StreamWriter
+            Dim fs As StreamWriter = Nothing
             Dim xSer As XmlSerializer
 
             Try
@@ -34,6 +34,7 @@ Namespace ZALVOLOR.Airflow
                 xSer.Serialize(fs, StandardHelp)
                 fs.Close()
             Catch ex As Exception
+                If fs IsNot Nothing Then fs.Close()
                 ' Callers get only the message; the original exception type and stack trace are
                 ' dropped.
                 Throw New ApplicationException(ex.Message)
@@ -46,7 +47,7 @@ Namespace ZALVOLOR.Airflow
 
             If Trim(filePath) = "" Then filePath = Globals.DocumentPath
 
-            Dim fs As StreamWriter
+            Dim fs As StreamWriter = Nothing
             Dim xSer As XmlSerializer
 
             Try
@@ -55,6 +56,7 @@ Namespace ZALVOLOR.Airflow
                 xSer.Serialize(fs, CustomHelp)
                 fs.Close()
             Catch ex As Exception
+                If fs IsNot Nothing Then fs.Close()
                 Throw New ApplicationException(ex.Message)
             End Try
 
@@ -73,7 +75,7 @@ Namespace ZALVOLOR.Airflow
                 ' A path given (where the standard help is saved) is read first of all.
                 If Trim(filePath) <> "" Then BinderPath = filePath
 
-                Dim oFile As New System.IO.FileStream(System.IO.Path.Combine(BinderPath, standardHelpFilename), System.IO.FileMode.Open)
+                Using oFile As New System.IO.FileStream(System.IO.Path.Combine(BinderPath, standardHelpFilename), System.IO.FileMode.Open)
                 oFile.Position = 0
                 Dim oReader As New System.Xml.XmlTextReader(oFile)
                 ' With no resolver, the reader fetches no external DTDs or entities.
@@ -81,6 +83,7 @@ Namespace ZALVOLOR.Airflow
 
                 LoadStandardHelp = CType(oSer.Deserialize(oReader), HelpStandardCollection)
                 oReader.Close()
+                End Using
 
             Catch ex As Exception
 
@@ -107,13 +110,14 @@ Namespace ZALVOLOR.Airflow
                 End If
 
 
-                Dim oFile As New System.IO.FileStream(System.IO.Path.Combine(filePath, customHelpFilename), System.IO.FileMode.Open)
+                Using oFile As New System.IO.FileStream(System.IO.Path.Combine(filePath, customHelpFilename), System.IO.FileMode.Open)
                 oFile.Position = 0
                 Dim oReader As New System.Xml.XmlTextReader(oFile)
                 oReader.XmlResolver = Nothing
 
                 LoadCustomHelp = CType(oSer.Deserialize(oReader), HelpCustomCollection)
                 oReader.Close()
+                End Using
 
             Catch ex As Exception
 
