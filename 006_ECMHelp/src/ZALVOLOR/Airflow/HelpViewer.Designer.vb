@@ -5,8 +5,8 @@ Partial Class HelpViewer
     'UserControl overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing AndAlso Not _components Is Nothing Then
-            _components.Dispose()
+        If disposing AndAlso Not components Is Nothing Then
+            components.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub
