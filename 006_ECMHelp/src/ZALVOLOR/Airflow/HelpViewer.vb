@@ -134,6 +134,8 @@ Public Property CustomHelpPath() As String
             RemoveHandler ctrl.Leave, AddressOf OnControlLeave
         Else
             _helpIDs(ctrl) = value
+            RemoveHandler ctrl.Enter, AddressOf OnControlEnter
+            RemoveHandler ctrl.Leave, AddressOf OnControlLeave
             AddHandler ctrl.Enter, AddressOf OnControlEnter
             AddHandler ctrl.Leave, AddressOf OnControlLeave
         End If
@@ -238,8 +240,8 @@ Public Property CustomHelpPath() As String
                 LoadHelpText(ID)
                 helpFM.SaveCustomHelp(helpTextCustom, CustomHelpPath)
             End If
-            objEditor.Close()
         End If
+        objEditor.Dispose()
 
     End Sub
 
@@ -255,8 +257,8 @@ Public Property CustomHelpPath() As String
                 LoadHelpText(ID)
                 helpFM.SaveStandardHelp(helpTextStandard, StandardHelpPath)
             End If
-            objEditor.Close()
         End If
+        objEditor.Dispose()
 
     End Sub
 
