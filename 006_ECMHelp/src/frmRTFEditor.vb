@@ -21,13 +21,13 @@ Public Class frmRTFEditor
         Try
 
             If txtRTF.SelectionFont.Bold = True Then
-                NewFontStyle = FontStyle.Regular
+                NewFontStyle = CurrentFont.Style And Not FontStyle.Bold
             Else
-                NewFontStyle = FontStyle.Bold
+                NewFontStyle = CurrentFont.Style Or FontStyle.Bold
             End If
 
-            ' The new style replaces the whole style, so turning bold on drops any italic or
-            ' underline already on the selection.
+            ' Only the bold flag changes, so any italic or underline already on the selection
+            ' is kept.
             Dim NewFont As Font = New Font(CurrentFont, NewFontStyle)
             txtRTF.SelectionFont = NewFont
             ' Clicking the button takes focus; returning it lets typing carry on at the caret.
@@ -44,9 +44,9 @@ Public Class frmRTFEditor
         CurrentFont = txtRTF.SelectionFont
         Try
             If txtRTF.SelectionFont.Italic = True Then
-                NewFontStyle = FontStyle.Regular
+                NewFontStyle = CurrentFont.Style And Not FontStyle.Italic
             Else
-                NewFontStyle = FontStyle.Italic
+                NewFontStyle = CurrentFont.Style Or FontStyle.Italic
             End If
             Dim NewFont As Font = New Font(CurrentFont, NewFontStyle)
             txtRTF.SelectionFont = NewFont
@@ -62,9 +62,9 @@ Public Class frmRTFEditor
 
         Try
             If txtRTF.SelectionFont.Underline = True Then
-                NewFontStyle = FontStyle.Regular
+                NewFontStyle = CurrentFont.Style And Not FontStyle.Underline
             Else
-                NewFontStyle = FontStyle.Underline
+                NewFontStyle = CurrentFont.Style Or FontStyle.Underline
             End If
             Dim NewFont As Font = New Font(CurrentFont, NewFontStyle)
             txtRTF.SelectionFont = NewFont
@@ -116,6 +116,7 @@ Public Class frmRTFEditor
             txtRTF.SelectedText = " " & frm.txtURL.Text & " "
             frm.Close()
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub txtRTF_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles txtRTF.LinkClicked
