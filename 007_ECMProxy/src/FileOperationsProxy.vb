@@ -5,14 +5,13 @@
 ''' </summary>
 Public Class FileOperationsProxy
     ''' <summary>
-    ''' These clients are shared across all instances. Every New replaces both of them, so a Timeout
-    ''' set through an earlier instance no longer applies once another proxy is constructed.
+    ''' Each instance has its own two clients, so a Timeout set through one proxy applies to its
+    ''' calls alone.
     ''' </summary>
-    Private Shared ws As ECM_Proxy.FileOperationsWebReference.FileOperations
-    Private Shared ws_dev As ECM_Proxy.FileOperationsDevWebReference.FileOperations
+    Private ws As ECM_Proxy.FileOperationsWebReference.FileOperations
+    Private ws_dev As ECM_Proxy.FileOperationsDevWebReference.FileOperations
     ''' <summary>
-    ''' This flag is per instance while the clients are shared, so two proxies can target different
-    ''' services through the same client objects. It defaults to production.
+    ''' It defaults to production.
     ''' </summary>
     Private _uploadToProd As Boolean = True
     Public Property UploadToProduction() As Boolean
