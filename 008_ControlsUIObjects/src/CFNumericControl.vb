@@ -191,25 +191,25 @@ Public Class CFNumericControl
                     ' CurrentMode back to slider mode.
                     For i = 0 To 20
                         tbCoarse.Value = i
-                        If Me.CalcTotalValFromSliders > dblNewVal Then
+                        If dblMin + Me.CalcTotalValFromSliders > dblNewVal Then
                             If tbCoarse.Value > tbCoarse.Minimum Then
                                 'I don't know why, but the slider sometimes reports a ridiculously high new value.
                                 ' I think it is because the fine tuning slider isset to a high value maybe? - 4/10/2008
                                 tbCoarse.Value = tbCoarse.Value - 1
                             End If
                             Exit For 'added 4/10/2008 so code won't loop thru all anymore.
-                        ElseIf Me.CalcTotalValFromSliders = dblNewVal Then
+                        ElseIf dblMin + Me.CalcTotalValFromSliders = dblNewVal Then
                             Exit For
                         End If
                     Next 'i
                     For i = -10 To 10
                         tbFine.Value = i
-                        If Me.CalcTotalValFromSliders > dblNewVal Then
+                        If dblMin + Me.CalcTotalValFromSliders > dblNewVal Then
                             If i > tbFine.Minimum Then
                                 tbFine.Value = i - 1
                             End If
                             Exit For 'added 4/10/2008 so code won't loop thru all anymore.
-                        ElseIf Me.CalcTotalValFromSliders = dblNewVal Then
+                        ElseIf dblMin + Me.CalcTotalValFromSliders = dblNewVal Then
                             Exit For
                         End If
                     Next 'I
