@@ -608,11 +608,11 @@ Partial Public Class AirflowGraph
                             ' Zero watts plots at 0 instead of dividing. Negative watts still
                             ' divide here, unlike in the next case, which tests > 0.
                             If ap.InputWatts <> 0 Then
-                                gp.Coord.Y = afTmp / ap.InputWatts
+                                gp.Coord.X = afTmp / ap.InputWatts
                             Else
-                                gp.Coord.Y = 0
+                                gp.Coord.X = 0
                             End If
-                            gp.Coord.X = ap.StaticPressure
+                            gp.Coord.Y = ap.StaticPressure
                         Case GraphTypeOptions.WattsToActAirflowPressurePerWatt
                             Dim afTmp As Double = Me._afUnitConverter.Convert(ap.ActualAirflow, UnitConverter.UnitOfMeasure.cfm, Me.AirflowUnits)
                             gp.Coord.X = ap.InputWatts
@@ -768,6 +768,7 @@ Partial Public Class AirflowGraph
     Private Sub SetMeasureLineText(ByVal line As MeasureLine)
 
         line.Text = GetMeasureLineText(line)
+        If m_AirflowConstants Is Nothing Then Return
 
         'if airflow constants and max torque given, add text regarding delta airflow
         Select Case Me.GraphType
@@ -798,8 +799,8 @@ Partial Public Class AirflowGraph
 
                 'determine line's airflow values, add text
                 'compare to graphs where max airflow not given
-                Dim startAirflow As Double = GetAirflow(100.0! * line.StartPoint.X / MaxTorque, line.StartPoint.Y)
-                Dim endAirflow As Double = GetAirflow(100.0! * line.EndPoint.X / MaxTorque, line.EndPoint.Y)
+                Dim startAirflow As Double = GetAirflow(100.0! * line.StartPoint.X / MaxTorqueDisplay, line.StartPoint.Y)
+                Dim endAirflow As Double = GetAirflow(100.0! * line.EndPoint.X / MaxTorqueDisplay, line.EndPoint.Y)
 
                 Dim dAirflow As Double = Math.Abs(endAirflow - startAirflow)
 
