@@ -8,6 +8,7 @@ Public Class Coordinate
         End Get
         Set
             m_x = Value
+            RaiseEvent ObjectChanged(Me)
         End Set
     End Property
     Public Property Y As Double
@@ -16,6 +17,7 @@ Public Class Coordinate
         End Get
         Set
             m_y = Value
+            RaiseEvent ObjectChanged(Me)
         End Set
     End Property
 
