@@ -410,7 +410,12 @@ Partial Public Class GraphControl
 #Region "Point and line control methods"
     Protected Sub AddGraphPoint(ByVal key As Object, ByVal point As Point)
         If Points.ContainsKey(key) Then
+            Dim oldPoint As Point = DirectCast(Points.Item(key), Point)
+            RemoveHandler oldPoint.ObjectChanged, AddressOf Point_ObjectChanged
+            PointKeys.Remove(oldPoint)
+            AddHandler point.ObjectChanged, AddressOf Point_ObjectChanged
             Points.Item(key) = point
+            PointKeys.Item(point) = key
         Else
             ' Point changes trigger a repaint. The reverse entry lets selection events report the
             ' caller's keys.
@@ -443,6 +448,7 @@ Partial Public Class GraphControl
 
     Protected Sub ClearPoints()
         Me.Points.Clear()
+        Me.PointKeys.Clear()
     End Sub
 
     Protected Sub ClearLines()
@@ -734,9 +740,10 @@ Partial Public Class GraphControl
         Dim xTickRange As Double = Me.XAxis.TickRange
         Dim xOrigin As Double = Me.XAxis.Origin
         Dim lastLabelRight As Integer = 0
-        ' VB sizes this array to TickFreq + 1 entries (indices 0..TickFreq), the exact set the
-        ' grid loops read below.
+        ' VB sizes this array to TickFreq + 1 entries (indices 0..TickFreq). The grid loops below
+        ' read only the entries the tick loop filled.
         Dim xTickPositions(xTickCount) As Single
+        Dim xTicksStored As Integer = 0
 
         If xTickCount > 0 Then
             axisPen = New Pen(Me.XAxis.UnitColor)
@@ -756,6 +763,7 @@ Partial Public Class GraphControl
                 ' grid line.
                 If tickIndex <= xTickCount Then
                     xTickPositions(tickIndex) = Math.Min(tickX, xAxisEnd.X)
+                    xTicksStored = tickIndex + 1
                 End If
 
                 Dim labelSize As SizeF
@@ -839,6 +847,7 @@ Partial Public Class GraphControl
         ' Starting at Integer.MaxValue means the first y label is always drawn.
         Dim lastLabelTop As Single = Integer.MaxValue
         Dim yTickPositions(yTickCount) As Single
+        Dim yTicksStored As Integer = 0
 
         If yTickCount > 0 Then
             axisPen = New Pen(Me.YAxis.UnitColor)
@@ -856,6 +865,7 @@ Partial Public Class GraphControl
             Do While CInt(tickY) >= CInt(yAxisTop.Y)
                 If tickIndex <= yTickCount Then
                     yTickPositions(tickIndex) = Math.Max(tickY, yAxisTop.Y)
+                    yTicksStored = tickIndex + 1
                 End If
 
                 Dim labelSize As SizeF
@@ -934,7 +944,7 @@ Partial Public Class GraphControl
                         End Select
 
                         If Me.XAxis.Visible Then
-                            For i As Integer = 0 To xTickCount
+                            For i As Integer = 0 To xTicksStored - 1
                                 Dim lineX As Single = xTickPositions(i)
                                 Dim lineTop As Single = yAxisTop.Y
                                 Dim lineBottom As Single = yAxisBottom.Y
@@ -946,7 +956,7 @@ Partial Public Class GraphControl
                         End If
 
                         If Me.YAxis.Visible Then
-                            For i As Integer = 0 To yTickCount
+                            For i As Integer = 0 To yTicksStored - 1
                                 Dim lineLeft As Single = xAxisStart.X
                                 Dim lineRight As Single = xAxisEnd.X
                                 Dim lineY As Single = yTickPositions(i)
@@ -962,8 +972,8 @@ Partial Public Class GraphControl
                     ' axis is visible, unlike the line styles.
                     Case Grid.StyleOptions.Dots, Grid.StyleOptions.Crosshairs
                         axisPen = New Pen(Me.m_Grid.Color, 1)
-                        For i As Integer = 0 To xTickCount
-                            For j As Integer = 0 To yTickCount
+                        For i As Integer = 0 To xTicksStored - 1
+                            For j As Integer = 0 To yTicksStored - 1
                                 Dim gridX As Single = xTickPositions(i)
                                 Dim gridY As Single = yTickPositions(j)
                                 Select Case Me.Grid.Style
@@ -1384,7 +1394,6 @@ Partial Public Class GraphControl
                     Me.workRect.X += CInt(textSize.Height + 2)
                     Me.workRect.Width -= CInt(textSize.Height + 2)
                 Case DrawTextOrientation.RightCenter, DrawTextOrientation.RightBottom, DrawTextOrientation.RightTop
-                    Me.workRect.X += CInt(textSize.Height + 2)
                     Me.workRect.Width -= CInt(textSize.Height + 2)
             End Select
         End If
@@ -1483,6 +1492,7 @@ Partial Public Class GraphControl
                 End Try
             End If
         End If
+        pdialog.Dispose()
     End Sub 'PrintDocument
 
     Public Sub PrintPreview()
@@ -1517,6 +1527,7 @@ Partial Public Class GraphControl
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
         End If
+        pdialog.Dispose()
     End Sub 'PrintPreview
 
     ''' <summary>
@@ -1612,7 +1623,7 @@ Partial Public Class GraphControl
     Private Sub SaveGraphToFile()
         Dim bmp As System.Drawing.Bitmap
 
-        bmp = GetGraphAsBitmap(New Rectangle(m_Canvas.Top, m_Canvas.Left, m_Canvas.Width, m_Canvas.Height))
+        bmp = GetGraphAsBitmap(New Rectangle(0, 0, m_Canvas.Width, m_Canvas.Height))
 
         If Not bmp Is Nothing Then
             Dim dlg As New System.Windows.Forms.SaveFileDialog
@@ -1624,6 +1635,7 @@ Partial Public Class GraphControl
                 bmp.Save(dlg.FileName, Imaging.ImageFormat.Jpeg)
             End If
             dlg.Dispose()
+            bmp.Dispose()
         End If
     End Sub 'SaveGraphToFile
 
@@ -1753,8 +1765,8 @@ Partial Public Class GraphControl
             ' -1 means no point was given, and only x is tested. A real click at x = -1 takes the
             ' default point as well.
             If x = -1 Then
-                x = (XAxisMaximum - XAxisOrigin) / 2
-                y = (YAxisMaximum - YAxisOrigin) / 2
+                x = XAxisOrigin + (XAxisMaximum - XAxisOrigin) / 2
+                y = YAxisOrigin + (YAxisMaximum - YAxisOrigin) / 2
             End If
 
             ' Sizes are in axis units, not pixels. For example, with a base range of 0..100, scale
@@ -1886,7 +1898,7 @@ Partial Public Class GraphControl
             Me.GridVisible = Not Me.GridVisible
             tbtnToggleGrid.Pushed = Me.GridVisible
         ElseIf e.Button Is Me.tbtnCopyClipboard Then 'Copy graph to clipboard
-            Dim bmp As Bitmap = GetGraphAsBitmap(New Rectangle(m_Canvas.Top, m_Canvas.Left, m_Canvas.Width, m_Canvas.Height))
+            Dim bmp As Bitmap = GetGraphAsBitmap(New Rectangle(0, 0, m_Canvas.Width, m_Canvas.Height))
             System.Windows.Forms.Clipboard.SetDataObject(bmp)
         ElseIf e.Button Is Me.tbtnPointer Then
             'Pointer mode
