@@ -311,7 +311,7 @@ Public Class MotorPerformanceGraph
             If Line.Enabled Then
                 item.ForeColor = Line.Color
             Else
-                item.ForeColor = Color.White
+                item.ForeColor = Color.LightGray
             End If
 
             item.Checked = True
@@ -756,7 +756,8 @@ Public Class MotorPerformanceGraph
 
         If Graph.Lines.Count = maxLineCount And Graph.Lines.Count > 0 Then
             Dim builder As New System.Text.StringBuilder
-            Dim SampleCount As Integer = Graph.Lines.Item(0).Values.Length
+            Dim SampleCount As Integer = 0
+            If Not Graph.Lines.Item(0).Values Is Nothing Then SampleCount = Graph.Lines.Item(0).Values.Length
             Dim value As String = ""
             Dim BeforeMarker As Boolean
 
@@ -966,7 +967,7 @@ Public Class MotorPerformanceGraph
         'need set the new value to the right most position always.
         Dim value As Integer
 
-        value = graphHScroll.Maximum - m_HScrollPageOffset - graphHScroll.LargeChange - 1
+        value = graphHScroll.Maximum - m_HScrollPageOffset - graphHScroll.LargeChange + 1
         value = Math.Min(Math.Max(value, graphHScroll.Minimum), graphHScroll.Maximum)
         graphHScroll.Value = value
     End Sub
