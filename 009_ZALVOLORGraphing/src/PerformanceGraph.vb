@@ -987,7 +987,8 @@ Public Class PerformanceGraph
                 m_TimeGridTimeOffset(m_TimeGridTimeOffset.Length - 1) = currentTime
 
                 If Me.m_Lines.Count > 0 Then
-                    For Each l As PerformanceGraphLine In Me.m_Lines
+                    For idx As Integer = 0 To Me.m_Lines.Count - 1
+                        Dim l As PerformanceGraphLine = CType(Me.m_Lines.Item(idx), PerformanceGraphLine)
                         SyncLock l
                             l.SampleValue()
                         End SyncLock
@@ -1010,7 +1011,9 @@ Public Class PerformanceGraph
             ' This sleeps for the rest of the interval. Example: rate 1000 ms with 0.12 s of work
             ' gives 1000 - 120 = 880 ms. If the work took longer than the interval, it does not
             ' sleep at all.
-            elapsedTime = Me.m_SampleRate - (1000 * (Microsoft.VisualBasic.Timer - currentTime))
+            Dim workTime As Double = Microsoft.VisualBasic.Timer - currentTime
+            If workTime < 0 Then workTime += 86400
+            elapsedTime = Me.m_SampleRate - (1000 * workTime)
             If (elapsedTime > 0) Then Threading.Thread.Sleep(elapsedTime)
         End While
     End Sub
@@ -1055,21 +1058,21 @@ Public Class PerformanceGraph
     ''' </summary>
     Private Sub Redraw(Optional ByVal eGraphics As Graphics = Nothing)
         Try
-            Dim b As Bitmap = New Bitmap(pnlCanvas.Width, pnlCanvas.Height)
-            Dim bGraphics As Graphics = Graphics.FromImage(b)
+            Using b As Bitmap = New Bitmap(pnlCanvas.Width, pnlCanvas.Height)
+                Using bGraphics As Graphics = Graphics.FromImage(b)
 
-            DrawGraph(bGraphics, New Rectangle(0, 0, b.Width, b.Height), False)
-            Dim DelGraphics As Boolean = False
-            If eGraphics Is Nothing Then
-                DelGraphics = True
-                eGraphics = pnlCanvas.CreateGraphics
-            End If
-            eGraphics.DrawImageUnscaled(b, 0, 0)
-            b.Dispose()
-            bGraphics.Dispose()
-            If DelGraphics Then
-                eGraphics.Dispose()
-            End If
+                    DrawGraph(bGraphics, New Rectangle(0, 0, b.Width, b.Height), False)
+                    Dim DelGraphics As Boolean = False
+                    If eGraphics Is Nothing Then
+                        DelGraphics = True
+                        eGraphics = pnlCanvas.CreateGraphics
+                    End If
+                    eGraphics.DrawImageUnscaled(b, 0, 0)
+                    If DelGraphics Then
+                        eGraphics.Dispose()
+                    End If
+                End Using
+            End Using
         Catch ex As Exception
 
         End Try
@@ -1226,7 +1229,7 @@ Public Class PerformanceGraph
             ' ms.
             legendText += " - Sample rate: " & m_SampleRate & " ms; Grid width:  " & (m_SampleRate * m_TimeGridWidth) / m_TimeGridStep & " ms"
 
-            DrawString(legendText, LegendFont, LegendColor, workRect, DrawTextOrientation.BottomCenter, , True)
+            DrawString(legendText, LegendFont, LegendColor, workRect, m_LegendOrientation, , True)
         End If
     End Sub
 
@@ -1467,6 +1470,8 @@ Public Class PerformanceGraph
 
             g.DrawRectangle(BufferPen, BufferRect)
             g.FillRectangle(BufferBrush, bufferFillRect)
+            BufferPen.Dispose()
+            BufferBrush.Dispose()
         End If
     End Sub
 
@@ -1530,8 +1535,8 @@ Public Class PerformanceGraph
         g.Clip = pRect
 
         Dim firstTimeThruMultipleGraphLine As Boolean = True
-        ' Standard time labels and time markers are drawn only on the pass over the first line
-        ' with non-null Values, because both flags are cleared at the end of that pass.
+        ' Standard time labels and time markers are drawn only on the pass over the first visible
+        ' line with non-null Values, because both flags are cleared at the end of that pass.
         Dim drawStandardTimeMarkers As Boolean = m_TimeLegendFrequency <> TimeLegendFrequencyOptions.None
 
         Dim drawTimeMarker As Boolean = False
@@ -1607,7 +1612,7 @@ Public Class PerformanceGraph
 
                                 g.DrawLine(drawingPen, CType(workingPoint.X, Single), CType(workingPoint.Y, Single), xActual, yActual)
                             Else
-                                If graphLine Is Me.Lines.Item(6) And gridPosition > 5 And graphLine.ValidSamples > 3 Then
+                                If Me.Lines.Count > 6 AndAlso graphLine Is Me.Lines.Item(6) AndAlso gridPosition > 5 AndAlso graphLine.ValidSamples > 3 Then
                                 End If
                             End If
 
@@ -1706,16 +1711,16 @@ Public Class PerformanceGraph
                     pLine.Dispose()
                     pLineBelow.Dispose()
                     pLineAbove.Dispose()
-                End If
 
-                ' OnMarkerVisible is raised only when visibility changes, not on every paint.
-                If drawTimeMarker <> Me.TimeMarkerVisible Then
-                    Me.TimeMarkerVisible = drawTimeMarker
-                    RaiseEvent OnMarkerVisible(Me, Me.TimeMarkerVisible)
-                End If
+                    ' OnMarkerVisible is raised only when visibility changes, not on every paint.
+                    If drawTimeMarker <> Me.TimeMarkerVisible Then
+                        Me.TimeMarkerVisible = drawTimeMarker
+                        RaiseEvent OnMarkerVisible(Me, Me.TimeMarkerVisible)
+                    End If
 
-                firstTimeThruMultipleGraphLine = False
-                drawStandardTimeMarkers = False
+                    firstTimeThruMultipleGraphLine = False
+                    drawStandardTimeMarkers = False
+                End If
             End If
         Next
 
@@ -1852,12 +1857,12 @@ Public Class PerformanceGraph
     End Sub
 
     ''' <summary>
-    ''' An index past the end is ignored. The array keeps its length because the entry is zeroed in
-    ''' place.
+    ''' An index past the end is ignored. The array keeps its length because the entry is set to -1
+    ''' in place.
     ''' </summary>
     Public Sub ClearTimeMarker(ByVal index As Integer)
         If Not Me.TimeMarkerPosition Is Nothing AndAlso Me.TimeMarkerPosition.Length > index Then
-            Array.Clear(Me.TimeMarkerPosition, index, 1)
+            Me.TimeMarkerPosition(index) = -1
         End If
     End Sub
 
@@ -1887,7 +1892,7 @@ Public Class PerformanceGraph
         If Not Me.TimeMarkerPosition Is Nothing Then
             For i As Integer = Me.TimeMarkerPosition.Length - 1 To 0 Step -1
                 If Me.TimeMarkerPosition(i) >= cliptoz And Me.TimeMarkerPosition(i) <= cliptow Then
-                    Array.Clear(Me.TimeMarkerPosition, i, 1)
+                    Me.TimeMarkerPosition(i) = -1
                     needRefresh = True
                 End If
             Next
@@ -2025,6 +2030,7 @@ Public Class PerformanceGraph
                 End Try
             End If
         End If
+        pOptions.Dispose()
     End Sub
 
     Public Sub PrintPreview()
@@ -2151,7 +2157,7 @@ Public Class PerformanceGraph
         Dim BM As New System.Drawing.Bitmap(rect.Width, rect.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         Dim GR As Graphics = Graphics.FromImage(BM)
 
-        GR.FillRectangle(New SolidBrush(Color.White), New Rectangle(0, 0, BM.Width, BM.Height))
+        GR.FillRectangle(Brushes.White, New Rectangle(0, 0, BM.Width, BM.Height))
 
         Me.DrawGraph(GR, rect, showLinesLegend, showDateTime, printingNotes)
 
