@@ -1625,31 +1625,31 @@ Public Class Analyzer
         Dim data As C1.WPF.C1Chart.ChartData
 
         With WPFGraph
-            .ChartType = C1.WPF.C1Chart.ChartType.Bar
             data = WPFGraph.ChartData
-            data.Children.Clear()
         End With
 
+        ' Zone series follow the profile and alert series, which keep indices 0 and 1.
+        Dim first As Integer = data.Children.Count
         For ix As Integer = 0 To (SeriesG1.Count - 1)
             data.Children.Add(New C1.WPF.C1Chart.XYDataSeries)
-            data.Children(ix).Display = C1.WPF.C1Chart.SeriesDisplay.Hidden
+            data.Children(first + ix).Display = C1.WPF.C1Chart.SeriesDisplay.Hidden
         Next
 
         'Pre-Run
-        data.Children(0).Label = "Pre-Run"
-        data.Children(0).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(PreRunColor.A, PreRunColor.R, PreRunColor.G, PreRunColor.B))
+        data.Children(first + 0).Label = "Pre-Run"
+        data.Children(first + 0).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(PreRunColor.A, PreRunColor.R, PreRunColor.G, PreRunColor.B))
 
         'Short-Run
-        data.Children(1).Label = "Short-Run"
-        data.Children(1).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(ShortRunColor.A, ShortRunColor.R, ShortRunColor.G, ShortRunColor.B))
+        data.Children(first + 1).Label = "Short-Run"
+        data.Children(first + 1).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(ShortRunColor.A, ShortRunColor.R, ShortRunColor.G, ShortRunColor.B))
 
         'Full Capacity
-        data.Children(2).Label = "Full Capacity (Run Time Set By Thermostat)"
-        data.Children(2).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(FullCapColor.A, FullCapColor.R, FullCapColor.G, FullCapColor.B))
+        data.Children(first + 2).Label = "Full Capacity (Run Time Set By Thermostat)"
+        data.Children(first + 2).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(FullCapColor.A, FullCapColor.R, FullCapColor.G, FullCapColor.B))
 
         'Off-Delay
-        data.Children(3).Label = "Off-Delay"
-        data.Children(3).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(OffDelayColor.A, OffDelayColor.R, OffDelayColor.G, OffDelayColor.B))
+        data.Children(first + 3).Label = "Off-Delay"
+        data.Children(first + 3).SymbolFill = New SolidColorBrush(System.Windows.Media.Color.FromArgb(OffDelayColor.A, OffDelayColor.R, OffDelayColor.G, OffDelayColor.B))
     End Sub
 #Region "Update Graph Functions"
     ''' <summary>
