@@ -48,13 +48,13 @@ Public Class Analyzer42fr
       _isLineVoltageInputs = False
 
       ' A program voltage starting with "460" selects the high-voltage tap layout.
-      If (UserMem.ProgramExpectedVoltage(True).StartsWith("460")) Then
+      If (UserMem IsNot Nothing AndAlso UserMem.ProgramExpectedVoltage(True).StartsWith("460")) Then
          _isHighVoltage = True
       End If
 
       ' A low control-voltage input level selects the line-voltage-input layouts in
       ' SetupSpeedTaps and the off speed in PerformTStatAnalysis.
-      If (UserMem.ProgramExpectedInputVoltage = UserMemory.Ctl_Voltage_Level.Low_Voltage) Then
+      If (UserMem IsNot Nothing AndAlso UserMem.ProgramExpectedInputVoltage = UserMemory.Ctl_Voltage_Level.Low_Voltage) Then
          _isLineVoltageInputs = True
       End If
 
