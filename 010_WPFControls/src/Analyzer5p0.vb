@@ -1609,6 +1609,7 @@ Public Class Analyzer5p0
     ''' </summary>
     Private Sub CalcTStatHPDemand()
         'Set Zone, AdjFactor and FullCap
+        _tstatHiHum = False
         _kZones.Add(ECM_Objects.UserMemory.Multiplier_K_Zone.HeatPumpZone, TStatZoneFactor(ECM_Objects.UserMemory.Multiplier_K_Zone.HeatPumpZone))
         _adjFactor = GetAdjustFactor(ECM_Objects.UserMemory.Demand_Adjust_Factor.HP_Demand_Adjust_Factor)
         _tstatFullCapacity = TStatHPDemand * _adjFactor * _kZones(ECM_Objects.UserMemory.Multiplier_K_Zone.HeatPumpZone)
@@ -2251,7 +2252,7 @@ Public Class Analyzer5p0
 
                                     If slewRateForPoint > .X Then
                                         pts.Add(New Drawing.PointF(previousTime + .X, currentDmnd))
-                                        SetWPFAlertPoint(New PointF(previousTime + .X, currentDmnd))
+                                        SetWPFAlertPoint(New PointF(previousTime + .X, .Y))
                                         previousDmnd = currentDmnd  ' Save for next dmnd Calculation
                                     Else
                                         pts.Add(New Drawing.PointF(previousTime + slewRateForPoint, currentDmnd))
