@@ -424,7 +424,9 @@ Public Class AnalyzerCR142
          AnalysisGraph.ChartArea.AxisX.AutoMinor = True
 
          'Plot the active tap from the analysis
-         PlotTStatTapDemand()
+         If PowerOn Then
+            PlotTStatTapDemand()
+         End If
 
       End If
    End Sub
@@ -465,7 +467,9 @@ Public Class AnalyzerCR142
          WPFGraph.ChartView.AxisY.Max = _tstatDemandMax * 1.1
 
          'Plot the active tap from the analysis
-         PlotWPFTStatTapDemand()
+         If PowerOn Then
+            PlotWPFTStatTapDemand()
+         End If
 
       End If
    End Sub
