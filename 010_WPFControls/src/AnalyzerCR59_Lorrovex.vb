@@ -337,7 +337,7 @@ Public Class AnalyzerCR59_Lorrovex
                 .AxisY.AutoMax = True
                 .AxisY.AutoMajor = True
                 .AxisY.AutoMinor = True
-                .AxisY.Max = (_vspdFullDemand * 1.1)
+                .AxisY.Max = (UserMem.GetFullOutputTorque() * 1.1)
 
                 .AxisX.AutoMajor = True
                 .AxisX.AutoMinor = True
@@ -386,7 +386,7 @@ Public Class AnalyzerCR59_Lorrovex
             WPFGraph.YAxisTitle = "Demand (oz-ft)"
             With WPFGraph.ChartView
                 .AxisY.AutoMax = True
-                .AxisY.Max = (_vspdFullDemand * 1.1)
+                .AxisY.Max = (UserMem.GetFullOutputTorque() * 1.1)
             End With
 
             '   Add the trend data points
@@ -419,7 +419,7 @@ Public Class AnalyzerCR59_Lorrovex
 
             ' The X axis ends at the last point. With no slew times it is 10 seconds.
             AnalysisGraph.ChartArea.AxisX.Max = time
-            AnalysisGraph.ChartArea.AxisY.Max = (_vspdFullDemand * 1.1)
+            AnalysisGraph.ChartArea.AxisY.Max = (UserMem.GetFullOutputTorque() * 1.1)
         End If
     End Sub
 
@@ -449,7 +449,7 @@ Public Class AnalyzerCR59_Lorrovex
             series.ItemsSource = listPoints
 
             WPFGraph.ChartView.AxisX.Max = time
-            WPFGraph.ChartView.AxisY.Max = (_vspdFullDemand * 1.1)
+            WPFGraph.ChartView.AxisY.Max = (UserMem.GetFullOutputTorque() * 1.1)
         End If
     End Sub
 
