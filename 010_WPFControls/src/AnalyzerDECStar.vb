@@ -656,7 +656,7 @@ Public Class AnalyzerDECStar
     Private Function TurnOffDemand() As Double
 
         If IsInvertedSignal() Then
-            Return UserMemory.GetIntercetion(0, MaxDemand(), 100, 0, TurnOnDutyCycle)
+            Return UserMemory.GetIntercetion(0, MaxDemand(), 100, 0, TurnOffDutyCycle)
         End If
 
         Return UserMemory.GetIntercetion(0, _pgm.ProperDemand(UserMem.PWMDemand(UserMemory.PWMDemandLevel.Min)), MaxDutyCycle(), MaxDemand(), TurnOffDutyCycle)
@@ -1034,31 +1034,31 @@ Public Class AnalyzerDECStar
             Dim MinClipped As Boolean = False
             If _pwmSource = PWMDemandSource.GreaterOf Then
                 MinChanged = ClipAtBackupDemand(_pwmMin)
-                MaxChanged = ClipAtBackupDemand(_pwmMin)
+                MaxChanged = ClipAtBackupDemand(_pwmMax)
             End If
-            Dim MaxClipped As Boolean = ClipAtDemandMax(_pwmMin)
+            Dim MaxClipped As Boolean = ClipAtDemandMax(_pwmMax)
             MinClipped = ClipAtDemandMax(_pwmMin)
             currentPWMline.PointData.Length = 2
-            If MaxClipped OrElse MaxChanged Then
+            If MinClipped OrElse MaxChanged Then
                  currentPWMline.X(0) = 0.0 : currentPWMline.Y(0) = _pwmMin
                  currentPWMline.X(1) = 100.0 : currentPWMline.Y(1) = _pwmMin
-            ElseIf MinChanged AndAlso MinClipped Then
+            ElseIf MinChanged AndAlso MaxClipped Then
                     'make 2 lines
                     currentPWMline.PointData.Length = 4
                     currentPWMline.X(0) = 0.0 : currentPWMline.Y(0) = _pwmMin
                     currentPWMline.X(1) = GetDutyCycleFromDemand(_pwmBackup) : currentPWMline.Y(1) = _pwmMin
-                    currentPWMline.X(2) = GetDutyCycleFromDemand(_pgm.DemandMax) : currentPWMline.Y(2) = _pwmMin
-                    currentPWMline.X(3) = 100.0 : currentPWMline.Y(3) = _pwmMin
-            ElseIf (MinClipped) Then
+                    currentPWMline.X(2) = GetDutyCycleFromDemand(_pgm.DemandMax) : currentPWMline.Y(2) = _pwmMax
+                    currentPWMline.X(3) = 100.0 : currentPWMline.Y(3) = _pwmMax
+            ElseIf (MaxClipped) Then
                 currentPWMline.PointData.Length = 3
                 currentPWMline.X(0) = 0.0 : currentPWMline.Y(0) = _pwmMin
-                currentPWMline.X(1) = GetDutyCycleFromDemand(_pgm.DemandMax) : currentPWMline.Y(1) = _pwmMin
-                currentPWMline.X(2) = 100.0 : currentPWMline.Y(2) = _pwmMin
+                currentPWMline.X(1) = GetDutyCycleFromDemand(_pgm.DemandMax) : currentPWMline.Y(1) = _pwmMax
+                currentPWMline.X(2) = 100.0 : currentPWMline.Y(2) = _pwmMax
             ElseIf (MinChanged) Then
                 currentPWMline.PointData.Length = 3
                 currentPWMline.X(0) = 0.0 : currentPWMline.Y(0) = _pwmMin
                 currentPWMline.X(1) = GetDutyCycleFromDemand(_pwmBackup) : currentPWMline.Y(1) = _pwmMin
-                currentPWMline.X(2) = 100.0 : currentPWMline.Y(2) = _pwmMin
+                currentPWMline.X(2) = 100.0 : currentPWMline.Y(2) = _pwmMax
             Else
                 currentPWMline.PointData.Length = 2
                 currentPWMline.X(0) = 0.0 : currentPWMline.Y(0) = _pwmMin
@@ -1131,17 +1131,17 @@ Public Class AnalyzerDECStar
             MinChanged = ClipAtBackupDemand(MinValue)
             MaxChanged = ClipAtBackupDemand(MaxValue)
         End If
-        MaxClipped = ClipAtDemandMax(MinValue)
+        MaxClipped = ClipAtDemandMax(MaxValue)
         MinClipped = ClipAtDemandMax(MinValue)
-        If MaxClipped OrElse MaxChanged Then
+        If MinClipped OrElse MaxChanged Then
             data.Add(New PointF(0, MinValue))
             data.Add(New PointF(100, MinValue))
-        ElseIf MinChanged AndAlso MinClipped Then
+        ElseIf MinChanged AndAlso MaxClipped Then
             data.Add(New PointF(0, MinValue))
             data.Add(New PointF(GetDutyCycleFromDemand(_pwmBackup), MinValue))
             data.Add(New PointF(GetDutyCycleFromDemand(_pgm.DemandMax), MaxValue))
             data.Add(New PointF(100, MaxValue))
-        ElseIf (MinClipped) Then
+        ElseIf (MaxClipped) Then
 
             data.Add(New PointF(0, MinValue))
             data.Add(New PointF(GetDutyCycleFromDemand(_pgm.DemandMax), MaxValue))
@@ -1569,6 +1569,7 @@ Public Class AnalyzerDECStar
     ''' speed factors then follow the same rules as cool.
     ''' </summary>
     Private Sub CalcTStatHPDemand()
+        _tstatHiHum = False
         _kZones.Add(Multiplier_K_Zone.HeatPump, TStatZoneFactor(UserMemory.Multiplier_K_Zone.HeatPump))
         _adjFactor = GetAdjustFactor(Demand_Adjust_Factor.Y_AdjFactor)
         _tstatFullCapacity = TStatHPDemand * _adjFactor * _kZones(UserMemory.Multiplier_K_Zone.HeatPump)
@@ -2164,7 +2165,7 @@ Public Class AnalyzerDECStar
                         curDemand = CalculateActualStageDemand(lastDemand, curSlewRate, slewTimerPoint.Y, slewTimerPoint.X)
                         If curSlewRate > slewTimerPoint.X Then
                             data.Add(New System.Drawing.PointF(curTimeOffset + slewTimerPoint.X, curDemand)) 'This is the slew next line past
-                            SetWPFAlertPoint(New System.Drawing.PointF(curTimeOffset + slewTimerPoint.X, curDemand)) 'add peak alert point
+                            SetWPFAlertPoint(New System.Drawing.PointF(curTimeOffset + slewTimerPoint.X, slewTimerPoint.Y)) 'add peak alert point
                             lastDemand = curDemand
                         Else
                             data.Add(New System.Drawing.PointF(curTimeOffset + curSlewRate, curDemand)) 'this is the rounding point 
