@@ -279,7 +279,7 @@ Public Class AnalyzerMPT28
         Dim onDelay As Single = -1
 
         ' The delay is parsed from text using the current culture.
-        Single.TryParse(CType(UserMem, UserMemory_MPT_28).RptOnDelay(tap), onDelay)
+        If Not Single.TryParse(CType(UserMem, UserMemory_MPT_28).RptOnDelay(tap), onDelay) Then onDelay = -1
 
         Return onDelay
     End Function
@@ -288,7 +288,7 @@ Public Class AnalyzerMPT28
     Private Function GetOffDelay(ByVal tap As UserMemory.Tap) As Single
         Dim offDelay As Single = -1
 
-        Single.TryParse(CType(UserMem, UserMemory_MPT_28).RptOffDelay(tap), offDelay)
+        If Not Single.TryParse(CType(UserMem, UserMemory_MPT_28).RptOffDelay(tap), offDelay) Then offDelay = -1
 
         Return offDelay
     End Function
