@@ -125,7 +125,8 @@ Public Class AnalyzerMPT35 : Inherits Analyzer
 
         If PowerOn = False Then
             _sbAnalysis.AppendLine("Power is OFF")
-            ' _MotorRunning is not updated while power is off and keeps its previous value.
+            ' Losing power stops the motor.
+            _MotorRunning = False
             Exit Sub
         End If
 
