@@ -294,7 +294,7 @@ Partial Public Class Ctl_Editor
                     Me.LabelEditor1.reportDesignerCtl.ReportEditor1.RefreshCanvas()
                 Else
                     If Me.LabelEditorDist.Label_Info Is Nothing Then
-                        Me.LabelEditorDist.Label_Info = New LabelInfo(False)
+                        Me.LabelEditorDist.Label_Info = New LabelInfo(True)
                     End If
                     Me.LabelEditorDist.Label_Info.ReportDefinition = report
                     Me.LabelEditorDist.LoadLabelDesign()
