@@ -266,9 +266,8 @@ Public Class A_Constants_CCFM2
             ' back out and rewrites both boxes for this constant.
             Me.ConstantA0 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            ' A blank box only shows 0 here. The stored constant keeps its previous value until
-            ' the box is validated again.
-            Me.txtConstantA0.Text = "0"
+            ' A blank box is taken as 0.
+            Me.ConstantA0 = 0
         End If
 
         ' Raised on every path, including blank and rejected entries.
@@ -301,8 +300,7 @@ Public Class A_Constants_CCFM2
             Me.ConstantA1 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
 
         Else
-            ' Shows 0 without changing the stored constant.
-            Me.txtConstantA1.Text = "0"
+            Me.ConstantA1 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -331,7 +329,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA2 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA2.Text = "0"
+            Me.ConstantA2 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -360,7 +358,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA3 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA3.Text = "0"
+            Me.ConstantA3 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -389,7 +387,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA4 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA4.Text = "0"
+            Me.ConstantA4 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -418,7 +416,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA5 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA5.Text = "0"
+            Me.ConstantA5 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -449,7 +447,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA6 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA6.Text = "0"
+            Me.ConstantA6 = 0
         End If
 
         RaiseEvent ValueChanged()
