@@ -103,6 +103,9 @@ Public Class Memory_Editor
                 Do While (GridRowCount > g1.Rows.Count)
                     g1.Rows.Add(New C1.WPF.FlexGrid.Row)
                 Loop
+                Do While (GridRowCount < g1.Rows.Count)
+                    g1.Rows.RemoveAt(g1.Rows.Count - 1)
+                Loop
 
                 'Parse the data from the array and stuff the Grid's cells
                 For RowCount = 0 To GridRowCount - 1
