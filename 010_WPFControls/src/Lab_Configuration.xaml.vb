@@ -138,8 +138,7 @@ Public Class Lab_Configuration
             End If
         Next
 
-        ' The editable column follows the checked radio button. ConfigureEditingMode follows
-        ' CurrentMode.
+        ' The editable column follows CurrentMode, as ValidateEdit parses by it.
         If rbAscii.IsChecked Then
             colAscii.IsReadOnly = False
             colDecimal.IsReadOnly = True
@@ -153,6 +152,7 @@ Public Class Lab_Configuration
             colDecimal.IsReadOnly = True
             colHex.IsReadOnly = False
         End If
+        ConfigureEditingMode()
 
 
 
