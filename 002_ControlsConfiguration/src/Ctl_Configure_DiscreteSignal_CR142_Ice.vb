@@ -976,6 +976,9 @@ Public Class Ctl_Configure_DiscreteSignal_CR142_Ice
             EE.GUIDAutoUpdateAllowed = AutoUpdate
 
         Catch ex As Exception
+            EnableUIUpdates = True
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = AutoUpdate
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
