@@ -1077,6 +1077,9 @@ Partial Public Class Ctl_Configure_DiscreteSignal_142R
 
                m_EE.GUIDAutoUpdateAllowed = savedGUIDAutoUpdateAllowed
            Catch ex As Exception
+               EnableUIUpdates = True
+               ReadingFromEE = False
+               m_EE.GUIDAutoUpdateAllowed = savedGUIDAutoUpdateAllowed
                Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
            End Try
        End Sub
