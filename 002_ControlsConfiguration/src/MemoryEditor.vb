@@ -410,6 +410,7 @@ Public Class MemoryEditor
             End If
             tmpDialog = Nothing
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             Throw New MemoryEditorException("Error Loading Motorola Hex File", ex)
         End Try
     End Sub
@@ -425,6 +426,7 @@ Public Class MemoryEditor
             End If
             tmpDialog = Nothing
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             Throw New MemoryEditorException("Error Saving Motorola Hex File", ex)
         End Try
     End Sub
