@@ -874,6 +874,7 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
 
             End With
         Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             MessageBox.Show("Problems exporting file." & vbNewLine & ex.ToString, "ECM Profile Data File Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -911,6 +912,7 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
                 End While
             End With
         Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             MessageBox.Show("Problems importing file." & vbNewLine & ex.ToString, "ECM DEC Star Profile Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -940,6 +942,7 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
 
             End With
         Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             MessageBox.Show("Problems exporting file." & vbNewLine & ex.ToString, "ECM Profiles Data File Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -976,6 +979,7 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
                 End While
             End With
         Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             MessageBox.Show("Problems importing file." & vbNewLine & ex.ToString, "ECM DEC Star Profiles Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
