@@ -1110,6 +1110,9 @@ Partial Public Class Ctl_Profile_Editor_DEC_Star
         Catch ex As Exception
             ' Any failure is rethrown wrapped, with the original exception kept as the inner
             ' exception.
+            _EnableUIUpdates = True
+            _readingFromEE = False
+            EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
