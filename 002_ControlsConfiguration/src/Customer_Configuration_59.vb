@@ -266,6 +266,8 @@ Public Class Customer_Configuration_59
             'Restore the autoUpdate value
             Me.EE.GUIDAutoUpdateAllowed = autoUpdate
         Catch ex As Exception
+            Me._ReadingFromEE = False
+            Me.EE.GUIDAutoUpdateAllowed = autoUpdate
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
