@@ -245,4 +245,37 @@ Public Class ConfigurationTests
             Next
         End Using
     End Sub
+
+    ''' <summary>An Explorer i20 speed gain typed beyond the Integer range is refused with the range message, and the stored gain stays.</summary>
+    <Fact>
+    Public Sub TheExplorerI20RefusesAGainBeyondItsRange()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.Explorer_i20)
+            f.Show()
+            Find(Of ComboBox)(f, "cboRegulationMode").Text = "Speed"
+            Dim gains = Find(Of Control)(f, "FBckConstants")
+            Dim kp = Find(Of TextBox)(gains, "txtConstantKp")
+            Dim t As Timer = MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
+            TypeInto(kp, "99999999999", Find(Of TextBox)(gains, "txtConstantKi"))
+            t.Stop()
+            Assert.Equal(0.0, DirectCast(f.Model.EE, UserMemoryFENVOVEL).FeedbackConstant(UserMemory.FeedbackConstantLetter.KP))
+        End Using
+    End Sub
+
+    ''' <summary>An Explorer i20 power constant typed and then cleared is written to the program as 0.</summary>
+    <Fact>
+    Public Sub TheExplorerI20WritesAClearedPowerConstantAsZero()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.Explorer_i20)
+            f.Show()
+            Find(Of ComboBox)(f, "cboRegulationMode").Text = "Power"
+            Dim constants = Find(Of Control)(f, "PwrConstants")
+            Dim a1 = Find(Of TextBox)(constants, "txtConstantA1")
+            Dim ee = DirectCast(f.Model.EE, UserMemoryFENVOVEL)
+            TypeInto(a1, "2", Find(Of TextBox)(constants, "txtConstantA2"))
+            Assert.Equal(2.0, ee.DemandConstant_Power(UserMemory.ConstantLetter.A1))
+            TypeInto(a1, "", Find(Of TextBox)(constants, "txtConstantA2"))
+            Assert.Equal(0.0, ee.DemandConstant_Power(UserMemory.ConstantLetter.A1))
+        End Using
+    End Sub
 End Class
