@@ -127,8 +127,9 @@ Public Class Ctl_Configure_PWMSignal_CR142_Ice
         End If
         VarSpeedMin = CDbl(txtLBSpeed.Text)
         VarSpeedMax = CDbl(txtUBSpeed.Text)
-        ' 300 * 1.004 = 301.2, shown as "301" and written back rounded up as "302".
-        Dim mimimumSpeed = 300 * MinSpeedDifferenceMultiplier
+        ' 300 * 1.004 = 301.2, shown as "301" and written back rounded up as "302". The max also
+        ' stays 0.4% above the stored 0% speed, so the speed range cannot turn over.
+        Dim mimimumSpeed = Max(300, SpeedInRPM(PWMDemandLevel1)) * MinSpeedDifferenceMultiplier
         If VarSpeedMax < mimimumSpeed Then
             MsgBox("Speed must be at least " & Strings.Format(mimimumSpeed, SP_FORMAT) & " RPM.", , "Input Error")
             txtUBSpeed.Text = Ceiling(mimimumSpeed).ToString("F0")
