@@ -133,6 +133,27 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub ThePwmPanelShowsANormalImageAfterAnInvertedOneAsNormal()
+        Dim inverted As New UserMemoryXterior("")
+        inverted.PWMDemand(UserMemory.PWMDemandLevel.MinDemand) = 200
+        inverted.PWMDemand(UserMemory.PWMDemandLevel.MaxDemand) = 50
+        Dim normal As New UserMemoryXterior("")
+        normal.PWMDemand(UserMemory.PWMDemandLevel.MinDemand) = 50
+        normal.PWMDemand(UserMemory.PWMDemandLevel.MaxDemand) = 200
+        normal.PWMTurnOffPoint = 38
+        normal.PWMTurnOnPoint = 51
+        Using fresh As New Ctl_Configure_PWMSignal(), panel As New Ctl_Configure_PWMSignal()
+            fresh.EE = normal
+            panel.EE = inverted
+            panel.EE = normal
+            Assert.False(Find(Of CheckBox)(panel, "chkInvertedSignal").Checked)
+            For Each box In {"txtMinDC", "txtOnDC", "txtMinSpeed", "txtMaxSpeed"}
+                Assert.Equal(Find(Of TextBox)(fresh, box).Text, Find(Of TextBox)(panel, box).Text)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheMultiplierPanelWritesTheAuxOutputAndRejectsAnUnknownOne()
         Dim ee As New UserMemory59("")
         ee.OutputState = UserMemory.Output_Mode.Dual_MODE
