@@ -154,6 +154,37 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub TheCR142LorrovexPanelKeepsATypedMaxSpeedAboveTheMin()
+        Dim ee As New UserMemoryCR142Lorrovex("")
+        ee.PWMTurnOffPoint = 51
+        ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeLowerBound) = 75
+        ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeUpperBound) = 200
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_CR142_Lorrovex()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            Assert.Equal("1000", Find(Of TextBox)(panel, "txtLBSpeed").Text)
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtUBSpeed"), "500", Find(Of TextBox)(panel, "txtLBSpeed")))
+            Assert.True(ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeLowerBound) <= ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeUpperBound))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDecStarEvralixPanelKeepsItsRescueDefaultWhenATooLargeOneIsTyped()
+        Dim ee As New UserMemoryDECStarEVRALIX("")
+        ee.RescueMode = True
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_DEC_Star_EVRALIX()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            Dim box = Find(Of TextBox)(panel, "txtDefaultDmd")
+            Dim shown As String = box.Text
+            DeviceJobTests.Answering(Sub() TypeInto(box, "40000", Find(Of TextBox)(panel, "txtMaxDemand")))
+            Assert.Equal(shown, box.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheMultiplierPanelWritesTheAuxOutputAndRejectsAnUnknownOne()
         Dim ee As New UserMemory59("")
         ee.OutputState = UserMemory.Output_Mode.Dual_MODE
