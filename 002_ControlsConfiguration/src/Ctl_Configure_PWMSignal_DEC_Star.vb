@@ -385,9 +385,6 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
             Me.txtMinDC.Text = (100 - Double.Parse(txtMinDC.Text)).ToString(PCT_FORMAT)
             Me.txtOnDC.Text = (100 - Double.Parse(txtOnDC.Text)).ToString(PCT_FORMAT)
             chkMotorOff.Visible = False
-            ' Unchecking raises chkMotorOff_CheckedChanged, which clears MotorOffAtZeroDC in the
-            ' memory object. Motor-off-at-zero only exists for the inverted signal.
-            chkMotorOff.Checked = False
             PictureBox1.Visible = True
             PictureBox2.Visible = True
             PictureBox3.Visible = False
@@ -405,6 +402,9 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
         ' Store only after the text has been mirrored. StoreValues reads the boxes, so storing
         ' first would write the pre-toggle percentages with the new formula.
         StoreValues()
+        ' Unchecking raises chkMotorOff_CheckedChanged, which clears MotorOffAtZeroDC in the
+        ' memory object. Motor-off-at-zero only exists for the inverted signal.
+        If Not Me.chkInvertedSignal.Checked Then chkMotorOff.Checked = False
         UpdateUserInterface()
     End Sub
     'This procedure updates the output chart with the off and on regions.
@@ -646,7 +646,11 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
 
             If m_EE.MotorOffAtZeroDC Then
                 chkMotorOff.Checked = True
+            Else
+                chkMotorOff.Checked = False
             End If
+        Else
+            chkInvertedSignal.Checked = False
         End If
 
         If m_EE.OnDemandInterpolation Then
