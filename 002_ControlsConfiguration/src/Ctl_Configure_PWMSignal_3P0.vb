@@ -228,9 +228,12 @@ Public Class Ctl_Configure_PWMSignal_3P0
             Exit Sub
         End If
 
-        ' The ceiling is EE.DemandMax converted from internal units to the units shown.
-        If _MaxDmd > Me.EE.ConvertDemand(Me.EE.DemandMax, ECM_Objects.UserMemory.UnitsType.Internal, Me.EE.DemandUnits) Then
-            MessageBox.Show("Max demand must be a number <= " & Me.EE.ConvertDemand(Me.EE.DemandMax, ECM_Objects.UserMemory.UnitsType.Internal, Me.EE.DemandUnits).ToString(), "ECM Toolbox - Input Error", _
+        ' The ceiling is EE.DemandMax, or EE.AirflowDemandMax in airflow mode, converted from
+        ' internal units to the units shown.
+        Dim DemandLimit As Double = Me.EE.DemandMax
+        If (Me.Mode = ECM_Objects.UserMemory.RegulationMode.Airflow) Then DemandLimit = Me.EE.AirflowDemandMax
+        If _MaxDmd > Me.EE.ConvertDemand(DemandLimit, ECM_Objects.UserMemory.UnitsType.Internal, Me.EE.DemandUnits) Then
+            MessageBox.Show("Max demand must be a number <= " & Me.EE.ConvertDemand(DemandLimit, ECM_Objects.UserMemory.UnitsType.Internal, Me.EE.DemandUnits).ToString(), "ECM Toolbox - Input Error", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
             _MaxDemandCancelled = True
             e.Cancel = True
