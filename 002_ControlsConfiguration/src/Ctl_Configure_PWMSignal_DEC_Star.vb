@@ -184,9 +184,12 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
 
         If _MaxDemandPreviousValue = demSpeed Then Exit Sub
 
-        ' The upper limit is DemandMax, converted from English to the current display units.
-        If demSpeed > m_EE.ConvertDemand(m_EE.DemandMax, UserMemory.UnitsType.English, m_EE.DemandUnits) Then
-            MessageBox.Show("Max demand must be a number <= " & m_EE.ConvertDemand(m_EE.DemandMax, UserMemory.UnitsType.English, m_EE.DemandUnits).ToString(), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The upper limit is DemandMax, or AirflowDemandMax in airflow mode, converted from
+        ' English to the current display units.
+        Dim DemandLimit As Double = m_EE.DemandMax
+        If m_EE.RegMode = UserMemory.RegulationMode.Airflow Then DemandLimit = m_EE.AirflowDemandMax
+        If demSpeed > m_EE.ConvertDemand(DemandLimit, UserMemory.UnitsType.English, m_EE.DemandUnits) Then
+            MessageBox.Show("Max demand must be a number <= " & m_EE.ConvertDemand(DemandLimit, UserMemory.UnitsType.English, m_EE.DemandUnits).ToString(), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             _MaxDemandCancelled = True
             e.Cancel = True
