@@ -262,6 +262,9 @@ Public Class Ctl_Configure_PWMSignal
         If (Not IsNumeric(txtOnDutyCycle.Text)) Then
             MessageBox.Show("Duty cycle must be a numeric value.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
+        ElseIf Convert.ToDouble(txtOnDutyCycle.Text) > 100 Then
+            MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            e.Cancel = True
         Else
             If Not ValidateDutyCycles() Then
                 If chkInvertedSignal.Checked = True Then
