@@ -420,6 +420,14 @@ Public Class Ctl_Configure_PWMSignal_3P0
             Exit Sub
         End If
 
+        If (_OnDC > 100.0) Then
+            MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", _
+                            MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
         If (chkInvertedSignal.Checked = False) Then
             If (_MinDC >= _OnDC - (_OnDC * 0.004)) Then
                 MessageBox.Show("Min duty cycle must be less than on duty cycle by < 0.4%.", "ECM Toolbox - Input Error", _
