@@ -295,7 +295,11 @@ Partial Public Class Ctl_Configure_PWMSignal_5P0
             If _OnDCPreviousValue <> _OnDCVal Then ' <-- Only validate if the value has changed
                 ' Same rule as in txtMinDC_Validating, so the pair stays ordered whichever box is
                 ' edited.
-                If Not chkInvertedSignal.Checked Then   ' <-- Not inverted design
+                If _OnDCVal > 100 Then
+                    MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    _OnDCCancelled = True
+                    e.Cancel = True
+                ElseIf Not chkInvertedSignal.Checked Then   ' <-- Not inverted design
                     If _MinDCVal >= _OnDCVal - (_OnDCVal * 0.004) Then
                         MessageBox.Show("Min duty cycle must be less than on duty cycle by < 0.4%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         _OnDCCancelled = True
