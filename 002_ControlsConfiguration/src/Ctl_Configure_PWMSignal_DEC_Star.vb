@@ -315,6 +315,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
 
         If _OnDCPreviousValue = OnDC Then Exit Sub
 
+        If OnDC > 100 Then
+            MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
         If Not chkInvertedSignal.Checked Then
             If MinDC >= OnDC - (OnDC * 0.004) Then
                 MessageBox.Show("Min duty cycle must be less than on duty cycle by < 0.4%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
