@@ -421,6 +421,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
             Exit Sub
         End If
 
+        If OnDC > 100.0R Then
+            MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
         If Not chkInvertedSignal.Checked Then
 
             If MinDC >= OnDC - (OnDC * 0.004R) Then
