@@ -271,6 +271,12 @@ Public Class Ctl_Configure_PWMSignal_Endura_Pro
         Dim MinDC As Double = Convert.ToDouble(Me.txtMinDC.Text)
 
         If _OnDCPreviousValue <> OnDC Then
+            If OnDC > 100 Then
+                MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                _OnDCCancelled = True
+                e.Cancel = True
+                Exit Sub
+            End If
             ' Same 0.4% rule as in txtMinDC_Validating, checked from the on side.
             If MinDC >= OnDC - (OnDC * 0.004) Then
                 MessageBox.Show("Min duty cycle must be less than on duty cycle by < 0.4%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
