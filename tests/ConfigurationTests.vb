@@ -185,6 +185,19 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub TheMpt35PanelRefusesAnOnDutyCycleAbove100()
+        Dim ee As New UserMemory_MPT_35("")
+        ee.PWMTurnOnPoint = 51
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_MPT_35()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtOnDC"), "150", Find(Of TextBox)(panel, "txtMaxDemand")))
+            Assert.Equal(51.0, ee.PWMTurnOnPoint)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheMultiplierPanelWritesTheAuxOutputAndRejectsAnUnknownOne()
         Dim ee As New UserMemory59("")
         ee.OutputState = UserMemory.Output_Mode.Dual_MODE
