@@ -576,10 +576,10 @@ Public Class Ctl_Table_5P0
                 demand_KEm = 2
             End If
 
-            ' The multiplier is stored as value × 128 plus 0.5 before conversion. For example, 1.2
-            ' gives 154.1, which is stored as 154. The top of the range, 2, gives 256.5, which
-            ' rounds to 256 and is then pulled down to 255 so it fits in a byte.
-            Dim iDemand_KEm As Short = Convert.ToInt16(demand_KEm * &H80 + 0.5)
+            ' The multiplier is stored as value × 128, rounded to nearest. For example, 1.2
+            ' gives 153.6, which is stored as 154. The top of the range, 2, gives 256, which
+            ' is then pulled down to 255 so it fits in a byte.
+            Dim iDemand_KEm As Short = Convert.ToInt16(demand_KEm * &H80)
             If iDemand_KEm = &H100 Then iDemand_KEm = &HFF
             Me.EE.Demand( _
                 Me.TableRowToTap(row), _
