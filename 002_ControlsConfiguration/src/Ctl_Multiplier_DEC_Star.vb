@@ -800,13 +800,12 @@ Public Class Ctl_Multiplier_DEC_Star
         If (Not (Short.TryParse(Me._hiLimitSpeedTxt.Text, hiLimitSpeed))) Then
             MessageBox.Show("High Limit Speed Multiplier must be a integer value.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
+            Exit Sub
         End If
         If (hiLimitSpeed < Ctl_Multiplier_DEC_Star.MinMultHiLimitSpeed Or hiLimitSpeed > Ctl_Multiplier_DEC_Star.MaxMultHiLimitSpeed) Then
             MessageBox.Show(String.Format("High Limit Speed Multiplier must be a integer between {0} and {1}.", Ctl_Multiplier_DEC_Star.MinMultHiLimitSpeed, Ctl_Multiplier_DEC_Star.MaxMultHiLimitSpeed), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
         End If
-        ' TryParse leaves 0 on failure, so the box is rewritten to "0" when the text cannot be
-        ' parsed.
         Me._hiLimitSpeedTxt.Text = hiLimitSpeed.ToString
     End Sub
 
