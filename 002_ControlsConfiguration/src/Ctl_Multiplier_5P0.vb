@@ -1112,11 +1112,12 @@ Public Class Ctl_Multiplier_5P0
     Private Sub OnHiLimitSpeedValidating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles _hiLimitSpeedTxt.Validating
         ' Check for int
         Dim value As Short
-        ' If parsing fails, value stays 0. The range check below then also fires, and the text is
-        ' rewritten as "0".
+        ' If parsing fails, the handler returns before the range check and the text is left as
+        ' typed.
         If Not Short.TryParse(_hiLimitSpeedTxt.Text, value) Then
             MessageBox.Show("High Limit Speed Multiplier must be a integer value.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
+            Exit Sub
         End If
         ' Check for range
         If value < MinMultHiLimitSpeed Or value > MaxMultHiLimitSpeed Then
