@@ -343,4 +343,15 @@ Public Class ConfigurationTests
             Assert.Equal(0.0, ee.DemandConstant_Power(UserMemory.ConstantLetter.A1))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheCRD3ScreenStoresTheShortStackAt277vAsLowSpeed()
+        Dim ee As New UserMemory3P0("")
+        Using ctl = Screen(ee, UserMemory.ProductTypes.CRD3)
+            Find(Of ComboBox)(ctl, "_voltageCmb").Text = "277v"
+            Find(Of ComboBox)(ctl, "_horsePowerCmb").Text = "3/4 (Up to 1200 RPM - Short Stack)"
+            Assert.Equal(UserMemory.HP.ThreeQuarterShortStack, ee.Horsepower)
+            Assert.Equal(UserMemory.Speed_Range.Low, ee.SpeedRange)
+        End Using
+    End Sub
 End Class
