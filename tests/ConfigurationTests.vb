@@ -354,4 +354,17 @@ Public Class ConfigurationTests
             Assert.Equal(UserMemory.Speed_Range.Low, ee.SpeedRange)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheExplorerI10ScreenLetsCustomPidCoefficientsBeEdited()
+        Dim ee As New UserMemoryXterior("")
+        ee.OutputState = UserMemory.Output_Mode.MotorSpeed
+        ee.FeedbackCoeffP = 40
+        ee.FeedbackCoeffI = 50
+        ee.FeedbackCoeffD = 60
+        Using ctl = Screen(ee, UserMemory.ProductTypes.Explorer_i10)
+            Assert.Equal("Custom", Find(Of ComboBox)(ctl, "_PIDCmb").Text)
+            Assert.False(Find(Of TextBox)(ctl, "_feedbackCoeffPTxt").ReadOnly)
+        End Using
+    End Sub
 End Class
