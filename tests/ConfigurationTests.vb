@@ -367,4 +367,17 @@ Public Class ConfigurationTests
             Assert.False(Find(Of TextBox)(ctl, "_feedbackCoeffPTxt").ReadOnly)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheMultiplierPanelLoadsTheNextImageAfterRejectingOne()
+        Dim bad As New UserMemory59("")
+        bad.OutputState = UserMemory.Output_Mode.Legacy_Blink
+        Dim good As New UserMemory59("")
+        good.OutputState = UserMemory.Output_Mode.Dual_MODE
+        Using panel As New Ctl_Multiplier_59()
+            Assert.Throws(Of CustomerConfigException)(Sub() panel.EE = bad)
+            panel.EE = good
+            Assert.Equal(1, Find(Of ComboBox)(panel, "_auxOutCmb").SelectedIndex)
+        End Using
+    End Sub
 End Class
