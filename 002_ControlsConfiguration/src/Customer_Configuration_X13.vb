@@ -143,8 +143,8 @@ Public Class Customer_Configuration_X13
         ' "Locked" starts as a copy of "Normal" with only the back colour changed.
         tapsgrid.Styles.Add("Locked", tapsgrid.Styles.Item("Normal"))
         CType(tapsgrid.Styles.Item("Locked"), C1.Win.C1FlexGrid.CellStyle).BackColor = Color.LightSteelBlue
-        ' "MyList" is one style shared by every combo cell. SetCellAsCombo changes its ComboList,
-        ' so the list set last applies to all cells carrying this style.
+        ' "MyList" is the base of the combo cell styles. SetCellAsCombo makes one copy of it per
+        ' list, so each cell keeps its own drop-down.
         tapsgrid.Styles.Add("MyList")
         EnableUIUpdates = True
     End Sub
@@ -400,10 +400,9 @@ Public Class Customer_Configuration_X13
                                 tapsgrid(ctr, taps) = "???"
                             Else
                                 SetCellAsCombo(ctr, taps, offdelaylist)
-                                ' InStr is a substring test, so any old text found inside the list
-                                ' is kept, for example "3" within "13". Otherwise the cell resets
-                                ' to "0".
-                                If InStr(offdelaylist, old_offdelay_value) Then
+                                ' The old text is kept only when it is a whole entry of the list.
+                                ' Otherwise the cell resets to "0".
+                                If InStr("|" & offdelaylist & "|", "|" & old_offdelay_value & "|") Then
                                     tapsgrid(ctr, taps) = old_offdelay_value
                                 Else
                                     tapsgrid(ctr, taps) = "0"
@@ -558,8 +557,8 @@ Public Class Customer_Configuration_X13
 
     Private Sub SetCellAsCombo(ByVal row As Integer, ByVal col As Integer, ByVal list As String)
         Dim cs As C1.Win.C1FlexGrid.CellStyle
-        cs = tapsgrid.Styles("MyList")
-        cs.ComboList = list
+        If Not tapsgrid.Styles.Contains("MyList" & list) Then tapsgrid.Styles.Add("MyList" & list, tapsgrid.Styles("MyList")).ComboList = list
+        cs = tapsgrid.Styles("MyList" & list)
         Dim cr As C1.Win.C1FlexGrid.CellRange
         cr = tapsgrid.GetCellRange(row, col)
         cr.Style = cs
