@@ -148,8 +148,8 @@ Public Class Customer_Configuration_Endura
         ' editing is controlled separately through the AllowEditing settings.
         tapsgrid.Styles.Add("Locked", tapsgrid.Styles("Normal")).BackColor = Color.LightSteelBlue
 
-        ' MyList is one shared style object. Every combo cell uses it, so all of them show
-        ' whichever list was assigned last.
+        ' MyList is the base of the combo cell styles. SetCellAsCombo makes one copy of it per
+        ' list, so each cell keeps its own drop-down.
         Dim cs As CellStyle = tapsgrid.Styles.Add("MyList")
 
 
@@ -393,7 +393,7 @@ Public Class Customer_Configuration_Endura
                                 Else
                                     SetCellAsCombo(j, i, ComboList)
                                     'check to set the cell's datavalue from ee
-                                    If InStr(ComboList, thetext) <> 0 Then
+                                    If InStr("|" & ComboList & "|", "|" & thetext & "|") <> 0 Then
                                         tapsgrid(j, i) = thetext
                                     Else
                                         tapsgrid(j, i) = "0"
@@ -527,11 +527,9 @@ Public Class Customer_Configuration_Endura
         End Try
     End Sub
     Private Sub SetCellAsCombo(ByVal row As Integer, ByVal col As Integer, ByVal list As String)
-        ' get a style from the grid and change its ComboList property
-        Dim cs As CellStyle = tapsgrid.Styles("MyList")
-        ' The list is changed on the shared MyList style, not on a per-cell copy. Every cell
-        ' already using MyList switches to this list as well.
-        cs.ComboList = list
+        ' get the style of this list from the grid, made from MyList the first time
+        If Not tapsgrid.Styles.Contains("MyList" & list) Then tapsgrid.Styles.Add("MyList" & list, tapsgrid.Styles("MyList")).ComboList = list
+        Dim cs As CellStyle = tapsgrid.Styles("MyList" & list)
 
         ' assign the style to a cell range
         Dim cr As CellRange = tapsgrid.GetCellRange(row, col)
