@@ -358,10 +358,9 @@ Public Class Customer_Configuration_MPT_28
                             Else
                                 'compatible onDelay
                                 Call SetCellAsCombo(row, col, DropList)
-                                ' InStr does a substring match, so the existing text is kept
-                                ' whenever it appears anywhere inside the list string. Otherwise
-                                ' the cell falls back to "0".
-                                If InStr(DropList, exist) Then
+                                ' The existing text is kept only when it is a whole entry of the
+                                ' list. Otherwise the cell falls back to "0".
+                                If InStr("|" & DropList & "|", "|" & exist & "|") Then
                                     tapsgrid(row, col) = exist
                                 Else
                                     tapsgrid(row, col) = "0"
@@ -380,7 +379,7 @@ Public Class Customer_Configuration_MPT_28
                             Else
                                 'compatible OffDelay
                                 Call SetCellAsCombo(row, col, DropList)
-                                If InStr(DropList, exist) Then
+                                If InStr("|" & DropList & "|", "|" & exist & "|") Then
                                     tapsgrid(row, col) = exist
                                 Else
                                     tapsgrid(row, col) = "0"
@@ -530,15 +529,13 @@ Public Class Customer_Configuration_MPT_28
     End Sub
 
     ''' <summary>
-    ''' MyList is a single named style shared by every combo cell. Setting ComboList here changes
-    ''' the list of every cell already using that style, so the last call in a pass decides the list
-    ''' that all delay cells offer.
+    ''' MyList is the base of the combo cell styles. Each list gets its own copy of it, so every
+    ''' delay cell keeps the list it was given.
     ''' </summary>
     Private Sub SetCellAsCombo(ByVal row As Integer, ByVal col As Integer, ByVal list As String)
-        'creates a style
-        Dim s As C1.Win.C1FlexGrid.CellStyle = tapsgrid.Styles("MyList")
-        'set the style of the given list to contain the provided string contained in list.
-        s.ComboList = list
+        'creates a style for the given list the first time, based on MyList
+        If Not tapsgrid.Styles.Contains("MyList" & list) Then tapsgrid.Styles.Add("MyList" & list, tapsgrid.Styles("MyList")).ComboList = list
+        Dim s As C1.Win.C1FlexGrid.CellStyle = tapsgrid.Styles("MyList" & list)
         'set the cell range
         Dim range As C1.Win.C1FlexGrid.CellRange = tapsgrid.GetCellRange(row, col)
         'set the range with the style
