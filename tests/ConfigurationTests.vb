@@ -52,6 +52,36 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheSpaScreenKeepsTheHorsepowerOfTheImageItLoads()
+        Dim ee As New UserMemorySpa("")
+        ee.Horsepower = UserMemory.HP.HALF_G_B
+        Dim id As Guid = ee.GUID_ee
+        Using ctl = Screen(ee, UserMemory.ProductTypes.SPa)
+            Assert.Equal(UserMemory.HP.HALF_G_B, ee.Horsepower)
+            Assert.Equal(id, ee.GUID_ee)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCR59IceTap2RotationChosenInTheGridIsStored()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.CR59_ICE)
+            f.Show()
+            Find(Of ComboBox)(f, "cboMode").Text = "Discrete Speeds"
+            Find(Of ComboBox)(f, "cboNumTaps").Text = "2"
+            ' The user picks CW in the Rot. Dir. cell of the Tap 2 column and leaves it.
+            Dim grid = Find(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "tapsgrid")
+            Dim view As DataGridView = grid
+            view.CurrentCell = view.Rows(3).Cells(3)
+            view.BeginEdit(True)
+            DirectCast(grid.Editor, ComboBox).SelectedItem = "CW"
+            Find(Of ComboBox)(f, "cboNumTaps").Focus()
+            Application.DoEvents()
+            Assert.Equal(UserMemory.Rotation_Direction.CW, f.Model.EE.Rotation(CType(2, UserMemory.Tap)))
+        End Using
+    End Sub
+
     Friend Shared Function Find(Of T As Control)(owner As Control, name As String) As T
         Return DirectCast(owner.Controls.Find(name, True)(0), T)
     End Function
