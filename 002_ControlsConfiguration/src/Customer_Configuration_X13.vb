@@ -1673,6 +1673,9 @@ Public Class Customer_Configuration_X13
             'End of V8 addition
 
         Catch ex As Exception
+            Me.EnableUIUpdates = True
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
