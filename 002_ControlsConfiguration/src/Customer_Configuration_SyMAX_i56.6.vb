@@ -71,9 +71,9 @@ Partial Public Class Customer_Configuration_SyMAX_i56
 
         Try
 
-            ' These flags are cleared only at the end of the Try. The change handlers test
-            ' EnableUIUpdates, so controls set below do not write back into memory while it is
-            ' being read.
+            ' These flags are cleared at the end of the Try, or in the Catch when loading fails.
+            ' The change handlers test EnableUIUpdates, so controls set below do not write back
+            ' into memory while it is being read.
             EE.GUIDAutoUpdateAllowed = False
             EnableUIUpdates = False
             ReadingFromEE = True
@@ -201,6 +201,9 @@ Partial Public Class Customer_Configuration_SyMAX_i56
             ReadingFromEE = False
             EE.GUIDAutoUpdateAllowed = True
         Catch ex As Exception
+            EnableUIUpdates = True
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
