@@ -8,9 +8,10 @@ Partial Public Class Customer_Configuration_Endura_Pro
 #Region " Form Overrides "
 
     ''' <summary>
-    ''' Fills every control from EE. The three flags set first are restored only at the end of the
-    ''' Try block. Any failure, including the CType to UserMemoryEnduraPro, is rethrown as
-    ''' CustomerConfigException with the original as inner exception.
+    ''' Fills every control from EE. The three flags set first are restored at the end of the Try
+    ''' block, or in the Catch when loading fails. Any failure, including the CType to
+    ''' UserMemoryEnduraPro, is rethrown as CustomerConfigException with the original as inner
+    ''' exception.
     ''' </summary>
     Protected Overrides Sub ReadFromEE()
         Dim i As Integer
@@ -214,6 +215,9 @@ Partial Public Class Customer_Configuration_Endura_Pro
             ReadingFromEE = False
             EE.GUIDAutoUpdateAllowed = True
         Catch ex As Exception
+            EnableUIUpdates = True
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
