@@ -1738,6 +1738,9 @@ Public Class Customer_Configuration_Endura
             ' GUID auto-update is set back to True here, not to the value it had on entry.
             Me.EE.GUIDAutoUpdateAllowed = True
         Catch ex As Exception
+            Me.EnableUIUpdates = True
+            Me.ReadingFromEE = False
+            Me.EE.GUIDAutoUpdateAllowed = True
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
