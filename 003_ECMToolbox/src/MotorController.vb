@@ -266,12 +266,18 @@ Public Class MotorController
 
         ' wait for the thread to exit gracefully (fail safe this at 20 seconds).
         failSafe = CInt(GetTicks() + 20)
-        ' Waits until ThreadMain leaves Running, or until 20 seconds have passed, since
+        ' Waits until ThreadMain has finished, or until 20 seconds have passed, since
         ' GetTicks counts seconds.
-        Do Until tState <> ThreadStateOptions.Running Or GetTicks() > failSafe
+        Do Until Not commThread.IsAlive Or GetTicks() > failSafe
             Threading.Thread.Sleep(tTimerInterval)
             Application.DoEvents()
         Loop
+
+        ' A worker still busy after the wait is ended before the comm manager is released.
+        If commThread.IsAlive Then
+            commThread.Abort()
+            commThread.Join()
+        End If
 
         FinalizeCommManagerAndEffLookup()
 
