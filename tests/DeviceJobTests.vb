@@ -131,6 +131,20 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub TheEnduraControllerRefusesANegativeTorque()
+        MainFormTests.NewApp()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            Answering(Sub() MainFormTests.Run(f, "mnuToolsControlDiscX13_Click", f, EventArgs.Empty))
+            Dim ctl As frmMotorControlDiscX13 = f.MdiChildren.OfType(Of frmMotorControlDiscX13)().Single()
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "-40"
+            Dim shown As List(Of String) = Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty))
+            Assert.StartsWith("The value entered cannot be", shown.Single())
+            Assert.Equal(0.0, m_Device.Speed())
+            Assert.False(Globals.App.MotorIsRunningInX13Controller)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ThePWMControllerRunsTheMotorAtTheDutyCycleSent()
         MainFormTests.NewApp("AllowPWMFunctions_142R", "AllowPWMFunctions_X13")
         Globals.dicCustomerLicense.Clear()
