@@ -197,6 +197,31 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub StoppingOneMyZoneMotorLeavesTheOtherMarkedRunning()
+        m_Device.MotorCount = 2
+        MacroFormTests.InstallProtocols()
+        ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = ECM_Objects.Globals.InitFolder("GroupsAndMacros")
+        MainFormTests.NewApp("AllowEVRALIXSpaFunctions")
+        Using f As frmMain = MainFormTests.NewMainForm()
+            f.Show()
+            MainFormTests.Run(f, "mnuToolsControlEVRALIXSpa_Click", f, EventArgs.Empty)
+            Dim ctl As frmMotorControlSPA = f.MdiChildren.OfType(Of frmMotorControlSPA)().Single()
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtAvailableMotors").Text = "2"
+            MainFormTests.Run(ctl, "btnRefresh_Click", ctl, EventArgs.Empty)
+            Dim motor As ComboBox = ProgramTests.Ctl(Of ComboBox)(ctl, "cboMotorControl")
+            For Each index As Integer In {1, 2}
+                motor.SelectedIndex = index
+                ProgramTests.Ctl(Of ComboBox)(ctl, "cboProfiles").SelectedItem = "Steady Flow"
+            Next
+            motor.SelectedIndex = 1
+            MainFormTests.Run(ctl, "btnStopMotor_Click", ctl, EventArgs.Empty)
+            ' Motor 2 still runs, so the other tools must still find the motor busy.
+            Assert.True(Globals.App.MotorIsRunningInEVRALIXSpaController)
+            MainFormTests.Run(ctl, "btnStopAllMotors_Click", ctl, EventArgs.Empty)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheDevelopmentUnitIsOfferedTheLicensedProducts()
         MainFormTests.NewApp("AllowVirtualDevelopmentFunctions_142R", "AllowVirtualDevelopmentFunctions_X13")
         Globals.dicCustomerLicense.Clear()
