@@ -109,6 +109,42 @@ Public Class MainFormJobTests
     End Sub
 
     <Fact>
+    Public Sub AProgramIsNotRenamedToTheNameOfAnother()
+        Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-rename")
+        If Directory.Exists(dataPath) Then Directory.Delete(dataPath, True)
+        Using f As frmMain = NewShownMainForm(dataPath)
+            Dim fan As ECM_Application = NewFanApp(dataPath)
+            fan.Models(0).PublicationStatus = ECM_Model.PubState.Published
+            Dim pgm2 As ECM_Model = ECM_Objects.Globals.NewModel(UserMemory.ProductTypes.CR59, "")
+            pgm2.MdlName = "Pgm2"
+            pgm2.PublicationStatus = ECM_Model.PubState.Current
+            Call New ECM_ModelFileCompiler().SaveModel(fan, pgm2)
+
+            ' In File ▸ Open's tree, the program's Edit (context menu) renames Pgm2 to Pgm1.
+            Using Answer(Sub(dlg)
+                             Dim tree As TreeView = ProgramTests.Ctl(Of TreeView)(dlg, "tvApps")
+                             tree.SelectedNode = tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(r) r.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "Fan").Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Pgm2")
+                             ' A timer does not tick again while its own step runs, so the edit's dialogs get one of their own.
+                             Using Answer(Sub(edit)
+                                              ProgramTests.Ctl(Of TextBox)(edit, "txtMtrPgmName").Text = "Pgm1"
+                                              ProgramTests.Ctl(Of TextBox)(edit, "txtOEMPrtNbr").Text = "P100"
+                                              ProgramTests.Ctl(Of TextBox)(edit, "txtRPNbr").Text = "R100"
+                                              ProgramTests.Ctl(Of Button)(edit, "cmdOK").PerformClick()
+                                          End Sub,
+                                          Reply(DialogResult.OK))
+                                 MainFormTests.Run(dlg, "cm1MdlEdit_OnClick", dlg, EventArgs.Empty)
+                             End Using
+                             dlg.DialogResult = DialogResult.Cancel
+                         End Sub)
+                MainFormTests.Run(f, "mnuFileAppPgmDelete_Click", f, EventArgs.Empty)
+            End Using
+            Dim saved As New ECM_Application("")
+            saved.Load(fan.Info.FileSpec, "")
+            Assert.Equal({"Pgm1", "Pgm2"}, saved.Models.Select(Function(m) m.MdlName).OrderBy(Function(n) n).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UploadWithUnsavedWorkAsksToSaveAndStopsOnCancel()
         Dim dataPath As String = Path.Combine(Path.GetTempPath(), "MainFormJobs-upload")
         Using f As frmMain = NewShownMainForm(dataPath)
