@@ -102,9 +102,10 @@ Partial Public Class frmAirflowCalc
         ' cleanup is pending.
         Globals.App.MotorIsRunningInAirflowSession = False
 
-        ' If the read timer is running or its handler holds the flag, cleanup is left to the
-        ' timer event so the port is not disconnected in the middle of a read.
-        If ReadMotorTimer.Enabled = False And m_readMotorTimerFlag.InUse = False Then
+        ' If the read handler holds the flag, cleanup is left to the timer event so the port is
+        ' not disconnected in the middle of a read. The timer raises that handler on the form's
+        ' thread, so a pending tick cannot run while the form waits for the stop (as on close).
+        If m_readMotorTimerFlag.InUse = False Then
             ' Then we can clean up
             TimerStopMotor()
         End If
