@@ -273,8 +273,7 @@ Partial Public Class frmAirflowCalc
                     If MotorController.MotorProductType <> ProductTypes.UnknownProductType Then
                         UpdateImage(MotorController.MotorProductType)
                     Else
-                        lblMotorType.Text = String.Empty
-                        PictureBox1.Image = Nothing
+                        UpdateImage(ProductTypes.NoCommModule)
                     End If
                 End If
 
