@@ -78,6 +78,40 @@ Public Class AirflowFormTests
         End Using
     End Sub
 
+    ''' <summary>Version 2 constants typed beyond what the motor holds are refused before they become active (and go to the motor).</summary>
+    <Fact>
+    Public Sub InvalidCalculatedConstantsAreNotMadeActive()
+        Using f As frmMain = NewSession("Blower 14", "AllowCCFM2_DEC_Star")
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            Ctl(Of ComboBox)(af, "cboMotorProductType").SelectedItem = "DEC Star"
+            Ctl(Of ComboBox)(af, "cboAlgoVer").SelectedItem = "2"
+            Ctl(Of TextBox)(af, "txtMaxAirflow").Text = "1200"
+            Ctl(Of Controls_Configuration.A_Constants_CCFM2)(af, "CalcConstants2").ConstantA0 = 10000000000.0
+            Dim asked As New List(Of String)
+            MainFormJobTests.Answer(Sub(d)
+                                        asked.Add(d.Text)
+                                        d.DialogResult = DialogResult.No
+                                    End Sub)
+            Run(af, "cmdCopyToActive_Click", af, EventArgs.Empty)
+            Assert.Equal({"Active Constants Error"}, asked.ToArray())
+            Assert.Equal(1, af.Session.SessionSteps.Count)
+        End Using
+    End Sub
+
+    ''' <summary>A point whose weight cell is left empty is weighted Normal, also below a point weighted High.</summary>
+    <Fact>
+    Public Sub APointWithoutAWeightIsNormal()
+        Using f As frmMain = NewSession("Blower 15")
+            Dim af As frmAirflowCalc = CType(f.ActiveMdiChild, frmAirflowCalc)
+            Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(af, "grdECMData")
+            grid(1, 7) = "1000" : grid(1, 9) = "High"
+            grid(2, 7) = "1100"
+            Run(af, "SaveDataToObjModel")
+            Assert.Equal(ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.High, af.Session.CurrentSessionStep.OriginalPoints(0).Weight)
+            Assert.Equal(ECM_Objects.ZALVOLOR.Airflow.Point.WeightOptions.Normal, af.Session.CurrentSessionStep.OriginalPoints(1).Weight)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheGridShowsATypedPoint()
         Using f As frmMain = NewSession("Blower 10")
