@@ -1812,7 +1812,6 @@ Public Class PerformanceGraph
                     workRect.Width -= CType(measuredSize.Height + 5, Integer)
 
                 Case DrawTextOrientation.RightCenter, DrawTextOrientation.RightBottom, DrawTextOrientation.RightTop
-                    workRect.X += CType(measuredSize.Height + 5, Integer)
                     workRect.Width -= CType(measuredSize.Height + 5, Integer)
             End Select
         End If
