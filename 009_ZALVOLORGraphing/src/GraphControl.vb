@@ -2696,28 +2696,23 @@ Partial Public Class GraphControl
     ''' the caller.
     ''' </summary>
     Private Sub Redraw(Optional eGraphics As Graphics = Nothing)
-        Dim tmpBmp As Bitmap
-        Dim tmpGraphics As Graphics
-        tmpBmp = New Bitmap(Me.m_Canvas.Width, Me.m_Canvas.Height)
-        tmpGraphics = Graphics.FromImage(tmpBmp)
+        Using tmpBmp As New Bitmap(Me.m_Canvas.Width, Me.m_Canvas.Height), tmpGraphics As Graphics = Graphics.FromImage(tmpBmp)
 
-        DrawGraph(tmpGraphics, New Rectangle(0, 0, Me.m_Canvas.Width, Me.m_Canvas.Height))
+            DrawGraph(tmpGraphics, New Rectangle(0, 0, Me.m_Canvas.Width, Me.m_Canvas.Height))
 
-        Dim disposeGraphics As Boolean = False
-        If (eGraphics Is Nothing) Then
-            disposeGraphics = True
-            eGraphics = Me.m_Canvas.CreateGraphics()
-        End If
+            Dim disposeGraphics As Boolean = False
+            If (eGraphics Is Nothing) Then
+                disposeGraphics = True
+                eGraphics = Me.m_Canvas.CreateGraphics()
+            End If
 
-        ' The bitmap is the canvas's full size and is drawn at 0,0 without scaling.
-        eGraphics.DrawImageUnscaled(tmpBmp, 0, 0)
+            ' The bitmap is the canvas's full size and is drawn at 0,0 without scaling.
+            eGraphics.DrawImageUnscaled(tmpBmp, 0, 0)
 
-        tmpBmp.Dispose()
-        tmpGraphics.Dispose()
-
-        If (disposeGraphics) Then
-            eGraphics.Dispose()
-        End If
+            If (disposeGraphics) Then
+                eGraphics.Dispose()
+            End If
+        End Using
     End Sub
 #End Region '==============================================================================================//
 
