@@ -31,4 +31,16 @@ Public Class CFNumericControlTests
             Assert.Equal(30.0, ctl.Value)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AFineSlideGoesOnFromAValueSetAboveTheMinimum()
+        Using ctl As New CFNumericControl()
+            ctl.MaxValue = 150
+            ctl.MinValue = 50
+            ctl.Value = 100
+            Dim fine As System.Windows.Forms.TrackBar = ConfigurationTests.Find(Of System.Windows.Forms.TrackBar)(ctl, "tbFine")
+            fine.Value += 1
+            Assert.Equal(100.5, ctl.Value, 2)
+        End Using
+    End Sub
 End Class
