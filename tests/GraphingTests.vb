@@ -42,4 +42,25 @@ Public Class GraphingTests
             Next
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AMeasureLineInTheTorqueViewBeforeAnyConstantsShowsWhatItSpans()
+        Using frm As New System.Windows.Forms.Form With {.ClientSize = New Size(600, 400)}
+            Dim graph As New AirflowGraph With {.Dock = System.Windows.Forms.DockStyle.Fill}
+            frm.Controls.Add(graph)
+            graph.GraphType = AirflowGraph.GraphTypeOptions.TorqueToSpeed
+            frm.Show()
+            System.Windows.Forms.Application.DoEvents()
+            graph.PointerMode = GraphControl.PointerModeOptions.Measure
+            Dim canvas As BufferedPanel = graph.Controls.OfType(Of BufferedPanel)().First()
+            canvas.Refresh()
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim plot As Rectangle = CType(GetType(GraphControl).GetField("graphRect", flags).GetValue(graph), Rectangle)
+            GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(canvas, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, plot.X + 10, plot.Bottom - 10, 0)})
+            GetType(System.Windows.Forms.Control).GetMethod("OnMouseUp", flags).Invoke(canvas, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, plot.X + plot.Width \ 2, plot.Y + plot.Height \ 2, 0)})
+
+            Assert.Equal(1, graph.MeasureLines.Count)
+            Assert.StartsWith("Torque(%) = ", graph.MeasureLines(0).Text)
+        End Using
+    End Sub
 End Class
