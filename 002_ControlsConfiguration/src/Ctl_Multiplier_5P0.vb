@@ -800,7 +800,7 @@ Public Class Ctl_Multiplier_5P0
         If App IsNot Nothing Then
             'Enables or disables paste button
             If App.Clipboard.IsEmpty Then
-                _pasteConstBtn.Enabled = True
+                _pasteConstBtn.Enabled = False
             Else
                 _pasteConstBtn.Enabled = True
             End If
