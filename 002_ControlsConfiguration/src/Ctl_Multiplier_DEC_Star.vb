@@ -540,7 +540,7 @@ Public Class Ctl_Multiplier_DEC_Star
     Private Sub UpdatePasteFromClipBoardEnabled()
         If Not (Me.App Is Nothing) Then
             If (Me.App.Clipboard.IsEmpty()) Then
-                Me._pasteConstBtn.Enabled = True
+                Me._pasteConstBtn.Enabled = False
             Else
                 Me._pasteConstBtn.Enabled = True
             End If
