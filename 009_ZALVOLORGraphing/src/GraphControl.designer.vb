@@ -9,6 +9,7 @@ Partial Class GraphControl
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             If Not (components Is Nothing) Then components.Dispose()
+            If Not (m_PointHoverTimer Is Nothing) Then m_PointHoverTimer.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub
