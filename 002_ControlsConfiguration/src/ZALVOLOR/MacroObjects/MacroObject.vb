@@ -25,10 +25,7 @@ Namespace Global.ZALVOLOR.MacroObjects
     Private _macroType As MacroTypes
 
     Private _notes As String
-    ''' <summary>
-    ''' This field is a String, so the Date passes through a text conversion on every get and set.
-    ''' </summary>
-    Private _lastEdited As String
+    Private _lastEdited As Date
     Private _editedBy As String
 
     Private WithEvents myCommands As New CommandCollection
