@@ -234,18 +234,18 @@ Partial Public Class frmMacros
 		'Specify bad name list
 		MacroNameNotes.BadNames = AllPropertyNames
 
-		' The macro is added and the dirty flag set only on OK. The list is refilled and the form
+		' The macro is added, the list refilled and the dirty flag set only on OK. The form is
 		' disposed either way.
 		If MacroNameNotes.ShowDialog = Windows.Forms.DialogResult.OK Then
 			'save new macro
 			Globals.DirtyFlagMacros = True
 			Me.Name = DirectCast(MacroNameNotes.GroupOrMacro, Macro).Name
 			Macros.Add(MacroNameNotes.GroupOrMacro)
-		End If
 
-		'refresh macro list
-		FillMacros()
-		Listbox1.SelectedItem = MacroNameNotes.GroupOrMacro
+			'refresh macro list
+			FillMacros()
+			Listbox1.SelectedItem = MacroNameNotes.GroupOrMacro
+		End If
 		MacroNameNotes.Close()
 		MacroNameNotes.Dispose()
 
