@@ -52,4 +52,12 @@ Public Class MacroObjectsTests
             Directory.Delete(dir, True)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheShippedBlowerConstantsFrameCarriesA3AsItsFormulaReads()
+        ' A3 = 0.5: LN(1/A3)/LN(2)/2*4096 is read from left to right, 1 / 2 * 4096 = 2048 = &H0800.
+        Dim v2 = New MacroFileManager With {.ProtocolFilesPath = AppDomain.CurrentDomain.BaseDirectory}.GetMacros(MacroFileManager.MacroTypeOptions.Protocol).Cast(Of Macro)().Single(Function(m) m.Name = "V2")
+        Dim cmd = v2.Commands.Cast(Of Command)().Single(Function(c) c.Name = "SetBlowerConstants")
+        Assert.Equal(New Byte() {8, 0}, cmd.CmdToByteArray().Skip(7).Take(2).ToArray())
+    End Sub
 End Class
