@@ -118,6 +118,40 @@ Public Class MacroFormTests
     End Sub
 
     <Fact>
+    Public Sub ANewProtocolStartedAfterEditingAnotherIsSavedOnItsOwnWithOneCommand()
+        Dim dir As String = Folder()
+        Dim old As New Macro With {.Name = "V8", .MacroType = Macro.MacroTypes.UserDefined}
+        old.Commands.Add(New Command With {.Name = "Ping", .Length = 1})
+        Call New MacroFileManager With {.ProtocolFilesPath = dir}.SaveMacro(old, MacroFileManager.ExtensionOptions.tfpf)
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim p As New frmMacroProtocol With {.MotorProductType = ECM_Objects.UserMemory.ProductTypes.Three_Point_Zero, .MdiParent = f}
+            p.Show()
+            ' As the folder button lists the folder's protocols.
+            ProgramTests.Ctl(Of TextBox)(p, "txtFile").Text = dir
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbProtocols").DataSource = New MacroFileManager With {.ProtocolFilesPath = dir}.GetMacros(MacroFileManager.MacroTypeOptions.Protocol)
+            ProgramTests.Ctl(Of RadioButton)(p, "rbEditProtocol").Checked = True
+            MainFormTests.Run(p, "btnNewProtocol_Click", p, EventArgs.Empty)
+            ProgramTests.Ctl(Of RadioButton)(p, "rbNewProtocol").Checked = True
+            ProgramTests.Ctl(Of TextBox)(p, "txtNewProtocol").Text = "V9"
+            MainFormTests.Run(p, "btnNewProtocol_Click", p, EventArgs.Empty)
+            ProgramTests.Ctl(Of TextBox)(p, "txtCmdName").Text = "SetSpeed"
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbType").Text = "Protocol"
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbMode").Text = "Send"
+            MainFormTests.Run(p, "Button1_Click", p, EventArgs.Empty)
+            Dim b As Control = ProgramTests.Ctl(Of Panel)(p, "pnlBytes").Controls.Cast(Of Control)().Single()
+            ProgramTests.Ctl(Of TextBox)(b, "txtByteName").Text = "B200"
+            ProgramTests.Ctl(Of ComboBox)(b, "cmbByteType").Text = "Constant"
+            ProgramTests.Ctl(Of TextBox)(b, "txtByteValue").Text = "200"
+            ' Saved twice, as a second press of Save Command does.
+            MainFormTests.Run(p, "btnSaveCmd_Click", p, EventArgs.Empty)
+            MainFormTests.Run(p, "btnSaveCmd_Click", p, EventArgs.Empty)
+            Dim saved As List(Of Macro) = New MacroFileManager With {.ProtocolFilesPath = dir}.GetMacros(MacroFileManager.MacroTypeOptions.Protocol).Cast(Of Macro)().ToList()
+            Assert.Equal({"Ping"}, saved.Single(Function(m) m.Name = "V8").Commands.Cast(Of Command)().Select(Function(c) c.Name).ToArray())
+            Assert.Equal({"SetSpeed"}, saved.Single(Function(m) m.Name = "V9").Commands.Cast(Of Command)().Select(Function(c) c.Name).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheMacroListPrintsWithTheMacroName()
         Dim dir As String = Folder()
         SeedFiles(dir)
