@@ -188,6 +188,22 @@ Public Class MacroFormTests
     End Sub
 
     <Fact>
+    Public Sub RenamingAGroupWritesItUnderItsNewName()
+        OnTheSeededMacro(Sub(editor, dir)
+                             ProgramTests.Ctl(Of RadioButton)(editor, "rbGroups").Checked = True
+                             Dim groups As ListBox = ProgramTests.Ctl(Of ListBox)(editor, "Listbox1")
+                             groups.SelectedIndex = groups.Items.Cast(Of Group)().ToList().FindIndex(Function(g) g.Name = "Morning")
+                             MainFormJobTests.Answer(Sub(d)
+                                                         ProgramTests.Ctl(Of TextBox)(d, "txtName").Text = "Evening"
+                                                         MainFormTests.Run(d, "btnOk_Click", d, EventArgs.Empty)
+                                                     End Sub)
+                             MainFormTests.Run(editor, "btnEdit1_Click", editor, EventArgs.Empty)
+                             Assert.Equal(New String() {"Evening.ECM_Group", "Fan Start.ECM_Macro"}, Directory.GetFiles(dir).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+                             Assert.Equal("Fan Start", CType(New MacroFileManager With {.UserFilesPath = dir}.GetGroups()(0).Items(0), GroupMacroName).Name)
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AMacroAGroupUsesIsNotDeleted()
         OnTheSeededMacro(Sub(editor, dir)
                              Dim refusal As String = Nothing
