@@ -325,4 +325,33 @@ Public Class MacroFormTests
             Assert.Equal(500.0, Convert.ToDouble(made.Commands(4).Arguments(0).Value))
         End Using
     End Sub
+    <Fact>
+    Public Sub TheWizardRefusesAOneHorsepowerSheetWhoseCutbackSlopeIsOutOfRange()
+        InstallProtocols()
+        Dim dir As String = Folder()
+        ' As the sheet above, of a 1 HP motor (B26) whose cutback slope (G54) of 10 Oz-ft/RPM is over its 2.24 limit.
+        Dim cells As New Dictionary(Of String, String) From {{"B26", "1"}, {"F31", "5"}, {"D77", "21"}, {"H90", "30"}, {"G54", "10"}}
+        Dim file As String = Path.Combine(dir, "Fan.ICM2")
+        System.IO.File.WriteAllLines(file, Enumerable.Range(1, 98).Select(Function(row) If(row <= 6 OrElse (row >= 32 AndAlso row <= 38), "",
+            String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & " ")))))
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim ok As Action(Of Form) = Sub(d) d.DialogResult = DialogResult.OK
+            Dim refusal As String = Nothing
+            ' Should the wizard go on, its name box is cancelled and its last message answered; the timer stops with the job.
+            Using MainFormJobTests.Answer(ok,
+                                          Sub(d)
+                                              d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                              d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                                          End Sub,
+                                          ok, Sub(d) MainFormTests.Run(d, "cmdOk_Click", d, EventArgs.Empty), ok,
+                                          Sub(d)
+                                              refusal = d.Text
+                                              d.DialogResult = DialogResult.Cancel
+                                          End Sub, ok)
+                MainFormTests.Run(f, "mnuFileGroupGenerate_Click", f, EventArgs.Empty)
+            End Using
+            Assert.Equal("Data Validation Error", refusal)
+            Assert.Empty(ProgramTests.Ctl(Of ListBox)(f.MdiChildren.OfType(Of frmMacros)().Single(), "Listbox1").Items)
+        End Using
+    End Sub
 End Class
