@@ -586,6 +586,13 @@ Partial Public Class Customer_Configuration_Endura_Pro
         _OnDC = Convert.ToDouble(txtOnDC.Text)
         _MinDC = Convert.ToDouble(txtMinDC.Text)
 
+        If _OnDC > 100 Then
+            MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
         If _OnDCPreviousValue <> _OnDC Then
             If (_MinDC >= _OnDC - (_OnDC * 0.004)) Then
                 MessageBox.Show("Min duty cycle must be less than on duty cycle by < 0.4%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
