@@ -86,6 +86,12 @@ Partial Public Class Customer_Configuration_SyMAX_i56
         Else
             Dim OnDutycycle As Double = Convert.ToDouble(txtOnDutyCycle.Text)
             Dim MinDutyCycle As Double = Convert.ToDouble(txtMinDutyCycle.Text)
+            If OnDutycycle > 100 Then
+                MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                _OnDCCancelled = True
+                e.Cancel = True
+                Exit Sub
+            End If
             ' The checks run only when the value differs from the one captured on Enter, so
             ' tabbing through an unchanged box never raises an error.
             If Me._OnDCPreviousValue <> OnDutycycle Then
