@@ -728,6 +728,7 @@ Public Class Ctl_Profile_Editor
                 End If
             End With
         Catch e1 As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems importing file." & vbCrLf & e1.ToString(), "ECM Profile Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Try
     End Sub
@@ -755,6 +756,7 @@ Public Class Ctl_Profile_Editor
                 End If
             End With
         Catch e1 As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems exporting file." & vbCrLf & e1.ToString(), "ECM Profile Data File Export", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Try
     End Sub
