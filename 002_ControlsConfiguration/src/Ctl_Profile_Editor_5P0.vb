@@ -940,6 +940,7 @@ Public Class Ctl_Profile_Editor_5P0
 
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems exporting file." & vbCrLf & ex.ToString, "ECM Profile Data File Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -971,6 +972,7 @@ Public Class Ctl_Profile_Editor_5P0
                 End While
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems importing file." & vbCrLf & ex.ToString, "ECM Profile Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -993,6 +995,7 @@ Public Class Ctl_Profile_Editor_5P0
 
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems exporting file." & vbCrLf & ex.ToString, "ECM Profiles Data File Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -1020,6 +1023,7 @@ Public Class Ctl_Profile_Editor_5P0
                 End While
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems importing file." & vbCrLf & ex.ToString, "ECM Profiles Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
