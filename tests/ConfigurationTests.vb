@@ -52,6 +52,36 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheSpaScreenKeepsTheHorsepowerOfTheImageItLoads()
+        Dim ee As New UserMemorySpa("")
+        ee.Horsepower = UserMemory.HP.HALF_G_B
+        Dim id As Guid = ee.GUID_ee
+        Using ctl = Screen(ee, UserMemory.ProductTypes.SPa)
+            Assert.Equal(UserMemory.HP.HALF_G_B, ee.Horsepower)
+            Assert.Equal(id, ee.GUID_ee)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCR59IceTap2RotationChosenInTheGridIsStored()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.CR59_ICE)
+            f.Show()
+            Find(Of ComboBox)(f, "cboMode").Text = "Discrete Speeds"
+            Find(Of ComboBox)(f, "cboNumTaps").Text = "2"
+            ' The user picks CW in the Rot. Dir. cell of the Tap 2 column and leaves it.
+            Dim grid = Find(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "tapsgrid")
+            Dim view As DataGridView = grid
+            view.CurrentCell = view.Rows(3).Cells(3)
+            view.BeginEdit(True)
+            DirectCast(grid.Editor, ComboBox).SelectedItem = "CW"
+            Find(Of ComboBox)(f, "cboNumTaps").Focus()
+            Application.DoEvents()
+            Assert.Equal(UserMemory.Rotation_Direction.CW, f.Model.EE.Rotation(CType(2, UserMemory.Tap)))
+        End Using
+    End Sub
+
     Friend Shared Function Find(Of T As Control)(owner As Control, name As String) As T
         Return DirectCast(owner.Controls.Find(name, True)(0), T)
     End Function
@@ -129,6 +159,71 @@ Public Class ConfigurationTests
             Assert.Equal(102.0, ee.PWMTurnOnPoint)
             Find(Of ComboBox)(panel, "cboRotDir1").Text = "CCW"
             Assert.Equal(UserMemory.Rotation_Direction.CCW, CType(ee.PWMRotation, UserMemory.Rotation_Direction))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePwmPanelShowsANormalImageAfterAnInvertedOneAsNormal()
+        Dim inverted As New UserMemoryXterior("")
+        inverted.PWMDemand(UserMemory.PWMDemandLevel.MinDemand) = 200
+        inverted.PWMDemand(UserMemory.PWMDemandLevel.MaxDemand) = 50
+        Dim normal As New UserMemoryXterior("")
+        normal.PWMDemand(UserMemory.PWMDemandLevel.MinDemand) = 50
+        normal.PWMDemand(UserMemory.PWMDemandLevel.MaxDemand) = 200
+        normal.PWMTurnOffPoint = 38
+        normal.PWMTurnOnPoint = 51
+        Using fresh As New Ctl_Configure_PWMSignal(), panel As New Ctl_Configure_PWMSignal()
+            fresh.EE = normal
+            panel.EE = inverted
+            panel.EE = normal
+            Assert.False(Find(Of CheckBox)(panel, "chkInvertedSignal").Checked)
+            For Each box In {"txtMinDC", "txtOnDC", "txtMinSpeed", "txtMaxSpeed"}
+                Assert.Equal(Find(Of TextBox)(fresh, box).Text, Find(Of TextBox)(panel, box).Text)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCR142LorrovexPanelKeepsATypedMaxSpeedAboveTheMin()
+        Dim ee As New UserMemoryCR142Lorrovex("")
+        ee.PWMTurnOffPoint = 51
+        ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeLowerBound) = 75
+        ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeUpperBound) = 200
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_CR142_Lorrovex()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            Assert.Equal("1000", Find(Of TextBox)(panel, "txtLBSpeed").Text)
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtUBSpeed"), "500", Find(Of TextBox)(panel, "txtLBSpeed")))
+            Assert.True(ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeLowerBound) <= ee.PWMDemand(UserMemory.PWMDemandLevel.SpeedRangeUpperBound))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDecStarEvralixPanelKeepsItsRescueDefaultWhenATooLargeOneIsTyped()
+        Dim ee As New UserMemoryDECStarEVRALIX("")
+        ee.RescueMode = True
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_DEC_Star_EVRALIX()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            Dim box = Find(Of TextBox)(panel, "txtDefaultDmd")
+            Dim shown As String = box.Text
+            DeviceJobTests.Answering(Sub() TypeInto(box, "40000", Find(Of TextBox)(panel, "txtMaxDemand")))
+            Assert.Equal(shown, box.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMpt35PanelRefusesAnOnDutyCycleAbove100()
+        Dim ee As New UserMemory_MPT_35("")
+        ee.PWMTurnOnPoint = 51
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_MPT_35()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtOnDC"), "150", Find(Of TextBox)(panel, "txtMaxDemand")))
+            Assert.Equal(51.0, ee.PWMTurnOnPoint)
         End Using
     End Sub
 
@@ -243,6 +338,76 @@ Public Class ConfigurationTests
                     If choice(1) <> "" Then Assert.Equal(choice(1), Find(Of ComboBox)(again, "cboSignalType").Text)
                 End Using
             Next
+        End Using
+    End Sub
+
+    ''' <summary>An Explorer i20 speed gain typed beyond the Integer range is refused with the range message, and the stored gain stays.</summary>
+    <Fact>
+    Public Sub TheExplorerI20RefusesAGainBeyondItsRange()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.Explorer_i20)
+            f.Show()
+            Find(Of ComboBox)(f, "cboRegulationMode").Text = "Speed"
+            Dim gains = Find(Of Control)(f, "FBckConstants")
+            Dim kp = Find(Of TextBox)(gains, "txtConstantKp")
+            Dim t As Timer = MainFormJobTests.Answer(Sub(d) d.DialogResult = DialogResult.OK)
+            TypeInto(kp, "99999999999", Find(Of TextBox)(gains, "txtConstantKi"))
+            t.Stop()
+            Assert.Equal(0.0, DirectCast(f.Model.EE, UserMemoryFENVOVEL).FeedbackConstant(UserMemory.FeedbackConstantLetter.KP))
+        End Using
+    End Sub
+
+    ''' <summary>An Explorer i20 power constant typed and then cleared is written to the program as 0.</summary>
+    <Fact>
+    Public Sub TheExplorerI20WritesAClearedPowerConstantAsZero()
+        MainFormTests.NewApp()
+        Using f As New ECM_Toolbox.frmEditor(UserMemory.ProductTypes.Explorer_i20)
+            f.Show()
+            Find(Of ComboBox)(f, "cboRegulationMode").Text = "Power"
+            Dim constants = Find(Of Control)(f, "PwrConstants")
+            Dim a1 = Find(Of TextBox)(constants, "txtConstantA1")
+            Dim ee = DirectCast(f.Model.EE, UserMemoryFENVOVEL)
+            TypeInto(a1, "2", Find(Of TextBox)(constants, "txtConstantA2"))
+            Assert.Equal(2.0, ee.DemandConstant_Power(UserMemory.ConstantLetter.A1))
+            TypeInto(a1, "", Find(Of TextBox)(constants, "txtConstantA2"))
+            Assert.Equal(0.0, ee.DemandConstant_Power(UserMemory.ConstantLetter.A1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCRD3ScreenStoresTheShortStackAt277vAsLowSpeed()
+        Dim ee As New UserMemory3P0("")
+        Using ctl = Screen(ee, UserMemory.ProductTypes.CRD3)
+            Find(Of ComboBox)(ctl, "_voltageCmb").Text = "277v"
+            Find(Of ComboBox)(ctl, "_horsePowerCmb").Text = "3/4 (Up to 1200 RPM - Short Stack)"
+            Assert.Equal(UserMemory.HP.ThreeQuarterShortStack, ee.Horsepower)
+            Assert.Equal(UserMemory.Speed_Range.Low, ee.SpeedRange)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheExplorerI10ScreenLetsCustomPidCoefficientsBeEdited()
+        Dim ee As New UserMemoryXterior("")
+        ee.OutputState = UserMemory.Output_Mode.MotorSpeed
+        ee.FeedbackCoeffP = 40
+        ee.FeedbackCoeffI = 50
+        ee.FeedbackCoeffD = 60
+        Using ctl = Screen(ee, UserMemory.ProductTypes.Explorer_i10)
+            Assert.Equal("Custom", Find(Of ComboBox)(ctl, "_PIDCmb").Text)
+            Assert.False(Find(Of TextBox)(ctl, "_feedbackCoeffPTxt").ReadOnly)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMultiplierPanelLoadsTheNextImageAfterRejectingOne()
+        Dim bad As New UserMemory59("")
+        bad.OutputState = UserMemory.Output_Mode.Legacy_Blink
+        Dim good As New UserMemory59("")
+        good.OutputState = UserMemory.Output_Mode.Dual_MODE
+        Using panel As New Ctl_Multiplier_59()
+            Assert.Throws(Of CustomerConfigException)(Sub() panel.EE = bad)
+            panel.EE = good
+            Assert.Equal(1, Find(Of ComboBox)(panel, "_auxOutCmb").SelectedIndex)
         End Using
     End Sub
 End Class

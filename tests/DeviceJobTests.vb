@@ -131,6 +131,20 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub TheEnduraControllerRefusesANegativeTorque()
+        MainFormTests.NewApp()
+        Using f As frmMain = MainFormTests.NewMainForm()
+            Answering(Sub() MainFormTests.Run(f, "mnuToolsControlDiscX13_Click", f, EventArgs.Empty))
+            Dim ctl As frmMotorControlDiscX13 = f.MdiChildren.OfType(Of frmMotorControlDiscX13)().Single()
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtSignal").Text = "-40"
+            Dim shown As List(Of String) = Answering(Sub() MainFormTests.Run(ctl, "btnSend_Click", ctl, EventArgs.Empty))
+            Assert.StartsWith("The value entered cannot be", shown.Single())
+            Assert.Equal(0.0, m_Device.Speed())
+            Assert.False(Globals.App.MotorIsRunningInX13Controller)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ThePWMControllerRunsTheMotorAtTheDutyCycleSent()
         MainFormTests.NewApp("AllowPWMFunctions_142R", "AllowPWMFunctions_X13")
         Globals.dicCustomerLicense.Clear()
@@ -178,6 +192,31 @@ Public Class DeviceJobTests
             ' The polls of motor 1 reach its graph (the speed is rolled up from the motor's half-speed reading).
             Assert.True(graph.GraphLineSpeed.Value > 0)
             Assert.Equal(CSng(m_Device.TorquePercent()), graph.GraphLineTorque.Value)
+            MainFormTests.Run(ctl, "btnStopAllMotors_Click", ctl, EventArgs.Empty)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StoppingOneMyZoneMotorLeavesTheOtherMarkedRunning()
+        m_Device.MotorCount = 2
+        MacroFormTests.InstallProtocols()
+        ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = ECM_Objects.Globals.InitFolder("GroupsAndMacros")
+        MainFormTests.NewApp("AllowEVRALIXSpaFunctions")
+        Using f As frmMain = MainFormTests.NewMainForm()
+            f.Show()
+            MainFormTests.Run(f, "mnuToolsControlEVRALIXSpa_Click", f, EventArgs.Empty)
+            Dim ctl As frmMotorControlSPA = f.MdiChildren.OfType(Of frmMotorControlSPA)().Single()
+            ProgramTests.Ctl(Of TextBox)(ctl, "txtAvailableMotors").Text = "2"
+            MainFormTests.Run(ctl, "btnRefresh_Click", ctl, EventArgs.Empty)
+            Dim motor As ComboBox = ProgramTests.Ctl(Of ComboBox)(ctl, "cboMotorControl")
+            For Each index As Integer In {1, 2}
+                motor.SelectedIndex = index
+                ProgramTests.Ctl(Of ComboBox)(ctl, "cboProfiles").SelectedItem = "Steady Flow"
+            Next
+            motor.SelectedIndex = 1
+            MainFormTests.Run(ctl, "btnStopMotor_Click", ctl, EventArgs.Empty)
+            ' Motor 2 still runs, so the other tools must still find the motor busy.
+            Assert.True(Globals.App.MotorIsRunningInEVRALIXSpaController)
             MainFormTests.Run(ctl, "btnStopAllMotors_Click", ctl, EventArgs.Empty)
         End Using
     End Sub

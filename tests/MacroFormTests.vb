@@ -118,6 +118,40 @@ Public Class MacroFormTests
     End Sub
 
     <Fact>
+    Public Sub ANewProtocolStartedAfterEditingAnotherIsSavedOnItsOwnWithOneCommand()
+        Dim dir As String = Folder()
+        Dim old As New Macro With {.Name = "V8", .MacroType = Macro.MacroTypes.UserDefined}
+        old.Commands.Add(New Command With {.Name = "Ping", .Length = 1})
+        Call New MacroFileManager With {.ProtocolFilesPath = dir}.SaveMacro(old, MacroFileManager.ExtensionOptions.tfpf)
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim p As New frmMacroProtocol With {.MotorProductType = ECM_Objects.UserMemory.ProductTypes.Three_Point_Zero, .MdiParent = f}
+            p.Show()
+            ' As the folder button lists the folder's protocols.
+            ProgramTests.Ctl(Of TextBox)(p, "txtFile").Text = dir
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbProtocols").DataSource = New MacroFileManager With {.ProtocolFilesPath = dir}.GetMacros(MacroFileManager.MacroTypeOptions.Protocol)
+            ProgramTests.Ctl(Of RadioButton)(p, "rbEditProtocol").Checked = True
+            MainFormTests.Run(p, "btnNewProtocol_Click", p, EventArgs.Empty)
+            ProgramTests.Ctl(Of RadioButton)(p, "rbNewProtocol").Checked = True
+            ProgramTests.Ctl(Of TextBox)(p, "txtNewProtocol").Text = "V9"
+            MainFormTests.Run(p, "btnNewProtocol_Click", p, EventArgs.Empty)
+            ProgramTests.Ctl(Of TextBox)(p, "txtCmdName").Text = "SetSpeed"
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbType").Text = "Protocol"
+            ProgramTests.Ctl(Of ComboBox)(p, "cmbMode").Text = "Send"
+            MainFormTests.Run(p, "Button1_Click", p, EventArgs.Empty)
+            Dim b As Control = ProgramTests.Ctl(Of Panel)(p, "pnlBytes").Controls.Cast(Of Control)().Single()
+            ProgramTests.Ctl(Of TextBox)(b, "txtByteName").Text = "B200"
+            ProgramTests.Ctl(Of ComboBox)(b, "cmbByteType").Text = "Constant"
+            ProgramTests.Ctl(Of TextBox)(b, "txtByteValue").Text = "200"
+            ' Saved twice, as a second press of Save Command does.
+            MainFormTests.Run(p, "btnSaveCmd_Click", p, EventArgs.Empty)
+            MainFormTests.Run(p, "btnSaveCmd_Click", p, EventArgs.Empty)
+            Dim saved As List(Of Macro) = New MacroFileManager With {.ProtocolFilesPath = dir}.GetMacros(MacroFileManager.MacroTypeOptions.Protocol).Cast(Of Macro)().ToList()
+            Assert.Equal({"Ping"}, saved.Single(Function(m) m.Name = "V8").Commands.Cast(Of Command)().Select(Function(c) c.Name).ToArray())
+            Assert.Equal({"SetSpeed"}, saved.Single(Function(m) m.Name = "V9").Commands.Cast(Of Command)().Select(Function(c) c.Name).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheMacroListPrintsWithTheMacroName()
         Dim dir As String = Folder()
         SeedFiles(dir)
@@ -150,6 +184,22 @@ Public Class MacroFormTests
                              MainFormTests.Run(editor, "btnEdit1_Click", editor, EventArgs.Empty)
                              Assert.Equal(New String() {"Fan Go.ECM_Macro", "Morning.ECM_Group"}, Directory.GetFiles(dir).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
                              Assert.Equal("Fan Go", CType(New MacroFileManager With {.UserFilesPath = dir}.GetGroups()(0).Items(0), GroupMacroName).Name)
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RenamingAGroupWritesItUnderItsNewName()
+        OnTheSeededMacro(Sub(editor, dir)
+                             ProgramTests.Ctl(Of RadioButton)(editor, "rbGroups").Checked = True
+                             Dim groups As ListBox = ProgramTests.Ctl(Of ListBox)(editor, "Listbox1")
+                             groups.SelectedIndex = groups.Items.Cast(Of Group)().ToList().FindIndex(Function(g) g.Name = "Morning")
+                             MainFormJobTests.Answer(Sub(d)
+                                                         ProgramTests.Ctl(Of TextBox)(d, "txtName").Text = "Evening"
+                                                         MainFormTests.Run(d, "btnOk_Click", d, EventArgs.Empty)
+                                                     End Sub)
+                             MainFormTests.Run(editor, "btnEdit1_Click", editor, EventArgs.Empty)
+                             Assert.Equal(New String() {"Evening.ECM_Group", "Fan Start.ECM_Macro"}, Directory.GetFiles(dir).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+                             Assert.Equal("Fan Start", CType(New MacroFileManager With {.UserFilesPath = dir}.GetGroups()(0).Items(0), GroupMacroName).Name)
                          End Sub)
     End Sub
 
@@ -273,6 +323,35 @@ Public Class MacroFormTests
             Assert.Equal({"SetDirection", "SetCutbackSpeed", "SetCutbackSlope", "SetSlewRate", "SetTorque", "Start", "mdelay", "Stop"}, made.Commands.Cast(Of Command)().Select(Function(c) c.Name).ToArray())
             ' 21 of the ½ HP motor's full 42 Oz-ft: 50 % in tenths of a percent, as the device takes SetTorque.
             Assert.Equal(500.0, Convert.ToDouble(made.Commands(4).Arguments(0).Value))
+        End Using
+    End Sub
+    <Fact>
+    Public Sub TheWizardRefusesAOneHorsepowerSheetWhoseCutbackSlopeIsOutOfRange()
+        InstallProtocols()
+        Dim dir As String = Folder()
+        ' As the sheet above, of a 1 HP motor (B26) whose cutback slope (G54) of 10 Oz-ft/RPM is over its 2.24 limit.
+        Dim cells As New Dictionary(Of String, String) From {{"B26", "1"}, {"F31", "5"}, {"D77", "21"}, {"H90", "30"}, {"G54", "10"}}
+        Dim file As String = Path.Combine(dir, "Fan.ICM2")
+        System.IO.File.WriteAllLines(file, Enumerable.Range(1, 98).Select(Function(row) If(row <= 6 OrElse (row >= 32 AndAlso row <= 38), "",
+            String.Concat("ABCDEFGH".Select(Function(col) If(cells.ContainsKey(col & row), cells(col & row), "0") & " ")))))
+        Using f As frmMain = MainWithMacroFolder(dir)
+            Dim ok As Action(Of Form) = Sub(d) d.DialogResult = DialogResult.OK
+            Dim refusal As String = Nothing
+            ' Should the wizard go on, its name box is cancelled and its last message answered; the timer stops with the job.
+            Using MainFormJobTests.Answer(ok,
+                                          Sub(d)
+                                              d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                              d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                                          End Sub,
+                                          ok, Sub(d) MainFormTests.Run(d, "cmdOk_Click", d, EventArgs.Empty), ok,
+                                          Sub(d)
+                                              refusal = d.Text
+                                              d.DialogResult = DialogResult.Cancel
+                                          End Sub, ok)
+                MainFormTests.Run(f, "mnuFileGroupGenerate_Click", f, EventArgs.Empty)
+            End Using
+            Assert.Equal("Data Validation Error", refusal)
+            Assert.Empty(ProgramTests.Ctl(Of ListBox)(f.MdiChildren.OfType(Of frmMacros)().Single(), "Listbox1").Items)
         End Using
     End Sub
 End Class

@@ -255,7 +255,7 @@ Public Class A_Constants_CCFM2
             ' This runs even after the not-numeric branch. By then the text is "0", so the check
             ' passes.
             If CType(Me.txtConstantA0.Text, Double) < DEC_MIN Or CType(Me.txtConstantA0.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA0.Text = "0"
                 e.Cancel = True
             End If
@@ -266,9 +266,8 @@ Public Class A_Constants_CCFM2
             ' back out and rewrites both boxes for this constant.
             Me.ConstantA0 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            ' A blank box only shows 0 here. The stored constant keeps its previous value until
-            ' the box is validated again.
-            Me.txtConstantA0.Text = "0"
+            ' A blank box is taken as 0.
+            Me.ConstantA0 = 0
         End If
 
         ' Raised on every path, including blank and rejected entries.
@@ -291,7 +290,7 @@ Public Class A_Constants_CCFM2
             End If
             ' Same checks as A0: a rejected entry is reset to "0", and that "0" is then committed.
             If CType(Me.txtConstantA1.Text, Double) < DEC_MIN Or CType(Me.txtConstantA1.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA1.Text = "0"
                 e.Cancel = True
             End If
@@ -301,8 +300,7 @@ Public Class A_Constants_CCFM2
             Me.ConstantA1 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
 
         Else
-            ' Shows 0 without changing the stored constant.
-            Me.txtConstantA1.Text = "0"
+            Me.ConstantA1 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -323,7 +321,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA2.Text, Double) < DEC_MIN Or CType(Me.txtConstantA2.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA2.Text = "0"
                 e.Cancel = True
             End If
@@ -331,7 +329,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA2 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA2.Text = "0"
+            Me.ConstantA2 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -352,7 +350,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA3.Text, Double) < DEC_MIN Or CType(Me.txtConstantA3.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA3.Text = "0"
                 e.Cancel = True
             End If
@@ -360,7 +358,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA3 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA3.Text = "0"
+            Me.ConstantA3 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -381,7 +379,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA4.Text, Double) < DEC_MIN Or CType(Me.txtConstantA4.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA4.Text = "0"
                 e.Cancel = True
             End If
@@ -389,7 +387,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA4 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA4.Text = "0"
+            Me.ConstantA4 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -410,7 +408,7 @@ Public Class A_Constants_CCFM2
                 e.Cancel = True
             End If
             If CType(Me.txtConstantA5.Text, Double) < DEC_MIN Or CType(Me.txtConstantA5.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA5.Text = "0"
                 e.Cancel = True
             End If
@@ -418,7 +416,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA5 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA5.Text = "0"
+            Me.ConstantA5 = 0
         End If
 
         RaiseEvent ValueChanged()
@@ -440,7 +438,7 @@ Public Class A_Constants_CCFM2
             End If
 
             If CType(Me.txtConstantA6.Text, Double) < DEC_MIN Or CType(Me.txtConstantA6.Text, Double) > DEC_MAX Then
-                MsgBox("This value cannot be less than " & DEC_MIN.ToString("{0}") & " or greater than " & DEC_MAX.ToString("{0}") & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
+                MsgBox("This value cannot be less than " & DEC_MIN.ToString() & " or greater than " & DEC_MAX.ToString() & vbLf & "Please correct the entry.", MsgBoxStyle.OkOnly, "Error: value is not a number.")
                 Me.txtConstantA6.Text = "0"
                 e.Cancel = True
             End If
@@ -449,7 +447,7 @@ Public Class A_Constants_CCFM2
             ' Same conversion as A0: pattern to half, then times 2^15.
             Me.ConstantA6 = CDbl(Half.ToHalf(oldVal)) * SCALE_FACTOR
         Else
-            Me.txtConstantA6.Text = "0"
+            Me.ConstantA6 = 0
         End If
 
         RaiseEvent ValueChanged()

@@ -184,9 +184,12 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
 
         If _MaxDemandPreviousValue = demSpeed Then Exit Sub
 
-        ' The upper limit is DemandMax, converted from English to the current display units.
-        If demSpeed > m_EE.ConvertDemand(m_EE.DemandMax, UserMemory.UnitsType.English, m_EE.DemandUnits) Then
-            MessageBox.Show("Max demand must be a number <= " & m_EE.ConvertDemand(m_EE.DemandMax, UserMemory.UnitsType.English, m_EE.DemandUnits).ToString(), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The upper limit is DemandMax, or AirflowDemandMax in airflow mode, converted from
+        ' English to the current display units.
+        Dim DemandLimit As Double = m_EE.DemandMax
+        If m_EE.RegMode = UserMemory.RegulationMode.Airflow Then DemandLimit = m_EE.AirflowDemandMax
+        If demSpeed > m_EE.ConvertDemand(DemandLimit, UserMemory.UnitsType.English, m_EE.DemandUnits) Then
+            MessageBox.Show("Max demand must be a number <= " & m_EE.ConvertDemand(DemandLimit, UserMemory.UnitsType.English, m_EE.DemandUnits).ToString(), "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             _MaxDemandCancelled = True
             e.Cancel = True
@@ -312,6 +315,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
 
         If _OnDCPreviousValue = OnDC Then Exit Sub
 
+        If OnDC > 100 Then
+            MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
         If Not chkInvertedSignal.Checked Then
             If MinDC >= OnDC - (OnDC * 0.004) Then
                 MessageBox.Show("Min duty cycle must be less than on duty cycle by < 0.4%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -385,9 +395,6 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
             Me.txtMinDC.Text = (100 - Double.Parse(txtMinDC.Text)).ToString(PCT_FORMAT)
             Me.txtOnDC.Text = (100 - Double.Parse(txtOnDC.Text)).ToString(PCT_FORMAT)
             chkMotorOff.Visible = False
-            ' Unchecking raises chkMotorOff_CheckedChanged, which clears MotorOffAtZeroDC in the
-            ' memory object. Motor-off-at-zero only exists for the inverted signal.
-            chkMotorOff.Checked = False
             PictureBox1.Visible = True
             PictureBox2.Visible = True
             PictureBox3.Visible = False
@@ -405,6 +412,9 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
         ' Store only after the text has been mirrored. StoreValues reads the boxes, so storing
         ' first would write the pre-toggle percentages with the new formula.
         StoreValues()
+        ' Unchecking raises chkMotorOff_CheckedChanged, which clears MotorOffAtZeroDC in the
+        ' memory object. Motor-off-at-zero only exists for the inverted signal.
+        If Not Me.chkInvertedSignal.Checked Then chkMotorOff.Checked = False
         UpdateUserInterface()
     End Sub
     'This procedure updates the output chart with the off and on regions.
@@ -646,7 +656,11 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
 
             If m_EE.MotorOffAtZeroDC Then
                 chkMotorOff.Checked = True
+            Else
+                chkMotorOff.Checked = False
             End If
+        Else
+            chkInvertedSignal.Checked = False
         End If
 
         If m_EE.OnDemandInterpolation Then

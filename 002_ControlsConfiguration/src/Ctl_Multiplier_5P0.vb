@@ -800,7 +800,7 @@ Public Class Ctl_Multiplier_5P0
         If App IsNot Nothing Then
             'Enables or disables paste button
             If App.Clipboard.IsEmpty Then
-                _pasteConstBtn.Enabled = True
+                _pasteConstBtn.Enabled = False
             Else
                 _pasteConstBtn.Enabled = True
             End If
@@ -878,11 +878,12 @@ Public Class Ctl_Multiplier_5P0
         ' Prevents a nested read. While this flag is True, the zone and 2.3 emulation handlers
         ' skip writing the values this read is loading back into EE.
         If _readingFromEE Then Exit Sub
+        Dim EEGUIDState As Boolean
         Try
 
             ' Disable GUID auto update
             ' Store original state
-            Dim EEGUIDState As Boolean = EE.GUIDAutoUpdateAllowed()
+            EEGUIDState = EE.GUIDAutoUpdateAllowed()
             ' Disable auto updating
             EE.GUIDAutoUpdateAllowed = False
             ' Stop calling and updating UI
@@ -915,6 +916,12 @@ Public Class Ctl_Multiplier_5P0
             EE.GUIDAutoUpdateAllowed = EEGUIDState
 
         Catch ex As Exception
+            ' _readingFromEE is only set after the original GUID state has been saved.
+            If _readingFromEE Then
+                EE.GUIDAutoUpdateAllowed = EEGUIDState
+            End If
+            _EnableUIUpdates = True
+            _readingFromEE = False
             ' Any failure in the read steps reaches the caller as a CustomerConfigException, with
             ' the original exception kept as the inner exception.
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
@@ -1105,11 +1112,12 @@ Public Class Ctl_Multiplier_5P0
     Private Sub OnHiLimitSpeedValidating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles _hiLimitSpeedTxt.Validating
         ' Check for int
         Dim value As Short
-        ' If parsing fails, value stays 0. The range check below then also fires, and the text is
-        ' rewritten as "0".
+        ' If parsing fails, the handler returns before the range check and the text is left as
+        ' typed.
         If Not Short.TryParse(_hiLimitSpeedTxt.Text, value) Then
             MessageBox.Show("High Limit Speed Multiplier must be a integer value.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
+            Exit Sub
         End If
         ' Check for range
         If value < MinMultHiLimitSpeed Or value > MaxMultHiLimitSpeed Then
@@ -1233,6 +1241,8 @@ Public Class Ctl_Multiplier_5P0
             _auxOutBlinkTxt.Text = EE.ConvertDemand(EE.MultAuxOutBlink, UnitsType.NativeUnits, EE.DemandUnits).ToString("F1")
             valueChanged = False
             UpdateUserInterface(EE.OpMode)
+        Else
+            valueValidated = False
         End If
     End Sub
 

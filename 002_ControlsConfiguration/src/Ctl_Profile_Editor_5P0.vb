@@ -250,16 +250,18 @@ Public Class Ctl_Profile_Editor_5P0
         End If
 
         ' Update Chart and Table
-        UpdateProfilesChart()
-        UpdateProfilesTable()
+        Try
+            UpdateProfilesChart()
+            UpdateProfilesTable()
+        Finally
+            ' Enable Updates
+            _EnableUIUpdates = True
 
-        ' Enable Updates
-        _EnableUIUpdates = True
-
-        'Restore AutoUpdateAllowed Property
-        If EE IsNot Nothing Then
-            EE.GUIDAutoUpdateAllowed = tmpAUA
-        End If
+            'Restore AutoUpdateAllowed Property
+            If EE IsNot Nothing Then
+                EE.GUIDAutoUpdateAllowed = tmpAUA
+            End If
+        End Try
     End Sub
 
     ' Configure
@@ -730,7 +732,11 @@ Public Class Ctl_Profile_Editor_5P0
         Dim tmpY As Single = 0.0F
 
         ' Clear Alerts
-        profileChart.ChartGroups.Group0.ChartData.SeriesList(CInt(SeriesG0.Alerts)).PointData.Clear()
+        With profileChart.ChartGroups.Group0.ChartData.SeriesList(CInt(SeriesG0.Alerts))
+            .PointData.Clear()
+            .Display = SeriesDisplayEnum.Exclude
+            .LegendEntry = False
+        End With
 
         Dim labelPointIndex As Integer
 
@@ -934,6 +940,7 @@ Public Class Ctl_Profile_Editor_5P0
 
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems exporting file." & vbCrLf & ex.ToString, "ECM Profile Data File Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -965,6 +972,7 @@ Public Class Ctl_Profile_Editor_5P0
                 End While
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems importing file." & vbCrLf & ex.ToString, "ECM Profile Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -987,6 +995,7 @@ Public Class Ctl_Profile_Editor_5P0
 
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems exporting file." & vbCrLf & ex.ToString, "ECM Profiles Data File Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -1014,6 +1023,7 @@ Public Class Ctl_Profile_Editor_5P0
                 End While
             End With
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("Problems importing file." & vbCrLf & ex.ToString, "ECM Profiles Data File Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

@@ -148,8 +148,8 @@ Public Class Customer_Configuration_Endura
         ' editing is controlled separately through the AllowEditing settings.
         tapsgrid.Styles.Add("Locked", tapsgrid.Styles("Normal")).BackColor = Color.LightSteelBlue
 
-        ' MyList is one shared style object. Every combo cell uses it, so all of them show
-        ' whichever list was assigned last.
+        ' MyList is the base of the combo cell styles. SetCellAsCombo makes one copy of it per
+        ' list, so each cell keeps its own drop-down.
         Dim cs As CellStyle = tapsgrid.Styles.Add("MyList")
 
 
@@ -170,25 +170,28 @@ Public Class Customer_Configuration_Endura
                 Me.EE.GUIDAutoUpdateAllowed = False
             End If
 
-            ' The low speed combo is reloaded from EE on every refresh. Its handler writes the
-            ' same flag back, and the refresh it starts is a no-op under the guard.
-            If CType(CType(Me.EE, UserMemoryEndura), UserMemoryX13).LowSpeedLimitFlag Then
-                cboLowSpdLim.Text = "400 RPM"
-            Else
-                cboLowSpdLim.Text = "600 RPM"
-            End If
+            Try
+                ' The low speed combo is reloaded from EE on every refresh. Its handler writes the
+                ' same flag back, and the refresh it starts is a no-op under the guard.
+                If CType(CType(Me.EE, UserMemoryEndura), UserMemoryX13).LowSpeedLimitFlag Then
+                    cboLowSpdLim.Text = "400 RPM"
+                Else
+                    cboLowSpdLim.Text = "600 RPM"
+                End If
 
-            Select Case cboMode.Text
-                Case "Discrete Speeds"
-                    Me.UpdateUIForDiscreteSpeedMode()
-                Case Else
-                    Me.UpdateUIForVariableSpeedMode()
-            End Select
+                Select Case cboMode.Text
+                    Case "Discrete Speeds"
+                        Me.UpdateUIForDiscreteSpeedMode()
+                    Case Else
+                        Me.UpdateUIForVariableSpeedMode()
+                End Select
 
-            EnableUIUpdates = True
-            If EE Is Nothing = False Then
-                Me.EE.GUIDAutoUpdateAllowed = GUIDFlag
-            End If
+            Finally
+                EnableUIUpdates = True
+                If EE Is Nothing = False Then
+                    Me.EE.GUIDAutoUpdateAllowed = GUIDFlag
+                End If
+            End Try
         End If
 
     End Sub
@@ -390,7 +393,7 @@ Public Class Customer_Configuration_Endura
                                 Else
                                     SetCellAsCombo(j, i, ComboList)
                                     'check to set the cell's datavalue from ee
-                                    If InStr(ComboList, thetext) <> 0 Then
+                                    If InStr("|" & ComboList & "|", "|" & thetext & "|") <> 0 Then
                                         tapsgrid(j, i) = thetext
                                     Else
                                         tapsgrid(j, i) = "0"
@@ -524,11 +527,9 @@ Public Class Customer_Configuration_Endura
         End Try
     End Sub
     Private Sub SetCellAsCombo(ByVal row As Integer, ByVal col As Integer, ByVal list As String)
-        ' get a style from the grid and change its ComboList property
-        Dim cs As CellStyle = tapsgrid.Styles("MyList")
-        ' The list is changed on the shared MyList style, not on a per-cell copy. Every cell
-        ' already using MyList switches to this list as well.
-        cs.ComboList = list
+        ' get the style of this list from the grid, made from MyList the first time
+        If Not tapsgrid.Styles.Contains("MyList" & list) Then tapsgrid.Styles.Add("MyList" & list, tapsgrid.Styles("MyList")).ComboList = list
+        Dim cs As CellStyle = tapsgrid.Styles("MyList" & list)
 
         ' assign the style to a cell range
         Dim cr As CellRange = tapsgrid.GetCellRange(row, col)
@@ -713,7 +714,7 @@ Public Class Customer_Configuration_Endura
 
         'Attempt to validate the Voltage Vs Horsepower combination
         Dim objPrevHp As UserMemory.HP
-        If (cboPgmVolts.Text = "460v") AndAlso (cboHP.Text = "1/3") Then
+        If (cboPgmVolts.Text = "460v") AndAlso cboHP.Text.StartsWith("1/3 ") Then
             System.Windows.Forms.MessageBox.Show("The current program has a Horse Power value (1/3) which is not valid for the chosen Voltage (460v)." + vbNewLine +
                                                  "Please select a valid HP value first, and then change the voltage.", "ECM Toolbox - Invalid HP and Voltage combination", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             cboPgmVolts.Text = EE.ProgramExpectedVoltage
@@ -1270,7 +1271,7 @@ Public Class Customer_Configuration_Endura
                 If EE.TapActive(CType(i, UserMemory.Tap), numtaps) = UserMemory.TapState.Configurable Then
                     If IsNumeric(tapsgrid(GridRows.Torque, i)) Then
 
-                        Dim tq As Single = CSng(tapsgrid(GridRows.PctFullOutput, i))
+                        Dim tq As Single = If(IsNumeric(tapsgrid(GridRows.PctFullOutput, i)), CSng(tapsgrid(GridRows.PctFullOutput, i)), 0.0F)
                         ' Demand is a 0-255 scale built from the percent row, not from the torque
                         ' row. For example, 50% gives 0.5 * 255 = 127.5, and Convert.ToInt16
                         ' rounds half to even, giving 128.
@@ -1737,6 +1738,9 @@ Public Class Customer_Configuration_Endura
             ' GUID auto-update is set back to True here, not to the value it had on entry.
             Me.EE.GUIDAutoUpdateAllowed = True
         Catch ex As Exception
+            Me.EnableUIUpdates = True
+            Me.ReadingFromEE = False
+            Me.EE.GUIDAutoUpdateAllowed = True
             Throw New CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub

@@ -8,9 +8,10 @@ Partial Public Class Customer_Configuration_Endura_Pro
 #Region " Form Overrides "
 
     ''' <summary>
-    ''' Fills every control from EE. The three flags set first are restored only at the end of the
-    ''' Try block. Any failure, including the CType to UserMemoryEnduraPro, is rethrown as
-    ''' CustomerConfigException with the original as inner exception.
+    ''' Fills every control from EE. The three flags set first are restored at the end of the Try
+    ''' block, or in the Catch when loading fails. Any failure, including the CType to
+    ''' UserMemoryEnduraPro, is rethrown as CustomerConfigException with the original as inner
+    ''' exception.
     ''' </summary>
     Protected Overrides Sub ReadFromEE()
         Dim i As Integer
@@ -214,6 +215,9 @@ Partial Public Class Customer_Configuration_Endura_Pro
             ReadingFromEE = False
             EE.GUIDAutoUpdateAllowed = True
         Catch ex As Exception
+            EnableUIUpdates = True
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
@@ -536,6 +540,7 @@ Partial Public Class Customer_Configuration_Endura_Pro
                         ' back through AdjustDemand.
                         AddHandler frmAdj.OnSelection, AddressOf AdjustDemand
                         frmAdj.ShowDialog()
+                        frmAdj.Dispose()
                     Else
                         MessageBox.Show("Min duty cycle puts min and max demand values out of spec.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         txtMinDC.Text = Original_MinDutyCycle.ToString()
@@ -580,6 +585,13 @@ Partial Public Class Customer_Configuration_Endura_Pro
 
         _OnDC = Convert.ToDouble(txtOnDC.Text)
         _MinDC = Convert.ToDouble(txtMinDC.Text)
+
+        If _OnDC > 100 Then
+            MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
 
         If _OnDCPreviousValue <> _OnDC Then
             If (_MinDC >= _OnDC - (_OnDC * 0.004)) Then

@@ -86,6 +86,12 @@ Partial Public Class Customer_Configuration_SyMAX_i56
         Else
             Dim OnDutycycle As Double = Convert.ToDouble(txtOnDutyCycle.Text)
             Dim MinDutyCycle As Double = Convert.ToDouble(txtMinDutyCycle.Text)
+            If OnDutycycle > 100 Then
+                MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                _OnDCCancelled = True
+                e.Cancel = True
+                Exit Sub
+            End If
             ' The checks run only when the value differs from the one captured on Enter, so
             ' tabbing through an unchanged box never raises an error.
             If Me._OnDCPreviousValue <> OnDutycycle Then
@@ -449,8 +455,7 @@ Partial Public Class Customer_Configuration_SyMAX_i56
 
     Private Sub SetDefaultSlews()
         Dim x As Integer
-        For x = 1 To 5
-            Me.tapsgrid(1, x) = GetSlewTime(Slew_Rate.S0)
+        For x = 1 To 9
             Me.txtOnSlew.Text = Format(GetSlewTime(Slew_Rate.S0), "0.00")
             Me.tapsgrid(2, x) = GetSlewTime(Slew_Rate.S0)
             Me.txtOffSlew.Text = Format(GetSlewTime(Slew_Rate.S0), "0.00")

@@ -71,9 +71,9 @@ Partial Public Class Customer_Configuration_SyMAX_i56
 
         Try
 
-            ' These flags are cleared only at the end of the Try. The change handlers test
-            ' EnableUIUpdates, so controls set below do not write back into memory while it is
-            ' being read.
+            ' These flags are cleared at the end of the Try, or in the Catch when loading fails.
+            ' The change handlers test EnableUIUpdates, so controls set below do not write back
+            ' into memory while it is being read.
             EE.GUIDAutoUpdateAllowed = False
             EnableUIUpdates = False
             ReadingFromEE = True
@@ -201,6 +201,9 @@ Partial Public Class Customer_Configuration_SyMAX_i56
             ReadingFromEE = False
             EE.GUIDAutoUpdateAllowed = True
         Catch ex As Exception
+            EnableUIUpdates = True
+            ReadingFromEE = False
+            EE.GUIDAutoUpdateAllowed = True
             Throw New ECM_Toolbox_Exception_Lib.CustomerConfigException("Error Reading from EE while in Customer Configuration Screen.", ex)
         End Try
     End Sub
@@ -223,6 +226,9 @@ Partial Public Class Customer_Configuration_SyMAX_i56
             txtPCoeff.Text = se_i56.FeedbackCoeffP.ToString()
             txtICoeff.Text = se_i56.FeedbackCoeffI.ToString()
             txtDCoeff.Text = se_i56.FeedbackCoeffD.ToString()
+            txtPCoeff.Enabled = True
+            txtICoeff.Enabled = True
+            txtDCoeff.Enabled = True
             AddHandler cmbPresets.SelectedIndexChanged, AddressOf cmbPresets_SelectedIndexChanged
         End If
 
@@ -324,14 +330,14 @@ Partial Public Class Customer_Configuration_SyMAX_i56
     End Property
 
     Private Sub txtMaxAirflow_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxAirflow.Validating
-        ' Cancel keeps focus in the box until the entry passes IsNumeric. Short.Parse then limits
-        ' the value to -32768..32767.
+        ' Cancel keeps focus in the box until the entry passes IsNumeric. The value is then rounded
+        ' and limited to -32768..32767.
         If Not IsNumeric(txtMaxAirflow.Text) Then
             e.Cancel = True
             MsgBox("Entry for Max Airflow must be numeric.", MsgBoxStyle.OkOnly, "Entry Error")
             Return
         End If
-        CType(EE, UserMemorySyMAXi56).AirflowDemandMax = Short.Parse(txtMaxAirflow.Text)
+        CType(EE, UserMemorySyMAXi56).AirflowDemandMax = CShort(Math.Max(CDbl(Short.MinValue), Math.Min(CDbl(Short.MaxValue), CDbl(txtMaxAirflow.Text))))
     End Sub
 
     Private Sub _airFlowConstCtrl_ValueChanged() Handles ctlAirflowConstants.ValueChanged
