@@ -42,14 +42,8 @@ Public Class dlgLabelSize
 
             End If
         Catch ex As Exception
-            Try
-                Dim pd As New Printing.PrintDocument
-                pd.DefaultPageSettings.PrinterSettings.PrinterName = ECM_Toolbox.Globals.Settings.PRINTER
-                ' Resets to the longer side of the paper in inches, as the constructor does.
-                txtWidth.Text = Math.Max(pd.DefaultPageSettings.PaperSize.Width, pd.DefaultPageSettings.PaperSize.Height) / 100
-            Catch ex2 As Exception
-                txtWidth.Text = "5.5"
-            End Try
+            ' Resets to the longer side of the paper in inches, as the constructor does.
+            txtWidth.Text = LabelPaperSide(True, 5.5)
         End Try
 
     End Sub
