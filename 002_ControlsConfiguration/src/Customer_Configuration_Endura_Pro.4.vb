@@ -423,14 +423,8 @@ Partial Public Class Customer_Configuration_Endura_Pro
     Private Sub SetCellAsCombo(ByVal row As Integer, ByVal col As Integer, ByVal list As String)
         ' Each distinct list gets its own style based on "MyList", so cells using different
         ' lists keep their own drop-down.
-        Dim styleName As String = "MyList" & list
-        Dim style1 As CellStyle
-        If tapsgrid.Styles.Contains(styleName) Then
-            style1 = tapsgrid.Styles(styleName)
-        Else
-            style1 = tapsgrid.Styles.Add(styleName, tapsgrid.Styles("MyList"))
-            style1.ComboList = list
-        End If
+        If Not tapsgrid.Styles.Contains("MyList" & list) Then tapsgrid.Styles.Add("MyList" & list, tapsgrid.Styles("MyList")).ComboList = list
+        Dim style1 As CellStyle = tapsgrid.Styles("MyList" & list)
         Dim rg1 As CellRange = tapsgrid.GetCellRange(row, col)
         rg1.Style = style1
     End Sub
