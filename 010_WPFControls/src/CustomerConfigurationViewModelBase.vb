@@ -63,6 +63,7 @@ Public Class CustomerConfigurationViewModelBase
         Set(value As String)
             ' New Uri throws if value is Nothing or a relative path, so pass an absolute URI.
             Dim imageURI As New Uri(value)
+            _MotorTypeImage = New System.Windows.Media.Imaging.BitmapImage
             _MotorTypeImage.BeginInit()
             _MotorTypeImage.UriSource = imageURI
             ' With both decode sizes set, the picture is scaled to 100 x 100 pixels whatever its
@@ -70,7 +71,7 @@ Public Class CustomerConfigurationViewModelBase
             _MotorTypeImage.DecodePixelWidth = 100
             _MotorTypeImage.DecodePixelHeight = 100
             _MotorTypeImage.EndInit()
-            ' The same BitmapImage instance is reinitialised, so bindings listen on
+            ' A new BitmapImage instance is created each time, so bindings listen on
             ' MotorTypeImage. This setter has no getter to bind to.
             RaisePropertyChanged("MotorTypeImage")
         End Set
