@@ -75,6 +75,8 @@ Public Class Customer_Configuration_42fr
         Me.cboRotDir1.IsEnabled = False
         Me.cboSignalFreq.IsEnabled = False
         Me.chkInvertedSignal.IsEnabled = False
+        Me.cboIncreaseSlew.IsEnabled = False
+        Me.cboDecreaseSlew.IsEnabled = False
         Me.txtMaxDC.IsEnabled = False
         Me.txtMaxDemand.IsEnabled = False
         Me.txtMinDC.IsEnabled = False
@@ -87,6 +89,10 @@ Public Class Customer_Configuration_42fr
         Me._auxOutCmb.IsEnabled = False
         Me._hiLimitRateCmb.IsEnabled = False
         Me._hiLimitSpeedTxt.IsEnabled = False
+        Me._PIDCmb.IsEnabled = False
+        Me._feedbackCoeffPTxt.IsEnabled = False
+        Me._feedbackCoeffITxt.IsEnabled = False
+        Me._feedbackCoeffDTxt.IsEnabled = False
         Me.txtMultAuxOut.IsEnabled = False
 
         Me._MaxAirflowTxt.IsEnabled = False
