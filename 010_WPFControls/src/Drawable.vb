@@ -100,8 +100,8 @@ Public MustInherit Class Drawable
     <Browsable(False)> <XmlIgnore()>
     Public Property TopLeft() As System.Windows.Point
         Set(ByVal newValue As System.Windows.Point)
-            Dim dy As Integer = Y2 - Y1
-            Dim dx As Integer = X2 - X1
+            Dim dy As Single = Y2 - Y1
+            Dim dx As Single = X2 - X1
             X1 = newValue.X
             Y1 = newValue.Y
             X2 = newValue.X + dx
@@ -204,12 +204,12 @@ Public MustInherit Class Drawable
 
     Public Sub NormalizePoints()
         If X1 > X2 Then
-            Dim temp As Integer = X2
+            Dim temp As Single = X2
             X2 = X1
             X1 = temp
         End If
         If Y1 > Y2 Then
-            Dim temp As Integer = Y2
+            Dim temp As Single = Y2
             Y2 = Y1
             Y1 = temp
         End If
