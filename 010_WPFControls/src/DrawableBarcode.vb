@@ -113,6 +113,11 @@ Public Class DrawableBarcode
             End Select
             Me.FillColorArgb = CType(.GetValue("FillColorArgb", GetType(System.Int32)), System.Int32)
             Me.ForeColorArgb = CType(.GetValue("ForeColorArgb", GetType(System.Int32)), System.Int32)
+            For Each entry As SerializationEntry In Info
+                If entry.Name = "DisplayCode" Then
+                    Me.DisplayCode = CType(entry.Value, System.Boolean)
+                End If
+            Next
 
         End With
     End Sub
@@ -397,13 +402,13 @@ Public Class DrawableBarcode
     End Function
 
     Public Overrides Sub Draw(ByVal dc As System.Windows.Media.DrawingContext, Optional ByVal DrawScale As Single = 1)
-        ' Enforces a minimum of 10 units with X2/Y2 beyond X1/Y1. This mutates the element, and a
-        ' box dragged left or up ends up 10 units right of or below X1/Y1.
-        If Me.X2 < (Me.X1 + 10) Then
-            Me.X2 = Me.X1 + 10
+        ' Enforces a minimum of 10 units between X2/Y2 and X1/Y1, on the side X2/Y2 lies. This
+        ' mutates the element.
+        If Math.Abs(Me.X2 - Me.X1) < 10 Then
+            Me.X2 = If(Me.X2 < Me.X1, Me.X1 - 10, Me.X1 + 10)
         End If
-        If Me.Y2 < (Me.Y1 + 10) Then
-            Me.Y2 = Me.Y1 + 10
+        If Math.Abs(Me.Y2 - Me.Y1) < 10 Then
+            Me.Y2 = If(Me.Y2 < Me.Y1, Me.Y1 - 10, Me.Y1 + 10)
         End If
         ' Bounds are read only after the minimum size has been applied.
         Dim WPFBounds = Me.GetBoundsF()
@@ -418,7 +423,9 @@ Public Class DrawableBarcode
         Try
             ' The first render at default size gives the barcode's natural proportions, which are
             ' then fitted into the element's bounds without distortion.
-            Dim bi = Me.GetBitmapImage(thisBarCode.GetBarcodeImage)
+            Dim firstImage = thisBarCode.GetBarcodeImage
+            Dim bi = Me.GetBitmapImage(firstImage)
+            firstImage.Dispose()
 
             Dim DrawBounds As System.Windows.Rect = Scaling.ProportionalScale(New System.Windows.Rect(0, 0, bi.Width, bi.Height), WPFBounds, False, False)
 
@@ -428,7 +435,9 @@ Public Class DrawableBarcode
 
             ' Second render at 96 DPI with the size given in inches. For example, fitted bounds of
             ' 192 x 96 units become 2 x 1 inches.
-            bi = Me.GetBitmapImage(thisBarCode.GetBarcodeImage(96.0F, New System.Drawing.SizeF(Convert.ToSingle(DrawBounds.Width) / Convert.ToSingle(96), Convert.ToSingle(DrawBounds.Height) / Convert.ToSingle(96))))
+            Dim sizedImage = thisBarCode.GetBarcodeImage(96.0F, New System.Drawing.SizeF(Convert.ToSingle(DrawBounds.Width) / Convert.ToSingle(96), Convert.ToSingle(DrawBounds.Height) / Convert.ToSingle(96)))
+            bi = Me.GetBitmapImage(sizedImage)
+            sizedImage.Dispose()
             dc.DrawImage(bi, New System.Windows.Rect(LeftTemp, TopTemp, DrawBounds.Width, DrawBounds.Height))
 
         Catch ex As Exception
@@ -470,6 +479,7 @@ Public Class DrawableBarcode
             .AddValue("ContentType", Me.ContentType.ToString, GetType(System.String))
             .AddValue("FillColorArgb", Me.FillColorArgb, GetType(System.Int32))
             .AddValue("ForeColorArgb", Me.ForeColorArgb, GetType(System.Int32))
+            .AddValue("DisplayCode", Me.DisplayCode, GetType(System.Boolean))
         End With
     End Sub
 
