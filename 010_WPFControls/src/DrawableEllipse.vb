@@ -193,10 +193,10 @@ Public Property Width() As Double
 
     Public Overrides Sub Draw(ByVal dc As System.Windows.Media.DrawingContext, Optional ByVal DrawScale As Single = 1.0)
 
-        ' Draw changes the stored points. If X2 is less than 10 pixels right of X1, including when
-        ' X2 is left of X1, the box is reset to 10 pixels wide from X1. Y is handled the same way.
-        If X2 < X1 + 10 Then X2 = X1 + 10
-        If Y2 < Y1 + 10 Then Y2 = Y1 + 10
+        ' Draw changes the stored points. If X2 is less than 10 pixels from X1 on either side,
+        ' the box is reset to 10 pixels wide from X1 on that side. Y is handled the same way.
+        If Math.Abs(X2 - X1) < 10 Then X2 = If(X2 < X1, X1 - 10, X1 + 10)
+        If Math.Abs(Y2 - Y1) < 10 Then Y2 = If(Y2 < Y1, Y1 - 10, Y1 + 10)
 
 
         Dim Bounds As Rect = GetBoundsF()
