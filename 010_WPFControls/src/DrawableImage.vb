@@ -315,12 +315,15 @@ Public Property SizeMode As SizeModes
 
     Public Overrides Sub Draw(ByVal dc As System.Windows.Media.DrawingContext, Optional ByVal DrawScale As Single = 1.0)
 
-        ' Draw changes the stored points. A box less than 10 pixels across, or one with X2 left of
-        ' X1, is reset to 10 pixels from X1.
-        If X2 < X1 + 10 Then X2 = X1 + 10
-        If Y2 < Y1 + 10 Then Y2 = Y1 + 10
+        ' Draw changes the stored points. A box less than 10 pixels across is reset to 10 pixels
+        ' from X1, on the side X2 lies. Y is handled the same way.
+        If Math.Abs(X2 - X1) < 10 Then X2 = If(X2 < X1, X1 - 10, X1 + 10)
+        If Math.Abs(Y2 - Y1) < 10 Then Y2 = If(Y2 < Y1, Y1 - 10, Y1 + 10)
 
         Dim Bounds As Rect = GetBoundsF()
+
+        ' The background is filled first so the text, image and border are drawn on top of it.
+        dc.DrawRectangle(New System.Windows.Media.SolidColorBrush(FillColor), New Pen(), Bounds)
 
         ' For any type except Fixed, tempImg becomes the ReportData column name that holds the
         ' file path. For Fixed it stays empty.
@@ -356,11 +359,15 @@ Public Property SizeMode As SizeModes
                     Try
                         ' The loaded file replaces the Image property itself. It is what is drawn
                         ' below and what ImageBase64 returns afterwards.
-                        Image = GetBitmapImage(System.Drawing.Bitmap.FromFile(imgfile))
+                        Using loaded As System.Drawing.Image = System.Drawing.Bitmap.FromFile(imgfile)
+                            Image = GetBitmapImage(CType(loaded, System.Drawing.Bitmap))
+                        End Using
                     Catch ex As Exception
+                        Image = Nothing
                         errMsg = "Invalid" & vbCrLf & "ImageFile"
                     End Try
                 Else
+                    Image = Nothing
                     errMsg = "File Does" & vbCrLf & "Not Exist"
                 End If
                 If Not String.IsNullOrEmpty(errMsg) Then
@@ -370,11 +377,7 @@ Public Property SizeMode As SizeModes
             End If
         End If
 
-        ' The background is filled first so the image and border are drawn on top of it.
-        If Image Is Nothing Then
-            dc.DrawRectangle(New System.Windows.Media.SolidColorBrush(FillColor), New Pen(), Bounds)
-        Else
-            dc.DrawRectangle(New System.Windows.Media.SolidColorBrush(FillColor), New Pen(), Bounds)
+        If Image IsNot Nothing Then
             Select Case SizeMode
 
                 Case SizeModes.Zoom
@@ -433,19 +436,21 @@ Public Property SizeMode As SizeModes
 
                         Dim img As BitmapImage
                         img = Image.Clone()
-                        ' An axis that was cut to the bounds starts at the bounds edge. An axis
-                        ' that still fits is centred.
+                        ' An axis that was cut to the bounds is shifted by its crop offset and
+                        ' clipped to the bounds. An axis that still fits is centred.
                         If h < Bounds.Height Then
                             y = Bounds.Height / 2 - Convert.ToSingle(img.Height) / 2 + Bounds.Top
                         Else
-                            y = Bounds.Top
+                            y = Bounds.Top - y
                         End If
                         If w < Bounds.Width Then
                             x = Bounds.Width / 2 - Convert.ToSingle(img.Width) / 2 + Bounds.Left
                         Else
-                            x = Bounds.Left
+                            x = Bounds.Left - x
                         End If
-                        dc.DrawImage(img, New Rect(x, y, w, h))
+                        dc.PushClip(New RectangleGeometry(Bounds))
+                        dc.DrawImage(img, New Rect(x, y, img.Width, img.Height))
+                        dc.Pop()
                     End If
             End Select
             ' The far corner is set to the right and bottom edges of the drawn bounds, so X2 and
