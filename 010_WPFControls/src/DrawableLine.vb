@@ -134,7 +134,7 @@ Public Class DrawableLine
 	<System.ComponentModel.Description("The bottom position of the line in inches.")>
 	Public Property Bottom As Double
 		Get
-			Return Math.Round(Math.Max(Y1, Y2) / 96, 2)
+			Return Math.Round(Math.Max(Y1, Y2) / 96, 4)
 		End Get
 		Set(value As Double)
 			If Y1 > Y2 Then
