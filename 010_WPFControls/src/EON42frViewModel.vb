@@ -66,9 +66,9 @@ Public Class Eon42frViewModel
             RaisePropertyChanged("MinDemand")
             RaisePropertyChanged("OnDemand")
             RaisePropertyChanged("MaxDemand")
-            UpdatePWMDemandTable()
 
         End If
+        UpdatePWMDemandTable()
     End Sub
 
 #Region "Property Declarations"
@@ -115,6 +115,7 @@ Public Class Eon42frViewModel
             RaisePropertyChanged("OnDemand")
             RaisePropertyChanged("MaxDemand")
             UpdateDiscreteDemandTable()
+            UpdatePWMDemandTable()
             RaiseEvent MemoryChanged(EE)
         End Set
     End Property
@@ -139,8 +140,8 @@ Public Class Eon42frViewModel
         End Set
     End Property
     ''' <summary>
-    ''' English picks its unit from the regulation mode. Metric gives m^3/hr for airflow and Nm for
-    ''' both speed and torque. "Units" is returned only when English meets a regulation mode not
+    ''' English picks its unit from the regulation mode. Metric gives m^3/hr for airflow, RPM for
+    ''' speed and Nm for torque. "Units" is returned only when English meets a regulation mode not
     ''' listed here.
     ''' </summary>
     Public ReadOnly Property UnitString As String
@@ -152,6 +153,7 @@ Public Class Eon42frViewModel
                     If EE.RegMode = ECM_Objects.UserMemory.RegulationMode.Flow Then Return "ft^3/min"
                 Case ECM_Objects.UserMemory.UnitsType.Metric
                     If EE.RegMode = ECM_Objects.UserMemory.RegulationMode.Flow Then Return "m^3/hr"
+                    If EE.RegMode = ECM_Objects.UserMemory.RegulationMode.Speed Then Return "RPM"
                     Return "Nm"
                 Case ECM_Objects.UserMemory.UnitsType.Percent
                     Return "%"
@@ -479,9 +481,9 @@ Public Class Eon42frViewModel
             If Me.InvertedSignal Then Return ((255 - EE.PWMTurnOffPoint) * 100) / 255 Else Return (EE.PWMTurnOffPoint * 100) / 255
         End Get
         Set(value As Double)
-            ' Zero passes this check; only negative input is refused.
-            If value < 0 Then
-                MessageBox.Show("Min duty cycle must be > 0.", "ECM Toolbox - Input Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            ' Zero and 100 pass this check; only input outside 0 to 100 is refused.
+            If value < 0 OrElse value > 100 Then
+                MessageBox.Show("Min duty cycle must be between 0 and 100 percent.", "ECM Toolbox - Input Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Property
             End If
             If Me.InvertedSignal Then
@@ -648,9 +650,8 @@ Public Class Eon42frViewModel
                 MessageBox.Show("Min demand cannot be negative.", "ECM Toolbox - Input Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Property
             Else
-                ' Every inverted branch below leaves through Exit Property. The notifications and
-                ' table refresh at the end of this setter therefore run only for the normal
-                ' signal.
+                ' An inverted branch that stores nothing leaves through Exit Property; the others
+                ' go on to the notifications and table refresh at the end of this setter.
                 If Me.InvertedSignal Then
                     Dim y_int As Double = UserMemory.GetIntercetion(Me.MinDutyCycle, value, Me.MaxDutyCycle, Me.MaxDemand, 100)
                     If value >= (Me.MaxDemand - (Me.MaxDemand * 0.004)) Then
@@ -689,15 +690,15 @@ Public Class Eon42frViewModel
                                 ' line through (MinDutyCycle, value) and (MaxDutyCycle,
                                 ' MaxDemand).
                                 EE.PWMDemand(ECM_Objects.UserMemory.PWMDemandLevel.LV) = EE.ProperDemandInByte(GetIntersection(Me.MinDutyCycle, value, Me.MaxDutyCycle, Me.MaxDemand, 100))
+                            Else
+                                Exit Property
                             End If
-                            Exit Property
                         Else
                             MessageBox.Show("Min demand puts min duty and max demand values out of spec.", "ECM Toolbox - Input Error", MessageBoxButton.OK, MessageBoxImage.Error)
                             Exit Property
                         End If
                     Else
                         EE.PWMDemand(ECM_Objects.UserMemory.PWMDemandLevel.LV) = EE.ProperDemandInByte(GetIntersection(Me.MinDutyCycle, value, Me.MaxDutyCycle, Me.MaxDemand, 100))
-                        Exit Property
                     End If
                 Else
                     If value >= (Me.MaxDemand - (Me.MaxDemand * 0.004)) Then
@@ -1478,7 +1479,6 @@ Public Class Eon42frViewModel
                     EE.SlewOff(Me.Tap) = ECM_Objects.UserMemory.Slew_Rate.Slew_RPM_p_Step7
                 Case 68.3
                     EE.SlewOff(Me.Tap) = ECM_Objects.UserMemory.Slew_Rate.Slew_RPM_p_Step08
-                    Return
                 Case 74.5
                     EE.SlewOff(Me.Tap) = ECM_Objects.UserMemory.Slew_Rate.Slew_RPM_p_Step9
                 Case 81.9
@@ -1496,6 +1496,7 @@ Public Class Eon42frViewModel
                 Case Else
                     Throw New InvalidEnumArgumentException
             End Select
+            RaisePropertyChanged("OffSlew")
         End Set
     End Property
     ''' <summary>
@@ -1857,6 +1858,7 @@ Public Class Eon42frViewModel
     Public WriteOnly Property MotorTypeImageSource As String
         Set(value As String)
             Dim myUriSource As New Uri(value)
+            _MotorTypeImage = New System.Windows.Media.Imaging.BitmapImage
             _MotorTypeImage.BeginInit()
             _MotorTypeImage.UriSource = myUriSource
             _MotorTypeImage.DecodePixelWidth = 100
