@@ -52,6 +52,8 @@ Public Class Label
         ' second drag meanwhile.
         IsDragging = True
         Dim data As New DataObject()
+        Dim source As FrameworkElement = TryCast(e.Source, FrameworkElement)
+        If source IsNot Nothing Then data.SetData(GetType(FrameworkElement), source)
         DragDrop.DoDragDrop(pnlCanvas, data, DragDropEffects.Move)
         IsDragging = False
     End Sub
