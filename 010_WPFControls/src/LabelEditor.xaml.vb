@@ -372,7 +372,10 @@ Public Class LabelEditor
 
 #Region " Load / Exit Events "
     Private Sub LabelEditor_Enter(ByVal sender As Object, ByVal e As System.Windows.Input.MouseEventArgs) Handles Me.MouseEnter
-        Dim wndw As Window = _wndwParent
+        If _wndwParent Is Nothing Then
+            _wndwParent = Window.GetWindow(Me)
+            SetFormTitle()
+        End If
     End Sub
 
     ''' <summary>
@@ -542,6 +545,8 @@ Public Class LabelEditor
                 tbtnInsertImage.IsChecked = True
             Case ReportEditor.ToolModeOptions.Text
                 tbtnDrawText.IsChecked = True
+            Case ReportEditor.ToolModeOptions.BarCode
+                tbtnBarCode.IsChecked = True
         End Select
     End Sub
 
@@ -875,6 +880,8 @@ Public Class LabelEditor
         Else
             tS = (tS / Fact)
         End If
+
+        AdjustScale(tS)
     End Sub
 
 #End Region
