@@ -29,6 +29,9 @@ Public Class Memory_Editor
     Public Sub New()
         InitializeComponent()
         InitGrid()
+        MenuItem1.Header = "Override"
+        MenuItem1.IsCheckable = True
+        ContextMenu1.Items.Add(MenuItem1)
     End Sub
 
     Public Property EE() As UserMemory
@@ -56,16 +59,16 @@ Public Class Memory_Editor
     End Property
 
     ''' <summary>
-    ''' The grid needs one row per 16 bytes, rounded up, plus one. For example, 100 bytes gives
-    ''' Ceiling(6.25) + 1 = 8 rows, and with no memory set the grid has a single row.
+    ''' The grid needs one row per 16 bytes, rounded up. For example, 100 bytes gives
+    ''' Ceiling(6.25) = 7 rows, and with no memory set the grid has a single row.
     ''' </summary>
     Public ReadOnly Property GridRowCount() As Integer
         Get
             If EE Is Nothing Then
                 Return 1
             Else
-                'data rows of 16 bytes, add 1 for offset col header           
-                Return (Math.Ceiling(EE.UserMemoryBytesToReadWrite / CSng(NUMDATACOLS)) + 1)
+                'data rows of 16 bytes
+                Return (Math.Ceiling(EE.UserMemoryBytesToReadWrite / CSng(NUMDATACOLS)))
             End If
         End Get
     End Property
@@ -119,6 +122,8 @@ Public Class Memory_Editor
                         Case Mode.ascval
                             g1(RowCount, 0) = Format(ByteCount, "X").PadLeft(4, "0"c)
                             For CellIndex As UShort = 0 To 15
+                                ' The last row stops at the end of memory.
+                                If CellIndex + ByteCount >= m_EE.UserMemoryBytesToReadWrite Then Exit For
                                 Dim ParameterName As String = m_EE.EEMap.GetParameterForOffset(CShort(CellIndex + ByteCount))
                                 If ParameterName Is Nothing Then
                                     WasOverride = False
@@ -134,6 +139,7 @@ Public Class Memory_Editor
                         Case Mode.decval
                             g1(RowCount, 0) = Format(ByteCount, "0000")
                             For CellIndex As UShort = 0 To 15
+                                If CellIndex + ByteCount >= m_EE.UserMemoryBytesToReadWrite Then Exit For
                                 Dim ParameterName As String = m_EE.EEMap.GetParameterForOffset(CShort(CellIndex + ByteCount))
                                 If ParameterName Is Nothing Then
                                     WasOverride = False
@@ -146,6 +152,7 @@ Public Class Memory_Editor
                         Case Mode.hexval
                             g1(RowCount, 0) = Format(ByteCount, "X").PadLeft(4, "0"c)
                             For CellIndex As UShort = 0 To 15
+                                If CellIndex + ByteCount >= m_EE.UserMemoryBytesToReadWrite Then Exit For
                                 Dim ParameterName As String = m_EE.EEMap.GetParameterForOffset(CShort(CellIndex + ByteCount))
                                 If ParameterName Is Nothing Then
                                     WasOverride = False
@@ -178,7 +185,7 @@ Public Class Memory_Editor
                 g1.CellFactory = ColorCellFactory
                 g1.InvalidateVisual()
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, "Memory Editor", MessageBoxButton.OK, MessageBoxImage.Error)
             End Try
         End If
 
@@ -220,9 +227,9 @@ Public Class Memory_Editor
 
         Dim ID As String
 
-        ' The lookup key is the offset column text. Its format depends on the display mode, hex or
-        ' decimal.
-        ID = g1(RowNumber, 0)
+        ' The lookup key is the row's starting offset in decimal, whatever the display mode, as
+        ' ColoredCellFactory looks it up.
+        ID = CStr(RowNumber * NUMDATACOLS)
 
         'try to find it in the EEPROM DB
         Dim MyRow As DataRow = m_EE.EEMap.GetRowForID(ID)
@@ -328,6 +335,7 @@ Public Class Memory_Editor
 
             End If
         Catch ex As Exception
+            Me.Cursor = Cursors.Arrow
             Throw New MemoryEditorException("Error Loading Motorola Hex File", ex)
 
         End Try
