@@ -138,7 +138,7 @@ Public Class PWMDemand
                 Case Else
                     Throw New InvalidEnumArgumentException
             End Select
-            RaisePropertyChanged("VspdOnSlew")
+            RaisePropertyChanged("VspOnSlew")
         End Set
     End Property
     Public Property VspOffSlew() As Double
@@ -220,7 +220,7 @@ Public Class PWMDemand
                 Case Else
                     Throw New InvalidEnumArgumentException
             End Select
-            RaisePropertyChanged("VspdOffSlew")
+            RaisePropertyChanged("VspOffSlew")
         End Set
     End Property
 
@@ -451,6 +451,7 @@ Public Class DiscreteDemand
                 Case Else
                     Throw New InvalidEnumArgumentException
             End Select
+            RaisePropertyChanged("OffSlew")
         End Set
     End Property
     ''' <summary>
