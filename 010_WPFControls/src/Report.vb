@@ -204,19 +204,19 @@ Public Class Report
 
                 If fieldElement.GetElementsByTagName("ForeColor").Count > 0 Then
                     ' The stored number must fit in Int32, or CInt throws.
-                    ' Drawing.Color.FromArgb(Int32) takes alpha from the top byte. So a stored
-                    ' 255 gives A=0, R=0, G=0, B=255, and any value below &H1000000 yields
-                    ' alpha 0.
+                    ' Drawing.Color.FromArgb(Int32) takes blue from the low byte, where the
+                    ' stored value holds red, so the channels are swapped back and the
+                    ' colour is made opaque.
                     Dim fc As System.Drawing.Color = System.Drawing.Color.FromArgb(CInt(Convert.ToUInt32(fieldElement.GetElementsByTagName("ForeColor")(0).InnerText)))
-                    foreColor = System.Windows.Media.Color.FromArgb(fc.A, fc.R, fc.G, fc.B)
+                    foreColor = System.Windows.Media.Color.FromArgb(255, fc.B, fc.G, fc.R)
                 End If
                 If fieldElement.GetElementsByTagName("BackColor").Count > 0 Then
                     Dim bc As System.Drawing.Color = System.Drawing.Color.FromArgb(CInt(Convert.ToUInt32(fieldElement.GetElementsByTagName("BackColor")(0).InnerText)))
-                    backColor = System.Windows.Media.Color.FromArgb(bc.A, bc.R, bc.G, bc.B)
+                    backColor = System.Windows.Media.Color.FromArgb(255, bc.B, bc.G, bc.R)
                 End If
                 If fieldElement.GetElementsByTagName("BorderColor").Count > 0 Then
                     Dim lc As System.Drawing.Color = System.Drawing.Color.FromArgb(CInt(Convert.ToUInt32(fieldElement.GetElementsByTagName("BorderColor")(0).InnerText)))
-                    borderColor = System.Windows.Media.Color.FromArgb(lc.A, lc.R, lc.G, lc.B)
+                    borderColor = System.Windows.Media.Color.FromArgb(255, lc.B, lc.G, lc.R)
                 End If
 
                 If Not String.IsNullOrEmpty(fieldPicture) Then
@@ -393,7 +393,13 @@ Public Class Report
                                 fieldFontName = fieldFont.GetElementsByTagName("Name")(0).InnerText
                             End If
 
-                            drawableText.Font = New System.Drawing.Font(fieldFontName, fontSize)
+                            Dim drawingStyle As System.Drawing.FontStyle = System.Drawing.FontStyle.Regular
+                            If fieldFontWeight = Windows.FontWeights.Bold Then drawingStyle = drawingStyle Or System.Drawing.FontStyle.Bold
+                            If fieldFontStyle = System.Windows.FontStyles.Italic Then drawingStyle = drawingStyle Or System.Drawing.FontStyle.Italic
+                            If underline Then drawingStyle = drawingStyle Or System.Drawing.FontStyle.Underline
+                            If strikethrough Then drawingStyle = drawingStyle Or System.Drawing.FontStyle.Strikeout
+
+                            drawableText.Font = New System.Drawing.Font(fieldFontName, fieldFontSize, drawingStyle)
 
                         End If
 
@@ -443,8 +449,9 @@ Public Class Report
             Else
                 ' A new file gets the result of Utility.Encode instead. CreateDirectory does
                 ' nothing for a folder that already exists. A bare file name gives an empty
-                ' directory name, which makes it throw, so Save returns False.
-                System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(filePath))
+                ' directory name, so no folder is created and the file goes to the current folder.
+                Dim dirName As String = System.IO.Path.GetDirectoryName(filePath)
+                If Not String.IsNullOrEmpty(dirName) Then System.IO.Directory.CreateDirectory(dirName)
                 Using fs As New System.IO.FileStream(filePath, System.IO.FileMode.Create)
                     Using sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Unicode)
                         sw.Write(Utility.Encode(Me.Definition))
