@@ -45,13 +45,13 @@ Public Class Scaling
             NewRectangle.Width = DestRect.Height * OrigRect.Width / OrigRect.Height
         End If
 
-        If CenterH AndAlso (OrigRect.Width > NewRectangle.Width) Then
+        If CenterH AndAlso (DestRect.Width > NewRectangle.Width) Then
             'center horizontally
-            NewRectangle.X = NewRectangle.X + (System.Math.Abs(OrigRect.Width - NewRectangle.Width) / 2)
+            NewRectangle.X = NewRectangle.X + (System.Math.Abs(DestRect.Width - NewRectangle.Width) / 2)
 
-        ElseIf CenterV AndAlso (OrigRect.Height > NewRectangle.Height) Then
+        ElseIf CenterV AndAlso (DestRect.Height > NewRectangle.Height) Then
             'center vertically
-            NewRectangle.Y = NewRectangle.Y + (System.Math.Abs(OrigRect.Height - NewRectangle.Height) / 2)
+            NewRectangle.Y = NewRectangle.Y + (System.Math.Abs(DestRect.Height - NewRectangle.Height) / 2)
         End If
 
         'return our new rectangle...
@@ -343,8 +343,8 @@ Public Class DrawableText
             Me.Y2 = CSng(.GetValue("Y2", GetType(Single)))
             Me.LineWidth = CInt(.GetValue("LineWidth", GetType(Integer)))
             Me.Text = CStr(.GetValue("Text", GetType(String)))
-            ' FontColorArgb reads and writes ForeColor, not FontColor, so the ForeColorArgb value
-            ' read below overwrites it; the value read last wins.
+            ' FontColorArgb reads and writes FontColor; ForeColor is read separately below from
+            ' ForeColorArgb.
             Me.FontColorArgb = CInt(.GetValue("FontColorArgb", GetType(Integer)))
             Me.FontToBase64 = CStr(.GetValue("FontToBase64", GetType(String)))
 
@@ -450,12 +450,12 @@ Public Class DrawableText
     <System.Xml.Serialization.XmlAttribute("FontColor")> _
     Public Property FontColorArgb() As Integer
         Get
-            Return System.Drawing.Color.FromArgb(Me.ForeColor.A, Me.ForeColor.R, Me.ForeColor.G, Me.ForeColor.B).ToArgb()
+            Return System.Drawing.Color.FromArgb(Me.FontColor.A, Me.FontColor.R, Me.FontColor.G, Me.FontColor.B).ToArgb()
 
         End Get
         Set(ByVal value As Integer)
             Dim C As System.Drawing.Color = System.Drawing.Color.FromArgb(value)
-            Me.ForeColor = Windows.Media.Color.FromArgb(C.A, C.R, C.G, C.B)
+            Me.FontColor = Windows.Media.Color.FromArgb(C.A, C.R, C.G, C.B)
 
         End Set
     End Property
@@ -485,6 +485,10 @@ Public Class DrawableText
         Set(ByVal value As String)
             ' This is not the "Windows" way to do things...but, this is what the Microsoft Documentation
             ' recommends when converting a Disposable object to XML.
+            If String.IsNullOrEmpty(value) Then
+                Me.Font = Nothing
+                Exit Property
+            End If
             Dim MyFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             ' Only allow the types that make up a serialized font.
             MyFormatter.Binder = New FontSerializationBinder()
@@ -577,9 +581,9 @@ Public Class DrawableText
             'retriev bounds in true dc units so that our selection is accurate
             Dim Rect As Global.System.Windows.Rect = Me.GetBoundsF()
 
-            ' The typeface, size and culture are fixed here; Font only decides whether anything is
-            ' drawn, and FontColor, not ForeColor, gives the brush.
-            Dim TextField As New Global.System.Windows.Media.FormattedText(Me.Text, New System.Globalization.CultureInfo("en-us"), System.Windows.FlowDirection.LeftToRight, New Windows.Media.Typeface("Tahoma"), 12, New System.Windows.Media.SolidColorBrush(Me.FontColor))
+            ' The culture is fixed here; Font gives the typeface and size, and FontColor, not
+            ' ForeColor, gives the brush.
+            Dim TextField As New Global.System.Windows.Media.FormattedText(Me.Text, New System.Globalization.CultureInfo("en-us"), System.Windows.FlowDirection.LeftToRight, New Windows.Media.Typeface(Me.Font.FontFamily.Name), Me.Font.SizeInPoints * 96.0 / 72.0, New System.Windows.Media.SolidColorBrush(Me.FontColor))
 
             ' Text is placed at X1, Y1 as stored, while Left and Top report the smaller of each
             ' pair.
