@@ -32,6 +32,9 @@ Partial Public Class SettingsComm
                   "cable warnings?", CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), _
                   "Cable Threshold Warning") = MsgBoxResult.No Then
                 m_CblThreshold = minThreshold + 1
+                ' Reselecting runs this handler again, which raises the event with the stored value.
+                lstCableThreshold.SelectedItem = m_CblThreshold
+                Exit Sub
             Else
                 m_CblThreshold = minThreshold
             End If
