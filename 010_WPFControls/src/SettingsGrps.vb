@@ -51,8 +51,9 @@ Partial Public Class SettingsGrps
         Dim validRegisterBoxDirectory As Boolean = False
 
         'data directory 
-        Dim dirData As New System.IO.DirectoryInfo(FolderData)
-        If Not dirData.Exists Then
+        Dim dirData As System.IO.DirectoryInfo = Nothing
+        If Not String.IsNullOrEmpty(FolderData) Then dirData = New System.IO.DirectoryInfo(FolderData)
+        If dirData Is Nothing OrElse Not dirData.Exists Then
             Message = "The Group and Macro data directory specified does not exist.  Please select a valid directory."
             validRegisterBoxDirectory = False
         Else
