@@ -25,7 +25,7 @@ Public Class SettingsPassword
     ''' </summary>
     Public Function ValidateInput(ByRef Message As String) As Boolean
         ValidateInput = False
-        If Me.Password <> "" And (Me.Password.Length < 5 Or Me.Password.Length > 15) Then
+        If Me.Password <> "" AndAlso (Me.Password.Length < 5 Or Me.Password.Length > 15) Then
             Message = "Please enter a password between 5 and 15 characters long."
             Return False
         End If
