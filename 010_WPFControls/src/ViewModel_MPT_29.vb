@@ -131,6 +131,7 @@ Public Class ViewModel_MPT_29
             RaisePropertyChanged("MaxDemand")
 
             UpdateDiscreteDemandTable()
+            UpdatePWMDemandTable()
             RaiseEvent MemoryChanged(EE)
         End Set
     End Property
@@ -185,6 +186,8 @@ Public Class ViewModel_MPT_29
                 Case ECM_Objects.UserMemory.UnitsType.Metric
                     If EE.RegMode = RegulationMode.Airflow Then
                         Return "m^3/hr"
+                    ElseIf EE.RegMode = RegulationMode.SpeedRegulation Then
+                        Return "RPM"
                     Else
                         Return "Nm"
                     End If
@@ -407,6 +410,7 @@ Public Class ViewModel_MPT_29
 
                     If maxThreshold < minThreshold Then
                         EE.DemandLimit(t, ECM_Objects.UserMemory_MPT_29.TapLimit.MinLimit) = EE.DemandLimit(t, ECM_Objects.UserMemory_MPT_29.TapLimit.MaxLimit)
+                        minThreshold = maxThreshold
                     End If
 
                     If decValue > 0 Then
@@ -428,6 +432,7 @@ Public Class ViewModel_MPT_29
 
                     If maxThreshold < minThreshold Then
                         EE.DemandLimit(t, ECM_Objects.UserMemory_MPT_29.TapLimit.MinLimit) = EE.DemandLimit(t, ECM_Objects.UserMemory_MPT_29.TapLimit.MaxLimit)
+                        minThreshold = maxThreshold
                     End If
 
                     If decValue > 0 Then
@@ -577,8 +582,8 @@ Public Class ViewModel_MPT_29
             End If
         End Get
         Set(ByVal value As Double)
-            If value < 0 Then
-                MessageBox.Show("Min duty cycle must be non-negative.", "ECM Toolbox - Input Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            If value < 0 OrElse value > 100 Then
+                MessageBox.Show("Min duty cycle must be between 0 and 100 percent.", "ECM Toolbox - Input Error", MessageBoxButton.OK, MessageBoxImage.Error)
             ElseIf InvertedSignal Then
                 ' With the on duty cycle at 50%, the off duty cycle must be above 50.2% when
                 ' inverted. The inverted case refuses the value, while the normal case only
@@ -1270,9 +1275,10 @@ Public Class ViewModel_MPT_29
 
     Public WriteOnly Property MotorTypeImageSource() As String
         Set(ByVal value As String)
-            ' A BitmapImage accepts only one BeginInit and EndInit pass, so this can be set
-            ' only once for the single image instance.
+            ' A BitmapImage accepts only one BeginInit and EndInit pass, so a new image is
+            ' built each time.
             Dim uriSource As Uri = New Uri(value)
+            _MotorTypeImage = New BitmapImage
             _MotorTypeImage.BeginInit()
             _MotorTypeImage.UriSource = uriSource
             _MotorTypeImage.DecodePixelWidth = 100
