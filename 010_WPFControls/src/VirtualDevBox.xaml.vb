@@ -644,8 +644,12 @@ Public Class VirtualDevBox
                 line5.IsChecked = True
             End If
 
-            ' line6 is not restored from its flag. For furnace types in VSPD mode with any
-            ' remembered input, it is forced on instead.
+            ' line6 is restored from its flag. For furnace types in VSPD mode with any
+            ' remembered input, it is also forced on.
+            If (_model.LastTStatLineInputs And TStatLineFlags.Line6) Then
+                line6.IsChecked = True
+            End If
+
             If (_model.MPT = ProductTypes.FURNACE Or _model.MPT = ProductTypes.HTPRO) AndAlso _model.CurrentAnalyzer.SelectedMode = DevBoxMode.VSPD AndAlso _model.LastTStatLineInputs <> TStatLineFlags.None Then
                 ' Hack to make VSPD programs with R  in the 09 byte work with the Furnace prodyct.
                 line6.IsChecked = True
