@@ -314,6 +314,7 @@ Public Class VirtualDevBoxModel
                         ' routine exits before PowerChanged is raised.
                         If PowerOnTIB() = False Then
                             _power = False
+                            If CurrentAnalyzer IsNot Nothing Then CurrentAnalyzer.PowerOn = False
                             Exit Property
                         End If
 
@@ -1106,23 +1107,26 @@ Public Class VirtualDevBoxModel
         ' returns Nothing instead of a dictionary, so a Nothing result means either no
         ' hardware or a busy link.
         If Interlocked.Exchange(_commLock, GET_STATE) = UNLOCKED Then
-            dicState = New Dictionary(Of MotorStateType, Double)
-            Dim dSpeed As Double = 0.0
-            Dim dCFM As Double = 0.0
+            Try
+                dicState = New Dictionary(Of MotorStateType, Double)
+                Dim dSpeed As Double = 0.0
+                Dim dCFM As Double = 0.0
 
-            ' Element 0 of the result is speed and element 1 is CFM.
-            With ReadMotorSpeed_CFM()
-                dSpeed = .GetValue(0)
-                dCFM = .GetValue(1)
-            End With
+                ' Element 0 of the result is speed and element 1 is CFM.
+                With ReadMotorSpeed_CFM()
+                    dSpeed = .GetValue(0)
+                    dCFM = .GetValue(1)
+                End With
 
-            ' Keys are present only for monitored values, so callers must check for each key.
-            ' The duty cycle is the last value set, not one read back from the board.
-            If MonitorSpeed Then dicState.Add(MotorStateType.Speed, dSpeed)
-            If MonitorDutyCycle Then dicState.Add(MotorStateType.DutyCycle, _lastPWMSet)
-            If MonitorCFM Then dicState.Add(MotorStateType.CFM, dCFM)
+                ' Keys are present only for monitored values, so callers must check for each key.
+                ' The duty cycle is the last value set, not one read back from the board.
+                If MonitorSpeed Then dicState.Add(MotorStateType.Speed, dSpeed)
+                If MonitorDutyCycle Then dicState.Add(MotorStateType.DutyCycle, _lastPWMSet)
+                If MonitorCFM Then dicState.Add(MotorStateType.CFM, dCFM)
 
-            _commLock = UNLOCKED
+            Finally
+                _commLock = UNLOCKED
+            End Try
         End If
         Return dicState
     End Function
@@ -1237,9 +1241,8 @@ Public Class VirtualDevBoxModel
             Thread.Sleep(RETRY_TIMEOUT)
         End While
 
-        ' After the loop nAttemptsRemaining is at least 0, so this branch is reached only when
-        ' that holds.
-        If (Not pwmSetOk AndAlso nAttemptsRemaining < 0) Then
+        ' After the loop nAttemptsRemaining is 0 only when every attempt failed.
+        If (Not pwmSetOk AndAlso nAttemptsRemaining <= 0) Then
             RaiseEvent ErrorEvent(Me, New ErrorEventArgs(ErrorEventArgs.SourceType.SetPWMState, "Unable to set the motor's PWM State"))
 
             'Since we were unable to set the PWM state, disconnect from the motor
@@ -1311,7 +1314,7 @@ Public Class VirtualDevBoxModel
             Thread.Sleep(RETRY_TIMEOUT)
         End While
 
-        If bSuccess = False AndAlso nAttemptsRemaining < 0 Then
+        If bSuccess = False AndAlso nAttemptsRemaining <= 0 Then
             RaiseEvent ErrorEvent(Me, New ErrorEventArgs(ErrorEventArgs.SourceType.SetPWMState, "Unable to set the TIB's Opto Groups"))
 
             'Since we were unable to set the Opto Groups, disconnect from the motor
@@ -1354,7 +1357,7 @@ Public Class VirtualDevBoxModel
             Thread.Sleep(RETRY_TIMEOUT)
         End While
 
-        If bSuccess = False AndAlso nAttemptsRemaining < 0 Then
+        If bSuccess = False AndAlso nAttemptsRemaining <= 0 Then
             RaiseEvent ErrorEvent(Me, New ErrorEventArgs(ErrorEventArgs.SourceType.SetPWMState, "Unable to set the TIB's Opto Groups"))
 
             'Since we were unable to set the Opto Groups, disconnect from the motor
@@ -1574,7 +1577,9 @@ Public Class VirtualDevBoxModel
 #Region "Private Methods"
 
     Private Sub LoadApps()
-        _allApps.Clear()
+        SyncLock _allApps
+            _allApps.Clear()
+        End SyncLock
         Dim compiler As New ECM_ModelFileCompiler
         ' These are shared compiler settings, so they also apply to any other compiler use in
         ' the process.
@@ -1588,27 +1593,33 @@ Public Class VirtualDevBoxModel
         ' Runs on the loader thread started by the constructor. FilteredApps stays Nothing
         ' until this finishes.
         Dim apps As ECM_Application_Infos = compiler.EnumerateECMX13Applications(ECMApplication.Settings.DATA_FILE_PATH, String.Empty, False)
-        For Each ecmAppInfo As ECM_Application_Info In apps
-            _allApps.Add(ecmAppInfo)
-        Next
+        SyncLock _allApps
+            For Each ecmAppInfo As ECM_Application_Info In apps
+                _allApps.Add(ecmAppInfo)
+            Next
+        End SyncLock
 
         FilterApps()
     End Sub
 
     Private Sub FilterApps()
         Dim matchingApps As New List(Of ECM_Application_Info)
-        For Each app As ECM_Application_Info In _allApps
-            ' Accepts a name or a numeric string. A value that parses to neither throws here.
-            Dim curAppMPT As UserMemory.ProductTypes = [Enum].Parse(GetType(UserMemory.ProductTypes), app.MotorProductType)
-            If curAppMPT = MPT Then
-                matchingApps.Add(app)
-            ElseIf MPT = UserMemory.ProductTypes.Unknown Then
-                If (curAppMPT = UserMemory.ProductTypes.VS1HighEndController) OrElse _
-                   (curAppMPT = UserMemory.ProductTypes.PSC_Ctr_142B) Then
+        SyncLock _allApps
+            For Each app As ECM_Application_Info In _allApps
+                ' Accepts a name or a numeric string, and an empty type counts as Unknown. Any
+                ' other value that parses to neither throws here.
+                Dim curAppMPT As UserMemory.ProductTypes = UserMemory.ProductTypes.Unknown
+                If Not String.IsNullOrEmpty(app.MotorProductType) Then curAppMPT = [Enum].Parse(GetType(UserMemory.ProductTypes), app.MotorProductType)
+                If curAppMPT = MPT Then
                     matchingApps.Add(app)
+                ElseIf MPT = UserMemory.ProductTypes.Unknown Then
+                    If (curAppMPT = UserMemory.ProductTypes.VS1HighEndController) OrElse _
+                       (curAppMPT = UserMemory.ProductTypes.PSC_Ctr_142B) Then
+                        matchingApps.Add(app)
+                    End If
                 End If
-            End If
-        Next
+            Next
+        End SyncLock
         ' A new list is assigned every time, so FilteredAppsChanged always fires. When called
         ' from LoadApps it fires on the loader thread, and WPF listeners must marshal to the
         ' UI thread.
