@@ -167,6 +167,9 @@ Partial Public Class ctlAppPgmFilter
                             tmpLst.Add(tmp)
                         End If
                         grdServer.SetItemsSource(tmpLst)
+                    Else
+                        myExceptionMsg &= vbCr & tmp.FileName & ": Upload Failed"
+                        isSuccessful = False
                     End If
                 Catch ex As Exception
                     myExceptionMsg &= vbCr & tmp.FileName & ": "
@@ -196,7 +199,9 @@ Partial Public Class ctlAppPgmFilter
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDelete.Click
         If MessageBox.Show("Are you sure you want to delete the selected file(s) from the server?", "Warning", MessageBoxButton.YesNo, MessageBoxImage.Exclamation) = Windows.MessageBoxResult.Yes Then
             'yes, delete files
-            For Each itm As Object In grdServer.dgAppPgm.SelectedItems
+            Dim selItems(grdServer.dgAppPgm.SelectedItems.Count - 1) As Object
+            grdServer.dgAppPgm.SelectedItems.CopyTo(selItems, 0)
+            For Each itm As Object In selItems
                 If itm.GetType Is GetType(AppPgmDataItem) Then
                     Dim tmp As AppPgmDataItem = CType(itm, AppPgmDataItem)
                     Try
@@ -440,7 +445,7 @@ Partial Public Class ctlAppPgmFilter
             sucForwarding = True
 
         Catch Exp As Exception
-            sucForwarding = False
+            Throw
 
         End Try
 
