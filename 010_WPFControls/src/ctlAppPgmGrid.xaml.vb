@@ -521,7 +521,7 @@ Public Class ctlAppPgmGrid
             Next
         End If
 
-        If _use2P3 Then
+        If _use2P3 AndAlso System.IO.Directory.Exists(Me.FilePath) Then
             Dim dirInfo As New IO.DirectoryInfo(Me.FilePath)
             For Each ext In Me.LegacyExtensions
                 Dim IMMfiles() As System.IO.FileInfo = dirInfo.GetFiles(("*." & ext))
@@ -559,6 +559,7 @@ Public Class ctlAppPgmGrid
             MsgBox("Error loading these files:" & err, MsgBoxStyle.SystemModal, "Error Loading Files")
         End If
 
+        If Thread.CurrentThread IsNot fileRetreiver Then Return
         Dim callback As New UICallerDelegate(AddressOf SetItemsSource)
         Me.Dispatcher.BeginInvoke(System.Windows.Threading.DispatcherPriority.Input, callback, items)
     End Sub
@@ -570,7 +571,12 @@ Public Class ctlAppPgmGrid
         Dim hash1, hash2 As String
         hash1 = ComputeHash(OEM_Code & Me._oemCode, "MD5", Encoding.UTF8.GetBytes(Me._oemCode))
         hash2 = ComputeHash(OEM_Code, "SHA1", Encoding.UTF8.GetBytes(SLT2))
-        serverFiles = _ws.GetFilesByOEMCode(OEM_Code, hash1, hash2, Me._oemCode)
+        Try
+            serverFiles = _ws.GetFilesByOEMCode(OEM_Code, hash1, hash2, Me._oemCode)
+        Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
+            serverFiles = New List(Of ECM_Objects.ProgramMetadata)
+            MsgBox("Error loading server files:" & vbCr & vbTab & ex.Message, MsgBoxStyle.SystemModal, "Error Loading Files")
+        End Try
 
         For Each rec In serverFiles
             Dim appPgm As AppPgmDataItem = New AppPgmDataItem
@@ -596,6 +602,7 @@ Public Class ctlAppPgmGrid
             items.Add(appPgm)
         Next
 
+        If Thread.CurrentThread IsNot fileRetreiver Then Return
         Dim callback As New UICallerDelegate(AddressOf SetItemsSource)
         Me.Dispatcher.BeginInvoke(System.Windows.Threading.DispatcherPriority.Input, callback, items)
     End Sub
