@@ -251,7 +251,7 @@ Public MustInherit Class ctlBatchImport
 
     Private Sub OnImportPathValidating(sender As Object, e As EventArgs) Handles txtImportPath.LostFocus
         If Not IO.Directory.Exists(txtImportPath.Text) Then
-            txtImportPath.IsEnabled = False
+            txtImportPath.IsEnabled = True
             MessageBox.Show("Import Path value does not represent a valid path", "Input Error", MessageBoxButton.OK, MessageBoxImage.Error)
             btnStart.IsEnabled = False
         Else
@@ -266,7 +266,10 @@ Public MustInherit Class ctlBatchImport
             .Description = "Select the directory you want to import programs from"
             .ShowNewFolderButton = False
             .SelectedPath = ImportPath
-            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                ofDialog.Dispose()
+                Exit Sub
+            End If
             ImportPath = .SelectedPath
             'clear CurrentData
             CurrentData = New List(Of ctlBatchImportCSVFile.CSVData)
@@ -283,7 +286,7 @@ Public MustInherit Class ctlBatchImport
 
                     _importCurrentDataThreadStart = AddressOf Me.ImportCurrentDataThread
                     ' Loads the CSV data for the newly chosen folder on a thread-pool thread.
-                    _importCurrentDataAsyncResult = _importCurrentDataThreadStart.BeginInvoke(ImportPath, Nothing, Nothing)
+                    _importCurrentDataAsyncResult = _importCurrentDataThreadStart.BeginInvoke(ImportPath, AddressOf OnImportCurrentDataDone, _importCurrentDataThreadStart)
                 End If
             End If
         End With
@@ -309,7 +312,7 @@ Public MustInherit Class ctlBatchImport
             _importAsyncResult = _importThreadStart.BeginInvoke(ImportPath, _
                                                                 rbPublished.IsChecked.Value, _
                                                                 rbCSVFile.IsChecked.Value, _
-                                                                Nothing, Nothing)
+                                                                AddressOf OnImportDone, _importThreadStart)
         Else
             StopImport = True
             btnStart.Content = "Start"
@@ -318,10 +321,11 @@ Public MustInherit Class ctlBatchImport
     End Sub
 
     Private Sub OnCloseClick(sender As Object, e As EventArgs) Handles btnClose.Click
-        ' While an import runs, closing is deferred. UpdateImportComplete raises CloseEvent once
-        ' the worker reports completion.
+        ' While an import runs, it is stopped and closing is deferred. UpdateImportComplete raises
+        ' CloseEvent once the worker reports completion.
         If IsImporting Then
             ImportCancelled = True
+            StopImport = True
         Else
             RaiseEvent CloseEvent()
         End If
@@ -341,7 +345,7 @@ Public MustInherit Class ctlBatchImport
                 btnImportCSV.IsEnabled = True
 
                 _importCurrentDataThreadStart = AddressOf Me.ImportCurrentDataThread
-                _importCurrentDataAsyncResult = _importCurrentDataThreadStart.BeginInvoke(ImportPath, Nothing, Nothing)
+                _importCurrentDataAsyncResult = _importCurrentDataThreadStart.BeginInvoke(ImportPath, AddressOf OnImportCurrentDataDone, _importCurrentDataThreadStart)
             End If
         Else
             btnImportCSV.IsEnabled = True
@@ -378,7 +382,7 @@ Public MustInherit Class ctlBatchImport
                     btnImportCSV.IsEnabled = True
 
                     _importCurrentDataThreadStart = AddressOf Me.ImportCurrentDataThread
-                    _importCurrentDataAsyncResult = _importCurrentDataThreadStart.BeginInvoke(ImportPath, Nothing, Nothing)
+                    _importCurrentDataAsyncResult = _importCurrentDataThreadStart.BeginInvoke(ImportPath, AddressOf OnImportCurrentDataDone, _importCurrentDataThreadStart)
                 End If
             End If
         End If
@@ -698,13 +702,16 @@ Public MustInherit Class ctlBatchImport
 
             SizeF = g.MeasureString(value, sf, New PointF(0.0F, 0.0F), _
                                     stfFormat)
+            sf.Dispose()
 
             'NOTE: 100 = dpi
             If SizeF.ToSize.Width < ((LabelWidth * 100) - 20) Then
+                stfFormat.Dispose()
                 Return i
             End If
         Next
 
+        stfFormat.Dispose()
         Return 0
     End Function
 
@@ -717,6 +724,26 @@ Public MustInherit Class ctlBatchImport
 
     Friend MustOverride Sub ImportCurrentDataThread(ByVal importPath As String)
     Friend MustOverride Sub ImportThread(ByVal importPath As String, ByVal bolConvertAsPublished As Boolean, ByVal bolUseCSVFile As Boolean)
+
+    Private Sub OnImportDone(ByVal ar As IAsyncResult)
+        Try
+            CType(ar.AsyncState, ImportThreadDelegate).EndInvoke(ar)
+        Catch ex As Exception
+            Me.Dispatcher.Invoke(New Action(Sub() MessageBox.Show(ex.Message, "Import Error", MessageBoxButton.OK, MessageBoxImage.Error)))
+            UpdateImportComplete(True)
+            IsImporting = False
+        End Try
+    End Sub
+
+    Private Sub OnImportCurrentDataDone(ByVal ar As IAsyncResult)
+        Try
+            CType(ar.AsyncState, ImportCurrentDataThreadDelegate).EndInvoke(ar)
+        Catch ex As Exception
+            Me.Dispatcher.Invoke(New Action(Sub() MessageBox.Show(ex.Message, "Import Error", MessageBoxButton.OK, MessageBoxImage.Error)))
+            UpdateImportCurrentDataComplete(True)
+            IsImportingCurrentData = False
+        End Try
+    End Sub
 
 #End Region
 
@@ -731,7 +758,7 @@ Public MustInherit Class ctlBatchImport
     Friend Function GetWidth() As Double
         Try
             Return Convert.ToDouble(txtWidth.Text)
-        Catch ex As Exception
+        Catch ex As Exception When Not Me.Dispatcher.CheckAccess()
             'need to do this since function may be called from a non-UI thread
             'so we call it on the Dispatcher thread and return it to the invoking thread
             Return CDbl(Me.Dispatcher.Invoke(New GetValueDelegate(Function() GetWidth())))
@@ -741,7 +768,7 @@ Public MustInherit Class ctlBatchImport
     Friend Function GetHeight() As Double
         Try
             Return Convert.ToDouble(txtHeight.Text)
-        Catch ex As Exception
+        Catch ex As Exception When Not Me.Dispatcher.CheckAccess()
             'need to do this since function may be called from a non-UI thread
             'so we call it on the Dispatcher thread and return it to the invoking thread
             Return CDbl(Me.Dispatcher.Invoke(New GetValueDelegate(Function() GetHeight())))
