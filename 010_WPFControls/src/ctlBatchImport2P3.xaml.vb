@@ -261,6 +261,7 @@ Public Class ctlBatchImport2P3
                 Me.ImportPath = .SelectedPath
             End If
         End With
+        dlg.Dispose()
 
     End Sub
 
@@ -281,7 +282,7 @@ Public Class ctlBatchImport2P3
             Me._importThreadStart = New ImportThreadDelegate(AddressOf Me.ImportThread)
             ' BeginInvoke runs ImportThread on a thread-pool thread. Every control access from
             ' there has to go through the Dispatcher fallbacks below.
-            Me._importAsyncResult = Me._importThreadStart.BeginInvoke(ImportPath, Nothing, Nothing)
+            Me._importAsyncResult = Me._importThreadStart.BeginInvoke(ImportPath, AddressOf OnImportDone, Me._importThreadStart)
         Else
             Me.StopImport = True
         End If
@@ -529,7 +530,7 @@ Public Class ctlBatchImport2P3
 
             ' Checked once per file, so a file already started is converted and saved in full
             ' before the loop stops.
-            If Me.StopImport Then Exit For
+            If Me.StopImport OrElse Me.ImportCancelled Then Exit For
 
             fileInfo = importList(i)
             fileName = fileInfo.Name
@@ -648,10 +649,21 @@ Public Class ctlBatchImport2P3
 
     End Sub
 
+    Private Sub OnImportDone(ByVal ar As IAsyncResult)
+        Try
+            CType(ar.AsyncState, ImportThreadDelegate).EndInvoke(ar)
+        Catch ex As Exception
+            Me.Dispatcher.Invoke(New Action(Sub() MessageBox.Show(ex.Message, "Import Error", MessageBoxButton.OK, MessageBoxImage.Error)))
+            UpdateImportComplete(True)
+            Me.IsImporting = False
+        End Try
+    End Sub
+
     Private Function GetWidth() As Double
         Try
             Return Convert.ToDouble(txtWidth.Text)
         Catch ex As Exception
+            If Me.Dispatcher.CheckAccess() Then Throw
             Return CDbl(Me.Dispatcher.Invoke(New GetValueDelegate(Function() GetWidth())))
         End Try
     End Function
@@ -660,6 +672,7 @@ Public Class ctlBatchImport2P3
         Try
             Return Convert.ToDouble(txtHeight.Text)
         Catch ex As Exception
+            If Me.Dispatcher.CheckAccess() Then Throw
             Return CDbl(Me.Dispatcher.Invoke(New GetValueDelegate(Function() GetHeight())))
         End Try
     End Function
@@ -702,8 +715,11 @@ Public Class ctlBatchImport2P3
         ' - 20, e.g. under 180 for a width of 2. If even size 1 is too wide, the loop finishes
         ' with fontSize at 0 and 0 is returned.
         For fontSize = 25 To 1 Step -1
-            If g.MeasureString(value, New System.Drawing.Font("Tahoma", fontSize), New System.Drawing.PointF(0, 0), eStrFormat).ToSize.Width < (LabelWidth * 100) - 20 Then Exit For
+            Using sf As New System.Drawing.Font("Tahoma", fontSize)
+                If g.MeasureString(value, sf, New System.Drawing.PointF(0, 0), eStrFormat).ToSize.Width < (LabelWidth * 100) - 20 Then Exit For
+            End Using
         Next
+        eStrFormat.Dispose()
         Return fontSize
     End Function
 
