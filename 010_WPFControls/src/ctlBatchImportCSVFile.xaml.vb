@@ -132,7 +132,7 @@ Public Class ctlBatchImportCSVFile
             ' Each line needs at least three comma-separated fields, or four for MotorCapacitor,
             ' otherwise the indexing below throws IndexOutOfRangeException. Extra fields are
             ' ignored.
-            arrItems = Split(strLineData, ",")
+            arrItems = Split(strLineData, ",").Select(Function(strItem) strItem.Trim(" "c, Chr(0), vbLf, vbCr)).ToArray
 
             ' An entry whose ProgramName equals the trimmed second field is replaced in place, and
             ' otherwise the line is appended. Only the first match counts. With "P1" already
@@ -187,7 +187,7 @@ Public Class ctlBatchImportCSVFile
         'Add the last line
         If Not strLineData.Trim(" "c, Chr(0), vbLf, vbCr) = "" Then
             arrItems = New String() {"", "", "", ""}
-            arrItems = Split(strLineData, ",")
+            arrItems = Split(strLineData, ",").Select(Function(strItem) strItem.Trim(" "c, Chr(0), vbLf, vbCr)).ToArray
             bolFoundItemInCurrentData = False
             structCSVData = New CSVData
             For Each dataItem In lstData
@@ -298,6 +298,7 @@ Public Class ctlBatchImportCSVFile
             FormatCSVTable(fgData)
         Catch ex As Exception
             MsgBox(ex.Message)
+            If Not sstream Is Nothing Then sstream.Dispose()
             ' On any read or parse error the pending import is emptied, so a later Save keeps
             ' CurrentData unchanged.
             ImportedData = New List(Of CSVData)
@@ -315,75 +316,78 @@ Public Class ctlBatchImportCSVFile
         Dim saveFileDialog As New Forms.SaveFileDialog
         Dim sstreamWrite As IO.Stream = Nothing
         Dim chrData() As Byte = {}
-        With saveFileDialog
-            .Filter = "All files (*.*)|*.*|CSV files (*.csv)|*.csv"
-            .FilterIndex = 2
-            .FileName = CSVFilename
-            If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                CSVFilename = .FileName
-                If IO.File.Exists(CSVFilename) Then
-                    IO.File.Delete(CSVFilename)
-                    sstreamWrite = .OpenFile()
-                Else
-                    sstreamWrite = .OpenFile()
-                End If
+        Try
+            With saveFileDialog
+                .Filter = "All files (*.*)|*.*|CSV files (*.csv)|*.csv"
+                .FilterIndex = 2
+                .FileName = CSVFilename
+                If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    CSVFilename = .FileName
+                    If IO.File.Exists(CSVFilename) Then
+                        IO.File.Delete(CSVFilename)
+                        sstreamWrite = .OpenFile()
+                    Else
+                        sstreamWrite = .OpenFile()
+                    End If
 
-                If Not sstreamWrite Is Nothing Then
-                    For Each data As CSVData In ImportedData
-                        For Each chrAppName In data.ApplicationName
-                            ReDim Preserve chrData(chrData.Length)
-                            ' Each character is written as one byte, mirroring the
-                            ' byte-per-character read in ImportCSVData. Convert.ToByte throws
-                            ' OverflowException for characters above U+00FF.
-                            chrData(chrData.Length - 1) = Convert.ToByte(chrAppName)
-                        Next
-                        ReDim Preserve chrData(chrData.Length)
-                        chrData(chrData.Length - 1) = Convert.ToByte(","c)
-                        For Each chrProgName In data.ProgramName
-                            ReDim Preserve chrData(chrData.Length)
-                            chrData(chrData.Length - 1) = Convert.ToByte(chrProgName)
-                        Next
-                        ReDim Preserve chrData(chrData.Length)
-                        chrData(chrData.Length - 1) = Convert.ToByte(","c)
-                        ' An empty part number is written as the program name, the same default
-                        ' the CSVData constructor applies.
-                        If Not data.PartNumber = "" Then
-                            For Each chrProgName In data.PartNumber
+                    If Not sstreamWrite Is Nothing Then
+                        For Each data As CSVData In ImportedData
+                            For Each chrAppName In data.ApplicationName
                                 ReDim Preserve chrData(chrData.Length)
-                                chrData(chrData.Length - 1) = Convert.ToByte(chrProgName)
+                                ' Each character is written as one byte, mirroring the
+                                ' byte-per-character read in ImportCSVData. Convert.ToByte throws
+                                ' OverflowException for characters above U+00FF.
+                                chrData(chrData.Length - 1) = Convert.ToByte(chrAppName)
                             Next
-                        Else
+                            ReDim Preserve chrData(chrData.Length)
+                            chrData(chrData.Length - 1) = Convert.ToByte(","c)
                             For Each chrProgName In data.ProgramName
                                 ReDim Preserve chrData(chrData.Length)
                                 chrData(chrData.Length - 1) = Convert.ToByte(chrProgName)
                             Next
-                        End If
-                        ' Voltage is written only for MotorCapacitor, giving "App,Prog,Part,Volt"
-                        ' or "App,Prog,Part". "A,P1,P1,230" plus the CR is 12 bytes.
-                        If _mptMotorType = UserMemory.ProductTypes.MotorCapacitor Then
                             ReDim Preserve chrData(chrData.Length)
                             chrData(chrData.Length - 1) = Convert.ToByte(","c)
-                            For Each chrProgName In data.Voltage
+                            ' An empty part number is written as the program name, the same default
+                            ' the CSVData constructor applies.
+                            If Not data.PartNumber = "" Then
+                                For Each chrProgName In data.PartNumber
+                                    ReDim Preserve chrData(chrData.Length)
+                                    chrData(chrData.Length - 1) = Convert.ToByte(chrProgName)
+                                Next
+                            Else
+                                For Each chrProgName In data.ProgramName
+                                    ReDim Preserve chrData(chrData.Length)
+                                    chrData(chrData.Length - 1) = Convert.ToByte(chrProgName)
+                                Next
+                            End If
+                            ' Voltage is written only for MotorCapacitor, giving "App,Prog,Part,Volt"
+                            ' or "App,Prog,Part". "A,P1,P1,230" plus the CR is 12 bytes.
+                            If _mptMotorType = UserMemory.ProductTypes.MotorCapacitor Then
                                 ReDim Preserve chrData(chrData.Length)
-                                chrData(chrData.Length - 1) = Convert.ToByte(chrProgName)
-                            Next
-                        End If
-                        ReDim Preserve chrData(chrData.Length)
-                        ' Records end with CR only, matching the byte 13 split on import.
-                        chrData(chrData.Length - 1) = Convert.ToByte(13)
+                                chrData(chrData.Length - 1) = Convert.ToByte(","c)
+                                For Each chrProgName In data.Voltage
+                                    ReDim Preserve chrData(chrData.Length)
+                                    chrData(chrData.Length - 1) = Convert.ToByte(chrProgName)
+                                Next
+                            End If
+                            ReDim Preserve chrData(chrData.Length)
+                            ' Records end with CR only, matching the byte 13 split on import.
+                            chrData(chrData.Length - 1) = Convert.ToByte(13)
 
-                        sstreamWrite.Write(chrData, 0, chrData.Length)
-                        ' The buffer is emptied after each record so every record is written once.
-                        ReDim chrData(-1)
-                    Next
+                            sstreamWrite.Write(chrData, 0, chrData.Length)
+                            ' The buffer is emptied after each record so every record is written once.
+                            ReDim chrData(-1)
+                        Next
+                    End If
+
+                    MsgBox("Data successfully exported to CSV file: " & CSVFilename, , "Export CSV File")
                 End If
+            End With
 
-                MsgBox("Data successfully exported to CSV file: " & CSVFilename, , "Export CSV File")
-            End If
-        End With
-
-        saveFileDialog.Dispose()
-        If Not sstreamWrite Is Nothing Then sstreamWrite.Dispose()
+        Finally
+            saveFileDialog.Dispose()
+            If Not sstreamWrite Is Nothing Then sstreamWrite.Dispose()
+        End Try
         chrData = Nothing
     End Sub
 
