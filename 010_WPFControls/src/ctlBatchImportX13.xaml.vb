@@ -169,6 +169,8 @@ Public Class ctlBatchImportX13
 
             ' Restarts for each file, so suffix numbering begins again for every source file.
             Dim cntr2 As Integer = 0
+            bolCreatedModel = False
+            strAppFile = ""
 
             'Convert files to ECM application
 
@@ -206,16 +208,16 @@ Public Class ctlBatchImportX13
 
                         cntr2 = 0
 
-                        For Each xMdl As ECM_Model_X13 In x13App.Models
+                        For Each xMdl As ECM_Model In x13App.Models
 
                             bolCreatedModel = False
 
                             ' One model that cannot cross leaves the loop with bolCreatedModel
                             ' False, so the app is not saved. Hex files already written for
                             ' earlier models stay on disk.
-                            If xMdl.EE.OKToCrossProgram(UserMemory.ProductTypes.GenI_Endura, xMdl.EE.ModelOverrides) Then
+                            If TypeOf xMdl Is ECM_Model_X13 AndAlso xMdl.EE.OKToCrossProgram(UserMemory.ProductTypes.GenI_Endura, xMdl.EE.ModelOverrides) Then
 
-                                endModel = New ECM_Model_Endura(xMdl)
+                                endModel = New ECM_Model_Endura(CType(xMdl, ECM_Model_X13))
                                 ' Set for every model, so the app ends up named after the last
                                 ' model converted.
                                 endApp.Info.AppName = endModel.MdlName
@@ -234,7 +236,7 @@ Public Class ctlBatchImportX13
 
                                     For Each pgmData As ctlBatchImportCSVFile.CSVData In myData
 
-                                        If x13App.Info.AppName = pgmData.ApplicationName AndAlso xMdl.MdlName = pgmData.OriginalProgramName Then
+                                        If (x13App.Info.AppName = pgmData.ApplicationName OrElse fileNameNoExtension = pgmData.ApplicationName) AndAlso xMdl.MdlName = pgmData.OriginalProgramName Then
 
                                             endModel.MdlName = pgmData.ProgramName
                                             endModel.OEMPartNumber = pgmData.PartNumber
@@ -367,7 +369,7 @@ Public Class ctlBatchImportX13
 
                                         For Each pgmData As ctlBatchImportCSVFile.CSVData In myData
 
-                                            If x13App.Info.AppName = pgmData.ApplicationName AndAlso xMdl.MdlName = pgmData.OriginalProgramName Then
+                                            If (x13App.Info.AppName = pgmData.ApplicationName OrElse fileNameNoExtension = pgmData.ApplicationName) AndAlso xMdl.MdlName = pgmData.OriginalProgramName Then
 
                                                 xOneModel.MdlName = pgmData.ProgramName
                                                 xOneModel.OEMPartNumber = pgmData.PartNumber
