@@ -5,6 +5,7 @@ Imports ECM_Toolbox_Exception_Lib
 Imports ECM_Objects
 Imports System.Windows.Controls
 Imports System.ComponentModel
+Imports System.Threading.Tasks
 
 Public Class ctlCableTesting
     Private blnStopRequested As Boolean = False
@@ -67,14 +68,14 @@ Public Class ctlCableTesting
         End If
     End Sub
 
-    Private Sub StartCableTests()
+    Private Async Sub StartCableTests()
         While Not blnStopRequested
             ' The count grows only while the box holds a number. The loop ends on a failed test or
             ' a stop request, then disconnects and restores the caption.
             If IsNumeric(txtCableTestCount.Text) Then
                 txtCableTestCount.Text = txtCableTestCount.Text + 1
             End If
-            If Not ComPort.TestCableConnections(64, CType(-1, UserMemory.ProductTypes)) Then Exit While
+            If Not Await Task.Run(Function() ComPort.TestCableConnections(64, CType(-1, UserMemory.ProductTypes))) Then Exit While
         End While
         ComPort.Disconnect(False)
         cmdCableTest.Content = "Start"
