@@ -53,8 +53,10 @@ Public Class ctlErrorMessageDisplay
     ''' the UI thread and hides the number and icon.
     ''' </summary>
     Public Sub DisplayMessage(ByVal MessageToDisplay As String)
-        message = MessageToDisplay
-        Me.Dispatcher.Invoke(DirectCast(AddressOf Display, Action), Windows.Threading.DispatcherPriority.Normal)
+        Me.Dispatcher.Invoke(DirectCast(Sub()
+                                            message = MessageToDisplay
+                                            Display()
+                                        End Sub, Action), Windows.Threading.DispatcherPriority.Normal)
     End Sub
 
     Private Sub Display()
