@@ -38,8 +38,10 @@ Public Class ctlMotorProductType
             txtMotorType.Text = value
             ' Names over 10 characters, e.g. an 11-character name, drop from the XAML size of 26
             ' to 22 so they fit the 120-wide tile.
-            If value.Length > 10 Then
+            If value IsNot Nothing AndAlso value.Length > 10 Then
                 txtMotorType.FontSize = 22
+            Else
+                txtMotorType.FontSize = 26
             End If
         End Set
     End Property
