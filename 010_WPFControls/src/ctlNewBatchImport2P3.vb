@@ -206,12 +206,9 @@ Public Class ctlNewBatchImport2P3 : Inherits ctlBatchImport
 
             'Setting Part Number if CSVData exists for the model and doesn't equal "GEM"
             If ext.ToUpper <> "GEM" Then
-                appFilename = app.Info.FileSpec.Split(".")(0)
-                ' Mid is 1-based and LastIndexOf is 0-based, so +2 starts just after the last
-                ' backslash. For "C:\Data\Fan (2)" the index is 7 and Mid starts at 9, giving "Fan
-                ' (2)". A renamed file therefore only matches a CSV ApplicationName that includes
-                ' its suffix.
-                appFilename = Mid(appFilename, appFilename.LastIndexOf("\") + 2)
+                ' Matched like the current-data scan names its rows: the source file's text before
+                ' the first dot, whatever the data folder or a renamed application file is called.
+                appFilename = filename.Split(".")(0)
 
                 ' The first matching CSV row wins. If no row matches, the part number is left
                 ' unset.
