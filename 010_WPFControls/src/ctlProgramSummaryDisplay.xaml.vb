@@ -245,6 +245,7 @@ Public Class ctlProgramSummaryDisplay
         Dim frm As New RegalBeloit.Reports.ReportPrinter
 
         For Each lbl As String In Label
+            If lbl Is Nothing Then Continue For
             Dim i As String = lbl
             ' TransactionInfo is substituted first, so any <TextFromFileN> token inside the
             ' transaction text is then replaced by file text too.
