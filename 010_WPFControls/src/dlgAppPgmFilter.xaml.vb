@@ -227,6 +227,12 @@ Public Class dlgAppPgmFilter
                 ' On rename, the program is taken out of the collection, renamed, then added
                 ' back, rather than renamed in place.
                 If mdl.MdlName <> dlg.txtMtrPgmName.Text Then
+                    For Each om As ECM_Objects.ECM_Model In ecmApp.Models
+                        If om IsNot mdl AndAlso om.MdlName = dlg.txtMtrPgmName.Text Then
+                            MsgBox("Motor Program by that name already exists.  Motor program not changed.", , "Name Error")
+                            Return
+                        End If
+                    Next
                     ecmApp.Models.Remove(mdl)
                     mdl.MdlName = dlg.txtMtrPgmName.Text
                     ecmApp.Models.Add(mdl)
