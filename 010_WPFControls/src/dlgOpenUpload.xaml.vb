@@ -326,6 +326,8 @@ Partial Public Class dlgOpenUpload
                     Me.Visibility = Windows.Visibility.Visible
                     Me.pgmDialog.ReloadLocalApps()
 
+                Else
+                    Me.Visibility = Windows.Visibility.Visible
                 End If
             End Sub
             #End Region
