@@ -109,7 +109,10 @@ Public Class func2P3Label
 
         Dim intFontSize As Integer = 25
         While intFontSize > 3
-            Dim rInfoStringSize As Size = g.MeasureString(value, New Font("Tahoma", intFontSize), New PointF(0, 0), strFormat).ToSize()
+            Dim rInfoStringSize As Size
+            Using fntMeasure As New Font("Tahoma", intFontSize)
+                rInfoStringSize = g.MeasureString(value, fntMeasure, New PointF(0, 0), strFormat).ToSize()
+            End Using
             If rInfoStringSize.Width < (LabelWidth * 100 - 20) Then
                 Return intFontSize
             End If
@@ -465,6 +468,7 @@ Public Class func2P3Label
                 y += sz.Height
             End If
         Next
+        graphics.Dispose()
         rPrintData.PageSettings_Landscape = False        'Versalink PPLA Returns a 0 or 1 ? so must flip to get lanscape on.
         ' In portrait with a taller-than-wide label the page dimensions are swapped, so width
         ' 1 and height 3 give a 3 by 1 page. This matches the text fitted against LabelHeight.
