@@ -384,12 +384,8 @@ Public Class Lab_Configuration
             ' other editor shape makes this cast throw, which surfaces as a LabEditorException.
             Dim EditText As String = CType(CType(CType(e.Editor, Border).Child, C1.WPF.FlexGrid.C1FlexComboBox), TextBox).Text
 
-            Dim iOffset As Int64 = CType(e.Row, Int64)
-
-            ' The map row is found by ID equal to the grid row index plus one, so grid row n must
-            ' hold the parameter with ID n+1. This holds only while the listed rows have
-            ' consecutive IDs from 1.
-            Dim dr As DataRow = m_EE.EEMap.GetRowForID(CStr(iOffset + 1))
+            ' The map row is found by the ID held in the edited grid row's ID column.
+            Dim dr As DataRow = m_EE.EEMap.GetRowForID(CStr(g1(e.Row, 0)))
 
             Dim intMax As Int32
             Dim intMin As Int32
