@@ -254,10 +254,9 @@ Public Class DrawableRectangle
     Public Overrides Sub Draw(ByVal dc As Windows.Media.DrawingContext, Optional ByVal DrawScale As Single = 1)
 
         ' Draw changes the stored coordinates: each side is forced to at least 10 units (10/96
-        ' inch). A rectangle whose X2 or Y2 lies before X1 or Y1 is reset to 10 units from X1 or
-        ' Y1.
-        If Me.X2 < (Me.X1 + 10) Then Me.X2 = Me.X1 + 10
-        If Me.Y2 < (Me.Y1 + 10) Then Me.Y2 = Me.Y1 + 10
+        ' inch), keeping X2 or Y2 on its side of X1 or Y1.
+        If Math.Abs(Me.X2 - Me.X1) < 10 Then Me.X2 = If(Me.X2 < Me.X1, Me.X1 - 10, Me.X1 + 10)
+        If Math.Abs(Me.Y2 - Me.Y1) < 10 Then Me.Y2 = If(Me.Y2 < Me.Y1, Me.Y1 - 10, Me.Y1 + 10)
         Dim Rect As Global.System.Windows.Rect = Me.GetBoundsF()
         dc.DrawRectangle(New Windows.Media.SolidColorBrush(Me.FillColor), New Windows.Media.Pen(New Windows.Media.SolidColorBrush(Me.ForeColor), Me.LineWidth), Rect)
         If Me.EditMode AndAlso Me.IsSelected Then Me.DrawGrabRect(dc, Rect)
