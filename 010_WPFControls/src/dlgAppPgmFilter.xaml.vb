@@ -341,6 +341,8 @@ Public Class dlgAppPgmFilter
             _cmplr.SaveApplication(tApp)
             Me.Visibility = Windows.Visibility.Visible
             Me._uploader.ReloadLocalApps()
+        Else
+            Me.Visibility = Windows.Visibility.Visible
         End If
     End Sub
 
