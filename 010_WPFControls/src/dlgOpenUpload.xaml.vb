@@ -191,8 +191,14 @@ Partial Public Class dlgOpenUpload
 
                         If editor.ShowDialog = True Then
 
-                            'Change file name if it changes.  (note:dialog validates all the field that need validation other than uniqueness of program name which can't be done in this location)
+                            'Change file name if it changes.  (note:dialog validates all the field that need validation other than uniqueness of program name, checked here)
                             If Not (thisMdl.MdlName = editor.txtMtrPgmName.Text) Then
+                                For Each mdl As ECM_Objects.ECM_Model In originalApp.Models
+                                    If (mdl.MdlName = editor.txtMtrPgmName.Text) Then
+                                        MsgBox("Motor Program by that name already exists.  Motor program not changed.", MsgBoxStyle.OkOnly, "Name Error")
+                                        Exit Sub
+                                    End If
+                                Next
                                 originalApp.Models.Remove(thisMdl)
                                 thisMdl.MdlName = editor.txtMtrPgmName.Text
                                 originalApp.Models.Add(thisMdl)
