@@ -313,6 +313,13 @@ Public Class dlgOpenUpload
             dlg.txtNotes.Text = cpu.Notes
             If dlg.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 If cpu.MdlName <> dlg.txtMtrPgmName.Text Then
+                    For Each m As ECM_Objects.ECM_Model In app.Models
+                        If m.MdlName = dlg.txtMtrPgmName.Text Then
+                            MsgBox("Motor Program by that name already exists.  Motor program not changed.", , "Name Error")
+                            dlg.Dispose()
+                            Return
+                        End If
+                    Next
                     app.Models.Remove(cpu)
                     cpu.MdlName = dlg.txtMtrPgmName.Text
                     app.Models.Add(cpu)
@@ -436,6 +443,8 @@ Public Class dlgOpenUpload
             Me.Visible = True
             _uploader.ReloadLocalApps()
 
+        Else
+            Me.Visible = True
         End If
         Return
     End Sub
