@@ -5,7 +5,8 @@ Imports Gdi = System.Drawing
 Imports WinForms = System.Windows.Forms
 
 ''' <summary>
-''' The label canvas: shows a DrawablePicture at PageScale, with optional rulers, margins and
+''' The label canvas: shows a DrawablePicture at 1 / PageScale (the label editor's zoom is the
+''' inverse of PageScale: it divides PageScale to zoom in), with optional rulers, margins and
 ''' gridlines, and edits it with the current tool (the pointer selects and drags; the other tools
 ''' draw a new line, rectangle, ellipse, image, text or barcode). Every change is kept for Undo and
 ''' Redo. Drawables draw into a WPF DrawingContext, so the picture is rendered to a bitmap and the
@@ -282,7 +283,7 @@ Public Class ReportEditor
 
     Public Sub RefreshDrawing()
         If _canvas IsNot Nothing Then _canvas.Dispose()
-        _canvas = Render(_pageScale, False)
+        _canvas = Render(1 / _pageScale, False)
         AutoScrollMinSize = New Gdi.Size(_canvas.Width + RulerWidth * 2, _canvas.Height + RulerWidth * 2)
         Invalidate()
     End Sub
@@ -304,7 +305,7 @@ Public Class ReportEditor
         Dim g As Gdi.Graphics = e.Graphics
         Dim o As Gdi.Point = Origin
         g.DrawImage(_canvas, o)
-        Dim inch As Single = Dpi * _pageScale
+        Dim inch As Single = Dpi / _pageScale
         If _showGridlines Then
             Using pen As New Gdi.Pen(Gdi.Color.LightGray)
                 For x As Single = 0 To _canvas.Width Step inch / 4
@@ -346,7 +347,7 @@ Public Class ReportEditor
 
     ''' <summary>The mouse position in drawing units.</summary>
     Private Function ToDrawing(ByVal location As Gdi.Point) As Gdi.Point
-        Return New Gdi.Point(CInt((location.X - Origin.X) / _pageScale), CInt((location.Y - Origin.Y) / _pageScale))
+        Return New Gdi.Point(CInt((location.X - Origin.X) * _pageScale), CInt((location.Y - Origin.Y) * _pageScale))
     End Function
 
     Protected Overrides Sub OnMouseDown(e As WinForms.MouseEventArgs)
