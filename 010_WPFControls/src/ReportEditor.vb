@@ -372,7 +372,7 @@ Public Class ReportEditor
             Case ToolModeOptions.Image
                 _newDrawable = New DrawableImage(Nothing, Colors.Black, 0, p.X, p.Y, p.X, p.Y)
             Case ToolModeOptions.Text
-                _newDrawable = New DrawableText(DrawableText.TextContentType.Fixed, "Text", Colors.Black, p.X, p.Y, p.X, p.Y) With {.Font = CurrentFont}
+                _newDrawable = New DrawableText(DrawableText.TextContentType.Fixed, "Text", Colors.Black, p.X, p.Y, p.X, p.Y) With {.Font = CurrentFont, .FontColor = Colors.Black}
             Case ToolModeOptions.BarCode
                 _newDrawable = New DrawableBarcode(Colors.Black, 0, p.X, p.Y, p.X, p.Y)
         End Select
