@@ -221,7 +221,7 @@ Partial Public Class Ctl_Diagnostic
     End Function
 
     Private Function GetHP(ByVal HorsePower As SecondaryUserMemory.HP) As String
-        Select Case DirectCast(HorsePower, SecondaryUserMemory.HP)
+        Select Case HorsePower
             Case SecondaryUserMemory.HP.TwoHundrethsFull
                 Return "1"
             Case SecondaryUserMemory.HP.ThreeQuartoFull

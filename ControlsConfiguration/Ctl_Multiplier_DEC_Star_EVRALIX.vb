@@ -468,7 +468,7 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
 
     Private Sub ReadConstantAirflowFromEE()
         'convert max flow in selected unit before passing it to control.
-        Dim intValue As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(CType(EE, UserMemory5P0).AirflowDemandMax, Double), UnitsType.CFM, If(EE.DemandUnits = UnitsType.Percentage, UnitsType.CFM, EE.DemandUnits))
+        Dim intValue As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(EE, UserMemory5P0).AirflowDemandMax, UnitsType.CFM, If(EE.DemandUnits = UnitsType.Percentage, UnitsType.CFM, EE.DemandUnits))
         _maxAirflowTxt.Text = intValue.ToString("F0")
         _airFlowConstCtrl.ConstantA1 = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.A1)
         _airFlowConstCtrl.ConstantA2 = CType(EE, UserMemory5P0).DemandConstant_Airflow(UserMemory.ConstantLetter.A2)
@@ -587,7 +587,7 @@ Public Class Ctl_Multiplier_DEC_Star_EVRALIX
         End If
         ' The upper limit is DemandMax converted into the display units, so the entry and the
         ' limit are compared in the same units.
-        Dim maxOut As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(CType(EE, UserMemory5P0).DemandMax, Double), UnitsType.CFM, If(EE.DemandUnits = UnitsType.Percentage, UnitsType.CFM, EE.DemandUnits))
+        Dim maxOut As Double = CType(EE, UserMemory5P0).ConvertDemand(CType(EE, UserMemory5P0).DemandMax, UnitsType.CFM, If(EE.DemandUnits = UnitsType.Percentage, UnitsType.CFM, EE.DemandUnits))
         Dim maxOutStr As String = "ft^3/m"
         If EE.DemandUnits = UnitsType.CMH Then
             maxOutStr = "m^3/h"

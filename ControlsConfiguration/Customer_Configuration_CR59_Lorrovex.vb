@@ -618,7 +618,7 @@ Public Class Customer_Configuration_CR59_Lorrovex
 
 
     Private Sub tapsgrid_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles tapsgrid.ValidateEdit
-        Dim _content As String = CType(tapsgrid.Editor.Text, String)
+        Dim _content As String = tapsgrid.Editor.Text
         Dim row As Integer = e.Row
         Dim col As Integer = e.Col
 

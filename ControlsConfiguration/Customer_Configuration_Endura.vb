@@ -173,7 +173,7 @@ Public Class Customer_Configuration_Endura
             Try
                 ' The low speed combo is reloaded from EE on every refresh. Its handler writes the
                 ' same flag back, and the refresh it starts is a no-op under the guard.
-                If CType(CType(Me.EE, UserMemoryEndura), UserMemoryX13).LowSpeedLimitFlag Then
+                If CType(Me.EE, UserMemoryEndura).LowSpeedLimitFlag Then
                     cboLowSpdLim.Text = "400 RPM"
                 Else
                     cboLowSpdLim.Text = "600 RPM"

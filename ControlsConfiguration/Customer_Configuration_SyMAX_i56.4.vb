@@ -245,8 +245,8 @@ Partial Public Class Customer_Configuration_SyMAX_i56
         End If
 
         ' Both levels are converted from bytes into the current regulation mode's display units.
-        Dim TurnOffDemand As Double = CDbl(CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.First)))
-        Dim TurnOnDemand As Double = CDbl(CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.Second)))
+        Dim TurnOffDemand As Double = CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.First))
+        Dim TurnOnDemand As Double = CType(EE, UserMemorySyMAXi56).DemandFromByteValueByRegMode(EE.PWMDemand(PWMDemandLevel.Second))
 
         If chkInvertedSignal.Checked Then
             ' Inverted mapping mirrors the byte before scaling to percent. For example, point 51

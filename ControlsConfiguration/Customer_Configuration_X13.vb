@@ -1216,7 +1216,7 @@ Public Class Customer_Configuration_X13
                         EE.Demand(tap) = Convert.ToInt16((temptq / 100.0) * 255)
 
                         'update torque to real torque based on horsepower and percent output. 
-                        Select Case CType(cboHP.Text, String)
+                        Select Case cboHP.Text
                             Case Is = "1"
                                 ThisHP = ECM_Objects.UserMemory.HP.One
                             Case Is = "3/4"
