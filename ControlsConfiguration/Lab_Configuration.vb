@@ -52,8 +52,7 @@ Partial Public Class Lab_Configuration
 
     Public Property EE() As UserMemory
         Get
-            Dim t As UserMemory = Me.m_EE
-            Return t
+            Return Me.m_EE
         End Get
         Set(ByVal Value As UserMemory)
             ' A null value is ignored and the current memory stays in place.
