@@ -477,13 +477,13 @@ Public Class MotorProgrammingInterface
 
         Else 'this is a line file
             Dim LineProgram As ECM_Objects.ECM_Model_X13 = New ECM_Objects.ECM_Model_X13("")
-            Dim junk As String = String.Empty
+            Dim message As String = String.Empty
             OEM = FullFilePathAndName.Substring(FullFilePathAndName.LastIndexOf("."))
-            retVal = LineProgram.DistributorFile2P3(FullFilePathAndName, OEM, LabelDefinition, junk, False)
+            retVal = LineProgram.DistributorFile2P3(FullFilePathAndName, OEM, LabelDefinition, message, False)
 
             If retVal = String.Empty Then
                 Status_Code = 2000
-                Status_String = junk
+                Status_String = message
             End If
         End If
 
