@@ -200,7 +200,7 @@ Public Class frmEditor
 
     ''' <summary>
     ''' Shows the program's configuration report in the report viewer: the product family's own
-    ''' report where 003 has one, otherwise the general motor report of the mapped parameters.
+    ''' report where this program has one, otherwise the general motor report of the mapped parameters.
     ''' </summary>
     Friend Shared Sub PrintModelConfiguration(ByVal app As ECM_Application, ByVal mdl As ECM_Model)
         Dim ee As UserMemory = mdl.EE

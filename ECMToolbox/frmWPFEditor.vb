@@ -3,7 +3,7 @@ Imports ECM_Objects
 Imports WPF_Controls
 
 ''' <summary>
-''' The program editor of the products with WPF screens: 010's Ctl_Editor in an ElementHost.
+''' The program editor of the products with WPF screens: WPF_Controls' Ctl_Editor in an ElementHost.
 ''' Label copy and paste go to frmMain, which keeps the clipboard shared by all editors.
 ''' </summary>
 Public Class frmWPFEditor
