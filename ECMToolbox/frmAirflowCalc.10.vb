@@ -389,12 +389,12 @@ Partial Public Class frmAirflowCalc
                 Dim tq As Double = _tqUnitConverter.Convert(cfnMtrOpPoint.Value, TorqueUnits, UnitConverter.UnitOfMeasure.RefTorque)
                 blnSent = .SetTorqueDemand(tq)
                 ' Column 14 of the current row records the last command sent.
-                If blnSent Then grdECMData(grdECMData.Row, 14) = "Set Torque Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
+                If blnSent Then grdECMData(grdECMData.Row, ColumnSessionGridCheck.ActionsPerformed) = "Set Torque Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
             Else
                 Dim af As Double = _afUnitConverter.Convert(cfnMtrOpPoint.Value, AirflowUnits, UnitConverter.UnitOfMeasure.ActualAirflow)
                 ' The airflow demand is sent as a 16-bit integer.
                 blnSent = .SetAirFlowDemand(System.Convert.ToInt16(af))
-                If blnSent Then grdECMData(grdECMData.Row, 14) = "Set Air Flow Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
+                If blnSent Then grdECMData(grdECMData.Row, ColumnSessionGridCheck.ActionsPerformed) = "Set Air Flow Demand to " & cfnMtrOpPoint.Value & " using " & .Protocol.ToString
             End If
         End With
 
