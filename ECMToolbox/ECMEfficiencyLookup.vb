@@ -370,9 +370,9 @@ Partial Public Class ECMEfficiencyLookup
             If value1 < value2 Then
                 ' With 60 and 70 as the reference values and a fraction of 0.2, this gives (70 -
                 ' 60) * 0.2 + 60 = 62.
-                value = CType((value2 - value1) * TorquePct + value1, Double)
+                value = (value2 - value1) * TorquePct + value1
             Else
-                value = CType(value1 - (value1 - value2) * TorquePct, Double)
+                value = value1 - (value1 - value2) * TorquePct
             End If
             Return value
         Catch ex As Exception
