@@ -73,7 +73,7 @@ Partial Public Class frmMain
     Private Sub frmMain_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
         ' Group/macro Save saves the group/macro editor.
         mnuFileGroupSave.Enabled = TypeOf ActiveMdiChild Is frmMacros
-        If Globals.App.AllowGroupAndMacroFunctions Then CType(vlbMainToolbar.Groups("Grps/Macs"), ListBarGroup).Items("SaveGMFile").Enabled = mnuFileGroupSave.Enabled
+        If Globals.App.AllowGroupAndMacroFunctions Then vlbMainToolbar.Groups("Grps/Macs").Items("SaveGMFile").Enabled = mnuFileGroupSave.Enabled
         If Not ActiveMdiChild Is Nothing Then
             mnuFilePrint.Enabled = True
             ' Exact type matching is used here, while MenuStart uses TypeOf. A subclass of
