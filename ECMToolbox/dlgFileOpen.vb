@@ -611,21 +611,21 @@ CheckFailed:
     Private Sub cm1AppEdit_OnClick(ByVal sender As Object, ByVal e As EventArgs)
 
         Dim oAppEdit As ECM_Application = CType(tvApps.SelectedNode.Tag, ECM_Application)
-        Dim rswr As dlgFileNew = New dlgFileNew()
+        Dim dlgAppEdit As dlgFileNew = New dlgFileNew()
 
-        rswr.lblMotorType.Visible = False
-        rswr.cboMotorType.Visible = False
-        rswr.Text = "Application Edit"
-        rswr.txtAppName.Text = oAppEdit.Info.AppName
-        rswr.txtAppName.ReadOnly = True
-        rswr.txtAppNotes.Text = oAppEdit.Info.Notes
-        rswr.txtFilter.Text = oAppEdit.Info.PlantFilter
-        rswr.txtMtrPgmName.Visible = False
-        rswr.lblPgmName.Visible = False
+        dlgAppEdit.lblMotorType.Visible = False
+        dlgAppEdit.cboMotorType.Visible = False
+        dlgAppEdit.Text = "Application Edit"
+        dlgAppEdit.txtAppName.Text = oAppEdit.Info.AppName
+        dlgAppEdit.txtAppName.ReadOnly = True
+        dlgAppEdit.txtAppNotes.Text = oAppEdit.Info.Notes
+        dlgAppEdit.txtFilter.Text = oAppEdit.Info.PlantFilter
+        dlgAppEdit.txtMtrPgmName.Visible = False
+        dlgAppEdit.lblPgmName.Visible = False
 
-        If rswr.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            oAppEdit.Info.Notes = rswr.txtAppNotes.Text
-            oAppEdit.Info.PlantFilter = rswr.txtFilter.Text
+        If dlgAppEdit.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            oAppEdit.Info.Notes = dlgAppEdit.txtAppNotes.Text
+            oAppEdit.Info.PlantFilter = dlgAppEdit.txtFilter.Text
             Dim aFileCompiler As New ECM_ModelFileCompiler()
             aFileCompiler.SaveApplication(oAppEdit, "", "")
         End If
