@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class MySettings
 
     ''' <summary>
     ''' Every setting is the program's own (ECMApplication.Settings), so what Options > Settings saves
-    ''' is what 010 reads and writes.
+    ''' is what these controls read and write.
     ''' </summary>
     Default Public Overrides Property Item(ByVal propertyName As String) As Object
         Get
