@@ -41,7 +41,7 @@ Public Class DiscreteDemand_MPT_29
             Return EE.LimitFromByteValueByRegMode(EE.DemandLimit(Tap, UserMemory_MPT_29.TapLimit.MinLimit))
         End Get
         Set(ByVal value As Double)
-            EE.DemandLimit(Tap, UserMemory_MPT_29.TapLimit.MinLimit) = CByte(EE.ProperLimitInByte(value))
+            EE.DemandLimit(Tap, UserMemory_MPT_29.TapLimit.MinLimit) = EE.ProperLimitInByte(value)
             RaisePropertyChanged("MinLimit")
         End Set
     End Property
@@ -51,7 +51,7 @@ Public Class DiscreteDemand_MPT_29
             Return EE.LimitFromByteValueByRegMode(EE.DemandLimit(Tap, UserMemory_MPT_29.TapLimit.MaxLimit))
         End Get
         Set(ByVal value As Double)
-            EE.DemandLimit(Tap, UserMemory_MPT_29.TapLimit.MaxLimit) = CByte(EE.ProperLimitInByte(value))
+            EE.DemandLimit(Tap, UserMemory_MPT_29.TapLimit.MaxLimit) = EE.ProperLimitInByte(value)
             RaisePropertyChanged("MaxLimit")
         End Set
     End Property
