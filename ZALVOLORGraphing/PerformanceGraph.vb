@@ -988,7 +988,7 @@ Public Class PerformanceGraph
 
                 If Me.m_Lines.Count > 0 Then
                     For idx As Integer = 0 To Me.m_Lines.Count - 1
-                        Dim l As PerformanceGraphLine = CType(Me.m_Lines.Item(idx), PerformanceGraphLine)
+                        Dim l As PerformanceGraphLine = Me.m_Lines.Item(idx)
                         SyncLock l
                             l.SampleValue()
                         End SyncLock
