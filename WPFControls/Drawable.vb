@@ -155,11 +155,9 @@ Public MustInherit Class Drawable
     <System.ComponentModel.Browsable(False), XmlAttribute("ForeColor")> _
     Public Property ForeColorArgb() As Integer
         Get
-            Dim temp As String
             ' ToArgb packs alpha into the high byte, so opaque black becomes &HFF000000
             ' (-16777216).
-            temp = System.Drawing.Color.FromArgb(ForeColor.A, ForeColor.R, ForeColor.G, ForeColor.B).ToArgb
-            Return temp
+            Return System.Drawing.Color.FromArgb(ForeColor.A, ForeColor.R, ForeColor.G, ForeColor.B).ToArgb
         End Get
         Set(ByVal value As Integer)
             ' All four bytes are taken, alpha included. An integer whose high byte is 0 yields a
@@ -173,9 +171,7 @@ Public MustInherit Class Drawable
     <System.ComponentModel.Browsable(False), XmlAttribute("BackColor")> _
     Public Property FillColorArgb() As Integer
         Get
-            Dim temp As String
-            temp = System.Drawing.Color.FromArgb(FillColor.A, FillColor.R, FillColor.G, FillColor.B).ToArgb
-            Return temp
+            Return System.Drawing.Color.FromArgb(FillColor.A, FillColor.R, FillColor.G, FillColor.B).ToArgb
         End Get
         Set(ByVal value As Integer)
             Dim color As System.Drawing.Color = System.Drawing.Color.FromArgb(value)
