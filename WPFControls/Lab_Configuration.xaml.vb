@@ -214,18 +214,15 @@ Public Class Lab_Configuration
     ''' Word and long values appear in the ASCII column as decimal text, not characters.
     ''' </summary>
     Private Function ValueAsASCII(ByVal iVal As Int16) As String
-        Dim rtn As String = iVal.ToString
-        Return rtn
+        Return iVal.ToString
     End Function
 
     Private Function ValueAsASCII(ByVal iVal As Int32) As String
-        Dim rtn As String = iVal.ToString
-        Return rtn
+        Return iVal.ToString
     End Function
 
     Private Function ValueAsASCII(ByVal iVal As Int64) As String
-        Dim rtn As String = iVal.ToString
-        Return rtn
+        Return iVal.ToString
     End Function
 
     ''' <summary>
