@@ -633,8 +633,7 @@ Public Class Analyzer42fr
       Dim m As Double = (_vspdFullDemand - _vspdOffDemand) / (MaxDutyCycle - _vspdOffDC)
       Dim b As Double = _vspdOffDemand - (m * _vspdOffDC)
 
-      Dim rtn As Double = Math.Round(((m * dutyCycle) + b), 0)
-      Return rtn
+      Return Math.Round(((m * dutyCycle) + b), 0)
 
    End Function
 #End Region
