@@ -667,8 +667,7 @@ Public Class GrabHandle
     ' Returns non-zero if this grab handle contains this (x, y) point.
     Function IsAt(ByVal X As Single, ByVal Y As Single) As Object
         ' The handle rectangle is passed as left, top, right and bottom.
-        Dim Result As Object = Geometry.PointNearEllipse(X, Y, CSng(Me.Rect.X), CSng(Me.Rect.Y), CSng(Me.Rect.X + Me.Rect.Width), CSng(Me.Rect.Y + Me.Rect.Height), 0)
-        Return Result
+        Return Geometry.PointNearEllipse(X, Y, CSng(Me.Rect.X), CSng(Me.Rect.Y), CSng(Me.Rect.X + Me.Rect.Width), CSng(Me.Rect.Y + Me.Rect.Height), 0)
 
     End Function
 
