@@ -483,9 +483,9 @@ Public Class Lab_Configuration
                                 ' text.
                                 m_EE.ByteValueAt(iOffset_Dec) = CByte(newcellvalue)
                             Case MemoryChangeInfo.mem_type.type_Uint32
-                                m_EE.LongWordValueAt(iOffset_Dec) = CInt(newcellvalue)
+                                m_EE.LongWordValueAt(iOffset_Dec) = newcellvalue
                             Case MemoryChangeInfo.mem_type.type_Uint16
-                                m_EE.WordValueAt(iOffset_Dec) = CInt(newcellvalue)
+                                m_EE.WordValueAt(iOffset_Dec) = newcellvalue
                         End Select
 
                         m_EE.Override(strNumberType) = True
@@ -511,9 +511,9 @@ Public Class Lab_Configuration
                             Case MemoryChangeInfo.mem_type.type_byte
                                 m_EE.ByteValueAt(iOffset_Dec) = CByte(newcellvalue)
                             Case MemoryChangeInfo.mem_type.type_Uint32
-                                m_EE.LongWordValueAt(iOffset_Dec) = CInt(newcellvalue)
+                                m_EE.LongWordValueAt(iOffset_Dec) = newcellvalue
                             Case MemoryChangeInfo.mem_type.type_Uint16
-                                m_EE.WordValueAt(iOffset_Dec) = CInt(newcellvalue)
+                                m_EE.WordValueAt(iOffset_Dec) = newcellvalue
                         End Select
 
                         m_EE.Override(strNumberType) = True
@@ -582,40 +582,40 @@ Public Class Lab_Configuration
                                 ' writing. For example, "300" on a byte parameter becomes 44.
                                 ' Override is set only when the value changes, so matching
                                 ' parameters keep their current flag.
-                                If m_EE.ByteValueAt(strParam) = (Int16.Parse(CStr(strDefault)) And &HFF) Then
+                                If m_EE.ByteValueAt(strParam) = (Int16.Parse(strDefault) And &HFF) Then
                                     'do not need to overwrite
                                 Else
-                                    m_EE.ByteValueAt(strParam) = CByte(Int16.Parse(CStr(strDefault)) And &HFF)
+                                    m_EE.ByteValueAt(strParam) = CByte(Int16.Parse(strDefault) And &HFF)
                                     m_EE.Override(strParam) = True
                                 End If
                             Case "W"
-                                If m_EE.WordValueAt(strParam) = (Int32.Parse(CStr(strDefault)) And &HFFFF) Then
+                                If m_EE.WordValueAt(strParam) = (Int32.Parse(strDefault) And &HFFFF) Then
                                     'do not need to overwrite
                                 Else
                                     ' A word default of 70000 is stored as 4464.
-                                    m_EE.WordValueAt(strParam) = Int32.Parse(CStr(strDefault)) And &HFFFF
+                                    m_EE.WordValueAt(strParam) = Int32.Parse(strDefault) And &HFFFF
                                     m_EE.Override(strParam) = True
                                 End If
                             Case "L"
                                 ' Long defaults are written unmasked.
-                                If m_EE.LongWordValueAt(strParam) = Int64.Parse(CStr(strDefault)) Then
+                                If m_EE.LongWordValueAt(strParam) = Int64.Parse(strDefault) Then
                                     'do not need to overwrite
                                 Else
-                                    m_EE.LongWordValueAt(strParam) = Int64.Parse(CStr(strDefault))
+                                    m_EE.LongWordValueAt(strParam) = Int64.Parse(strDefault)
                                     m_EE.Override(strParam) = True
                                 End If
                             Case "U"
-                                If m_EE.ByteValueAt(strParam) = (Int32.Parse(CStr(strDefault)) And &HFF) Then
+                                If m_EE.ByteValueAt(strParam) = (Int32.Parse(strDefault) And &HFF) Then
                                     'do not need to overwrite
                                 Else
                                     'Paramater bit array
-                                    m_EE.ByteValueAt(strParam) = CByte(Int32.Parse(CStr(strDefault)) And &HFF)
+                                    m_EE.ByteValueAt(strParam) = CByte(Int32.Parse(strDefault) And &HFF)
                                     m_EE.Override(strParam) = True
                                 End If
                             Case Else
                                 'should not be able to get to this point
-                                If m_EE.ByteValueAt(strParam) <> (Int32.Parse(CStr(strDefault)) And &HFF) Then
-                                    m_EE.ByteValueAt(strParam) = CByte(Int32.Parse(CStr(strDefault)) And &HFF)
+                                If m_EE.ByteValueAt(strParam) <> (Int32.Parse(strDefault) And &HFF) Then
+                                    m_EE.ByteValueAt(strParam) = CByte(Int32.Parse(strDefault) And &HFF)
                                     m_EE.Override(strParam) = True
                                 End If
                         End Select
