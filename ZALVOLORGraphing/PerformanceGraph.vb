@@ -1173,7 +1173,7 @@ Public Class PerformanceGraph
         distX = gp.MeasureString(legendText, Me.LegendFont).Width
         distY = gp.MeasureString(legendText, Me.LegendFont).Height
         Dim BrushText As System.Drawing.SolidBrush = New SolidBrush(Me.LegendColor)
-        gp.DrawString(legendText, Me.LegendFont, BrushText, CType(currentX, System.Single), CType(2, System.Single))
+        gp.DrawString(legendText, Me.LegendFont, BrushText, currentX, CType(2, System.Single))
         BrushText.Dispose()
 
         currentX += distX + 5
@@ -1186,7 +1186,7 @@ Public Class PerformanceGraph
                 distX = gp.MeasureString(p.Label, Me.LegendFont).Width
                 distY = gp.MeasureString(p.Label, Me.LegendFont).Height
                 BrushText = New SolidBrush(p.Color)
-                gp.DrawString(p.Label, Me.LegendFont, BrushText, CType(currentX, System.Single), CType(2, System.Single))
+                gp.DrawString(p.Label, Me.LegendFont, BrushText, currentX, CType(2, System.Single))
                 BrushText.Dispose()
                 currentX += distX + 5
                 currentY = Math.Max(distY + 4, currentY)
@@ -1360,7 +1360,7 @@ Public Class PerformanceGraph
                     For stC As Integer = 1 To YAxis.SubtickFreq - 1
                         y1 = pStartY + (stC * yDist)
                         If boolTextDrawn And YAxis.Visible Then
-                            g.DrawLine(PVy, CType(p1.X - YAxis.SubtickLength, Single), CType(y1, Single), CType(p1.X, Single), CType(y1, Single))
+                            g.DrawLine(PVy, CType(p1.X - YAxis.SubtickLength, Single), y1, CType(p1.X, Single), y1)
                         End If
                     Next
                 End If
