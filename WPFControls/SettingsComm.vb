@@ -261,7 +261,7 @@ Partial Public Class SettingsComm
         Me.InitializeComponent()
 
         ' The control is its own binding source for PortList, SelectedPort, Status and LogList.
-        DataContext = CType(Me, INotifyPropertyChanged)
+        DataContext = Me
         ' Add any initialization after the InitializeComponent() call.
 
         _AutoSelectPort.WorkerReportsProgress = True
