@@ -59,7 +59,7 @@ Public Class ctlCableTesting
         ' means a click requests a stop.
         If cmdCableTest.Content = "Start" Then
             cmdCableTest.Content = "Stop"
-            txtCableTestCount.Text = CInt(0)
+            txtCableTestCount.Text = 0
 
             blnStopRequested = False
             StartCableTests()
