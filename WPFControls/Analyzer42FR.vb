@@ -602,7 +602,7 @@ Public Class Analyzer42fr
    End Sub
 
    Public Sub SetPWMFixedWPFGraphData()
-      Dim ps As C1.WPF.C1Chart.DataSeries = Me.WPFGraph.ChartData.Children(0)
+      Dim ps As C1.WPF.C1Chart.DataSeries = Me.WPFGraph.ChartData.Children(ConfigSeries)
       Dim pd As List(Of PointF) = New List(Of PointF)
       'Data Point at 0 @  0 Demand
       'Data Point at Off DC @ 0 Demand
@@ -617,7 +617,7 @@ Public Class Analyzer42fr
       ps.ItemsSource = pd
 
       ' Child 1 is the current duty-cycle marker and child 0 the program outline.
-      Dim cs As C1.WPF.C1Chart.DataSeries = Me.WPFGraph.ChartData.Children(1)
+      Dim cs As C1.WPF.C1Chart.DataSeries = Me.WPFGraph.ChartData.Children(PWMStateSeries)
       Dim cp As List(Of PointF) = New List(Of PointF)
       cp.Add(New PointF(Me.PWMState, 0.0))
       cp.Add(New PointF(Me.PWMState, _vspdDemand))
