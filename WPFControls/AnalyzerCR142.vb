@@ -535,7 +535,7 @@ Public Class AnalyzerCR142
 
    Public Sub SetWPFPWMFixedGraphData()
 
-      Dim barGraph As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(0)
+      Dim barGraph As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(ConfigSeries)
       Dim dataList As New List(Of System.Drawing.PointF)
 
       dataList.Add(New PointF(0, 0))
@@ -546,7 +546,7 @@ Public Class AnalyzerCR142
 
       barGraph.ItemsSource = dataList
 
-      barGraph = WPFGraph.ChartData.Children(1)
+      barGraph = WPFGraph.ChartData.Children(PWMStateSeries)
       dataList = New List(Of System.Drawing.PointF)
       ' Only populate First point
       dataList.Add(New PointF(PWMState, 0))
