@@ -478,7 +478,7 @@ Public Class AnalyzerCR59_Lorrovex
 
     Public Sub SetPWMFixedWPFGraphData()
         '   Set the PWM Trend Data
-        Dim series As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(0)
+        Dim series As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(ConfigSeries)
         Dim listPoints As New List(Of Drawing.PointF)
         listPoints.Add(New Drawing.PointF(0, 0))
         listPoints.Add(New Drawing.PointF(_vspdOffDC, 0))
@@ -488,7 +488,7 @@ Public Class AnalyzerCR59_Lorrovex
         series.ItemsSource = listPoints
 
         '   Set the PWM State data
-        series = WPFGraph.ChartData.Children(1)
+        series = WPFGraph.ChartData.Children(PWMStateSeries)
         listPoints = New List(Of Drawing.PointF)
         listPoints.Add(New Drawing.PointF(PWMState, 0))
         listPoints.Add(New Drawing.PointF(PWMState, _vspdDemand))
