@@ -681,7 +681,7 @@ Public Class AnalyzerX13
 
     Public Overloads Sub SetPWMFixedWPFGraphData()
 
-        With DirectCast(Me.WPFGraph.ChartData.Children(0), C1.WPF.C1Chart.DataSeries)
+        With DirectCast(Me.WPFGraph.ChartData.Children(ConfigSeries), C1.WPF.C1Chart.DataSeries)
             ' The X and Y points for the fixed configuration are shared.
             Dim ptList = New List(Of PointF)
             ptList.Add(New PointF(0, 0))
@@ -692,7 +692,7 @@ Public Class AnalyzerX13
 
             .ItemsSource = ptList
         End With
-        With DirectCast(Me.WPFGraph.ChartData.Children(1), C1.WPF.C1Chart.DataSeries)
+        With DirectCast(Me.WPFGraph.ChartData.Children(PWMStateSeries), C1.WPF.C1Chart.DataSeries)
             ' The actual is a 4th point on the fixed line.
             Dim ptList = New List(Of PointF)
             ' The same marker as series 1 of the WinForms chart.
