@@ -564,14 +564,14 @@ Public Class AnalyzerEndura
     End Sub
 
     Public Sub SetPWMFixedWPFGraphData()
-        Dim s As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(0)
+        Dim s As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(ConfigSeries)
         Dim plotList As New List(Of PointF)
 
         plotList.Add(New PointF(0, 0))
         plotList.Add(New PointF(CSng(_vspdOffDC), 0))
         plotList.Add(New PointF(CSng(_vspdOffDC), CSng(_vspdOffDemand)))
         plotList.Add(New PointF(CSng(MaxDutyCycle), CSng(_vspdFullDemand)))
-        plotList.Add(New PointF(100, 0))
+        plotList.Add(New PointF(CSng(MaxDutyCycle), 0))
 
         s.ItemsSource = plotList
 
