@@ -1157,7 +1157,7 @@ Public Class AnalyzerDECStar
 
         currentPWMline.ItemsSource = data
 
-        Dim pwmDemandLine As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(2)
+        Dim pwmDemandLine As C1.WPF.C1Chart.DataSeries = WPFGraph.ChartData.Children(PWMStateSeries)
         Dim data2 As New List(Of PointF)
         data2.Add(New PointF(PWMState, 0))
         data2.Add(New PointF(PWMState, _pwmDemand))
