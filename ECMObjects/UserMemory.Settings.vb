@@ -5,7 +5,7 @@ Partial Public Class UserMemory
 
     Public Property AirflowDemandMax As Double
         Get
-            Return CDbl(GetNumber("AirflowDemandMax"))
+            Return GetNumber("AirflowDemandMax")
         End Get
         Set(value As Double)
             SetNumber("AirflowDemandMax", value)
@@ -68,7 +68,7 @@ Partial Public Class UserMemory
 
     Public Property Demand(Optional p1 As Object = Nothing, Optional p2 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("Demand", p1, p2))
+            Return GetNumber("Demand", p1, p2)
         End Get
         Set(value As Double)
             SetNumber("Demand", value, p1, p2)
@@ -77,7 +77,7 @@ Partial Public Class UserMemory
 
     Public Property DemandConstant_Airflow(Optional p1 As Object = Nothing, Optional p2 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("DemandConstant_Airflow", p1, p2))
+            Return GetNumber("DemandConstant_Airflow", p1, p2)
         End Get
         Set(value As Double)
             SetNumber("DemandConstant_Airflow", value, p1, p2)
@@ -86,7 +86,7 @@ Partial Public Class UserMemory
 
     Public Property DemandMax As Double
         Get
-            Return CDbl(GetNumber("DemandMax"))
+            Return GetNumber("DemandMax")
         End Get
         Set(value As Double)
             SetNumber("DemandMax", value)
@@ -113,7 +113,7 @@ Partial Public Class UserMemory
 
     Public Property FeedbackCoeffD As Double
         Get
-            Return CDbl(GetNumber("FeedbackCoeffD"))
+            Return GetNumber("FeedbackCoeffD")
         End Get
         Set(value As Double)
             SetNumber("FeedbackCoeffD", value)
@@ -122,7 +122,7 @@ Partial Public Class UserMemory
 
     Public Property FeedbackCoeffI As Double
         Get
-            Return CDbl(GetNumber("FeedbackCoeffI"))
+            Return GetNumber("FeedbackCoeffI")
         End Get
         Set(value As Double)
             SetNumber("FeedbackCoeffI", value)
@@ -131,7 +131,7 @@ Partial Public Class UserMemory
 
     Public Property FeedbackCoeffP As Double
         Get
-            Return CDbl(GetNumber("FeedbackCoeffP"))
+            Return GetNumber("FeedbackCoeffP")
         End Get
         Set(value As Double)
             SetNumber("FeedbackCoeffP", value)
@@ -194,7 +194,7 @@ Partial Public Class UserMemory
 
     Public Property MaxDemand As Double
         Get
-            Return CDbl(GetNumber("MaxDemand"))
+            Return GetNumber("MaxDemand")
         End Get
         Set(value As Double)
             SetNumber("MaxDemand", value)
@@ -212,7 +212,7 @@ Partial Public Class UserMemory
 
     Public Property MinDemand As Double
         Get
-            Return CDbl(GetNumber("MinDemand"))
+            Return GetNumber("MinDemand")
         End Get
         Set(value As Double)
             SetNumber("MinDemand", value)
@@ -239,7 +239,7 @@ Partial Public Class UserMemory
 
     Public Property MotorVoltage As Double
         Get
-            Return CDbl(GetNumber("MotorVoltage"))
+            Return GetNumber("MotorVoltage")
         End Get
         Set(value As Double)
             SetNumber("MotorVoltage", value)
@@ -248,7 +248,7 @@ Partial Public Class UserMemory
 
     Public Property MultAuxOutBlink(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("MultAuxOutBlink", p1))
+            Return GetNumber("MultAuxOutBlink", p1)
         End Get
         Set(value As Double)
             SetNumber("MultAuxOutBlink", value, p1)
@@ -257,7 +257,7 @@ Partial Public Class UserMemory
 
     Public Property MultHiLimitRate As Double
         Get
-            Return CDbl(GetNumber("MultHiLimitRate"))
+            Return GetNumber("MultHiLimitRate")
         End Get
         Set(value As Double)
             SetNumber("MultHiLimitRate", value)
@@ -266,7 +266,7 @@ Partial Public Class UserMemory
 
     Public Property MultHiLimitSpeed(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("MultHiLimitSpeed", p1))
+            Return GetNumber("MultHiLimitSpeed", p1)
         End Get
         Set(value As Double)
             SetNumber("MultHiLimitSpeed", value, p1)
@@ -284,7 +284,7 @@ Partial Public Class UserMemory
 
     Public Property OffDelay(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("OffDelay", p1))
+            Return GetNumber("OffDelay", p1)
         End Get
         Set(value As Double)
             SetNumber("OffDelay", value, p1)
@@ -293,7 +293,7 @@ Partial Public Class UserMemory
 
     Public Property OffDutyCycle As Double
         Get
-            Return CDbl(GetNumber("OffDutyCycle"))
+            Return GetNumber("OffDutyCycle")
         End Get
         Set(value As Double)
             SetNumber("OffDutyCycle", value)
@@ -302,7 +302,7 @@ Partial Public Class UserMemory
 
     Public Property OnDelay(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("OnDelay", p1))
+            Return GetNumber("OnDelay", p1)
         End Get
         Set(value As Double)
             SetNumber("OnDelay", value, p1)
@@ -311,7 +311,7 @@ Partial Public Class UserMemory
 
     Public Property OnDemand As Double
         Get
-            Return CDbl(GetNumber("OnDemand"))
+            Return GetNumber("OnDemand")
         End Get
         Set(value As Double)
             SetNumber("OnDemand", value)
@@ -366,7 +366,7 @@ Partial Public Class UserMemory
 
     Public Property PWMDemand(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("PWMDemand", p1))
+            Return GetNumber("PWMDemand", p1)
         End Get
         Set(value As Double)
             SetNumber("PWMDemand", value, p1)
@@ -393,7 +393,7 @@ Partial Public Class UserMemory
 
     Public Property PWMTurnOffPoint As Double
         Get
-            Return CDbl(GetNumber("PWMTurnOffPoint"))
+            Return GetNumber("PWMTurnOffPoint")
         End Get
         Set(value As Double)
             SetNumber("PWMTurnOffPoint", value)
@@ -402,7 +402,7 @@ Partial Public Class UserMemory
 
     Public Property PWMTurnOnPoint As Double
         Get
-            Return CDbl(GetNumber("PWMTurnOnPoint"))
+            Return GetNumber("PWMTurnOnPoint")
         End Get
         Set(value As Double)
             SetNumber("PWMTurnOnPoint", value)
@@ -429,7 +429,7 @@ Partial Public Class UserMemory
 
     Public Property RescueModeSpeed As Double
         Get
-            Return CDbl(GetNumber("RescueModeSpeed"))
+            Return GetNumber("RescueModeSpeed")
         End Get
         Set(value As Double)
             SetNumber("RescueModeSpeed", value)
@@ -521,7 +521,7 @@ Partial Public Class UserMemory
 
     Public Property TurnOffPointAsPercent As Double
         Get
-            Return CDbl(GetNumber("TurnOffPointAsPercent"))
+            Return GetNumber("TurnOffPointAsPercent")
         End Get
         Set(value As Double)
             SetNumber("TurnOffPointAsPercent", value)
@@ -530,7 +530,7 @@ Partial Public Class UserMemory
 
     Public Property TurnOnPointAsPercent As Double
         Get
-            Return CDbl(GetNumber("TurnOnPointAsPercent"))
+            Return GetNumber("TurnOnPointAsPercent")
         End Get
         Set(value As Double)
             SetNumber("TurnOnPointAsPercent", value)
@@ -552,7 +552,7 @@ Partial Public Class UserMemory5P0
 
     Public Property AdjFactor(p1 As Object, p2 As Object) As Double
         Get
-            Return CDbl(GetNumber("AdjFactor", p1, p2))
+            Return GetNumber("AdjFactor", p1, p2)
         End Get
         Set(value As Double)
             SetNumber("AdjFactor", value, p1, p2)
@@ -561,7 +561,7 @@ Partial Public Class UserMemory5P0
 
     Public Property AirflowConstant_CCFM2(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("AirflowConstant_CCFM2", p1))
+            Return GetNumber("AirflowConstant_CCFM2", p1)
         End Get
         Set(value As Double)
             SetNumber("AirflowConstant_CCFM2", value, p1)
@@ -579,7 +579,7 @@ Partial Public Class UserMemory5P0
 
     Public Property BackupTstatTap As Double
         Get
-            Return CDbl(GetNumber("BackupTstatTap"))
+            Return GetNumber("BackupTstatTap")
         End Get
         Set(value As Double)
             SetNumber("BackupTstatTap", value)
@@ -588,7 +588,7 @@ Partial Public Class UserMemory5P0
 
     Public Property BackupVSpdTap As Double
         Get
-            Return CDbl(GetNumber("BackupVSpdTap"))
+            Return GetNumber("BackupVSpdTap")
         End Get
         Set(value As Double)
             SetNumber("BackupVSpdTap", value)
@@ -597,7 +597,7 @@ Partial Public Class UserMemory5P0
 
     Public Property CCFM_Version As Double
         Get
-            Return CDbl(GetNumber("CCFM_Version"))
+            Return GetNumber("CCFM_Version")
         End Get
         Set(value As Double)
             SetNumber("CCFM_Version", value)
@@ -606,7 +606,7 @@ Partial Public Class UserMemory5P0
 
     Public Property CoolTstatTap As Double
         Get
-            Return CDbl(GetNumber("CoolTstatTap"))
+            Return GetNumber("CoolTstatTap")
         End Get
         Set(value As Double)
             SetNumber("CoolTstatTap", value)
@@ -615,7 +615,7 @@ Partial Public Class UserMemory5P0
 
     Public Property CoolVSpdTap As Double
         Get
-            Return CDbl(GetNumber("CoolVSpdTap"))
+            Return GetNumber("CoolVSpdTap")
         End Get
         Set(value As Double)
             SetNumber("CoolVSpdTap", value)
@@ -624,7 +624,7 @@ Partial Public Class UserMemory5P0
 
     Public Property DemandFloor As Double
         Get
-            Return CDbl(GetNumber("DemandFloor"))
+            Return GetNumber("DemandFloor")
         End Get
         Set(value As Double)
             SetNumber("DemandFloor", value)
@@ -669,7 +669,7 @@ Partial Public Class UserMemory5P0
 
     Public Property HeatPumpTstatTap As Double
         Get
-            Return CDbl(GetNumber("HeatPumpTstatTap"))
+            Return GetNumber("HeatPumpTstatTap")
         End Get
         Set(value As Double)
             SetNumber("HeatPumpTstatTap", value)
@@ -678,7 +678,7 @@ Partial Public Class UserMemory5P0
 
     Public Property HeatPumpVSpdTap As Double
         Get
-            Return CDbl(GetNumber("HeatPumpVSpdTap"))
+            Return GetNumber("HeatPumpVSpdTap")
         End Get
         Set(value As Double)
             SetNumber("HeatPumpVSpdTap", value)
@@ -723,7 +723,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MaxTstatTap As Double
         Get
-            Return CDbl(GetNumber("MaxTstatTap"))
+            Return GetNumber("MaxTstatTap")
         End Get
         Set(value As Double)
             SetNumber("MaxTstatTap", value)
@@ -732,7 +732,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MaxVSpdTap As Double
         Get
-            Return CDbl(GetNumber("MaxVSpdTap"))
+            Return GetNumber("MaxVSpdTap")
         End Get
         Set(value As Double)
             SetNumber("MaxVSpdTap", value)
@@ -741,7 +741,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MinAirFlowValue(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("MinAirFlowValue", p1))
+            Return GetNumber("MinAirFlowValue", p1)
         End Get
         Set(value As Double)
             SetNumber("MinAirFlowValue", value, p1)
@@ -750,7 +750,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MinTstatTap As Double
         Get
-            Return CDbl(GetNumber("MinTstatTap"))
+            Return GetNumber("MinTstatTap")
         End Get
         Set(value As Double)
             SetNumber("MinTstatTap", value)
@@ -759,7 +759,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MinVSpdTap As Double
         Get
-            Return CDbl(GetNumber("MinVSpdTap"))
+            Return GetNumber("MinVSpdTap")
         End Get
         Set(value As Double)
             SetNumber("MinVSpdTap", value)
@@ -768,7 +768,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MultAuxOutLoSpeed As Double
         Get
-            Return CDbl(GetNumber("MultAuxOutLoSpeed"))
+            Return GetNumber("MultAuxOutLoSpeed")
         End Get
         Set(value As Double)
             SetNumber("MultAuxOutLoSpeed", value)
@@ -786,7 +786,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MultK(Optional p1 As Object = Nothing, Optional p2 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("MultK", p1, p2))
+            Return GetNumber("MultK", p1, p2)
         End Get
         Set(value As Double)
             SetNumber("MultK", value, p1, p2)
@@ -795,7 +795,7 @@ Partial Public Class UserMemory5P0
 
     Public Property MultKZone(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("MultKZone", p1))
+            Return GetNumber("MultKZone", p1)
         End Get
         Set(value As Double)
             SetNumber("MultKZone", value, p1)
@@ -813,7 +813,7 @@ Partial Public Class UserMemory5P0
 
     Public Property OriginalAirflowConstant(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("OriginalAirflowConstant", p1))
+            Return GetNumber("OriginalAirflowConstant", p1)
         End Get
         Set(value As Double)
             SetNumber("OriginalAirflowConstant", value, p1)
@@ -831,7 +831,7 @@ Partial Public Class UserMemory5P0
 
     Public Property ProfileHeatPumpRunMode(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("ProfileHeatPumpRunMode", p1))
+            Return GetNumber("ProfileHeatPumpRunMode", p1)
         End Get
         Set(value As Double)
             SetNumber("ProfileHeatPumpRunMode", value, p1)
@@ -912,7 +912,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property BlakBoxType As Double
         Get
-            Return CDbl(GetNumber("BlakBoxType"))
+            Return GetNumber("BlakBoxType")
         End Get
         Set(value As Double)
             SetNumber("BlakBoxType", value)
@@ -921,7 +921,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property BurnedIn As Double
         Get
-            Return CDbl(GetNumber("BurnedIn"))
+            Return GetNumber("BurnedIn")
         End Get
         Set(value As Double)
             SetNumber("BurnedIn", value)
@@ -930,7 +930,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property BusVoltageLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("BusVoltageLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("BusVoltageLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("BusVoltageLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -939,7 +939,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property BusVoltageMaxRecorded As Double
         Get
-            Return CDbl(GetNumber("BusVoltageMaxRecorded"))
+            Return GetNumber("BusVoltageMaxRecorded")
         End Get
         Set(value As Double)
             SetNumber("BusVoltageMaxRecorded", value)
@@ -948,7 +948,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property BusVoltageMaxRecordedTime As Double
         Get
-            Return CDbl(GetNumber("BusVoltageMaxRecordedTime"))
+            Return GetNumber("BusVoltageMaxRecordedTime")
         End Get
         Set(value As Double)
             SetNumber("BusVoltageMaxRecordedTime", value)
@@ -966,7 +966,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property DemandLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("DemandLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("DemandLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("DemandLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -975,7 +975,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ECMToolboxVersionBuild As Double
         Get
-            Return CDbl(GetNumber("ECMToolboxVersionBuild"))
+            Return GetNumber("ECMToolboxVersionBuild")
         End Get
         Set(value As Double)
             SetNumber("ECMToolboxVersionBuild", value)
@@ -984,7 +984,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ECMToolboxVersionMajor As Double
         Get
-            Return CDbl(GetNumber("ECMToolboxVersionMajor"))
+            Return GetNumber("ECMToolboxVersionMajor")
         End Get
         Set(value As Double)
             SetNumber("ECMToolboxVersionMajor", value)
@@ -993,7 +993,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ECMToolboxVersionMinor As Double
         Get
-            Return CDbl(GetNumber("ECMToolboxVersionMinor"))
+            Return GetNumber("ECMToolboxVersionMinor")
         End Get
         Set(value As Double)
             SetNumber("ECMToolboxVersionMinor", value)
@@ -1002,7 +1002,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ECMToolboxVersionRevision As Double
         Get
-            Return CDbl(GetNumber("ECMToolboxVersionRevision"))
+            Return GetNumber("ECMToolboxVersionRevision")
         End Get
         Set(value As Double)
             SetNumber("ECMToolboxVersionRevision", value)
@@ -1056,7 +1056,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ModuleTripLastRecordedTime As Double
         Get
-            Return CDbl(GetNumber("ModuleTripLastRecordedTime"))
+            Return GetNumber("ModuleTripLastRecordedTime")
         End Get
         Set(value As Double)
             SetNumber("ModuleTripLastRecordedTime", value)
@@ -1065,7 +1065,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property OpenPhaseDetectCount As Double
         Get
-            Return CDbl(GetNumber("OpenPhaseDetectCount"))
+            Return GetNumber("OpenPhaseDetectCount")
         End Get
         Set(value As Double)
             SetNumber("OpenPhaseDetectCount", value)
@@ -1074,7 +1074,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassedBurnIn As Double
         Get
-            Return CDbl(GetNumber("PassedBurnIn"))
+            Return GetNumber("PassedBurnIn")
         End Get
         Set(value As Double)
             SetNumber("PassedBurnIn", value)
@@ -1083,7 +1083,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassedControlTestHipot As Double
         Get
-            Return CDbl(GetNumber("PassedControlTestHipot"))
+            Return GetNumber("PassedControlTestHipot")
         End Get
         Set(value As Double)
             SetNumber("PassedControlTestHipot", value)
@@ -1092,7 +1092,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassedControlTestInitialRead As Double
         Get
-            Return CDbl(GetNumber("PassedControlTestInitialRead"))
+            Return GetNumber("PassedControlTestInitialRead")
         End Get
         Set(value As Double)
             SetNumber("PassedControlTestInitialRead", value)
@@ -1101,7 +1101,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassedCustomerInitialRead As Double
         Get
-            Return CDbl(GetNumber("PassedCustomerInitialRead"))
+            Return GetNumber("PassedCustomerInitialRead")
         End Get
         Set(value As Double)
             SetNumber("PassedCustomerInitialRead", value)
@@ -1110,7 +1110,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassedMotorTestAfterBurnIn As Double
         Get
-            Return CDbl(GetNumber("PassedMotorTestAfterBurnIn"))
+            Return GetNumber("PassedMotorTestAfterBurnIn")
         End Get
         Set(value As Double)
             SetNumber("PassedMotorTestAfterBurnIn", value)
@@ -1119,7 +1119,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassedMotorTestHipot As Double
         Get
-            Return CDbl(GetNumber("PassedMotorTestHipot"))
+            Return GetNumber("PassedMotorTestHipot")
         End Get
         Set(value As Double)
             SetNumber("PassedMotorTestHipot", value)
@@ -1128,7 +1128,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassedMotorTestInitialRead As Double
         Get
-            Return CDbl(GetNumber("PassedMotorTestInitialRead"))
+            Return GetNumber("PassedMotorTestInitialRead")
         End Get
         Set(value As Double)
             SetNumber("PassedMotorTestInitialRead", value)
@@ -1137,7 +1137,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property PassMarks As Double
         Get
-            Return CDbl(GetNumber("PassMarks"))
+            Return GetNumber("PassMarks")
         End Get
         Set(value As Double)
             SetNumber("PassMarks", value)
@@ -1146,7 +1146,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ReverseStartAttemptCount As Double
         Get
-            Return CDbl(GetNumber("ReverseStartAttemptCount"))
+            Return GetNumber("ReverseStartAttemptCount")
         End Get
         Set(value As Double)
             SetNumber("ReverseStartAttemptCount", value)
@@ -1164,7 +1164,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ShaftWattsLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("ShaftWattsLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("ShaftWattsLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("ShaftWattsLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -1173,7 +1173,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property Slot0DataPointTimestamp As Double
         Get
-            Return CDbl(GetNumber("Slot0DataPointTimestamp"))
+            Return GetNumber("Slot0DataPointTimestamp")
         End Get
         Set(value As Double)
             SetNumber("Slot0DataPointTimestamp", value)
@@ -1182,7 +1182,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property Slot1DataPointTimestamp As Double
         Get
-            Return CDbl(GetNumber("Slot1DataPointTimestamp"))
+            Return GetNumber("Slot1DataPointTimestamp")
         End Get
         Set(value As Double)
             SetNumber("Slot1DataPointTimestamp", value)
@@ -1191,7 +1191,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property Slot2DataPointTimestamp As Double
         Get
-            Return CDbl(GetNumber("Slot2DataPointTimestamp"))
+            Return GetNumber("Slot2DataPointTimestamp")
         End Get
         Set(value As Double)
             SetNumber("Slot2DataPointTimestamp", value)
@@ -1200,7 +1200,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property Slot3DataPointTimestamp As Double
         Get
-            Return CDbl(GetNumber("Slot3DataPointTimestamp"))
+            Return GetNumber("Slot3DataPointTimestamp")
         End Get
         Set(value As Double)
             SetNumber("Slot3DataPointTimestamp", value)
@@ -1209,7 +1209,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property SpeedLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("SpeedLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("SpeedLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("SpeedLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -1218,7 +1218,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TemperatureLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("TemperatureLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("TemperatureLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("TemperatureLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -1227,7 +1227,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TemperatureMaxRecorded As Double
         Get
-            Return CDbl(GetNumber("TemperatureMaxRecorded"))
+            Return GetNumber("TemperatureMaxRecorded")
         End Get
         Set(value As Double)
             SetNumber("TemperatureMaxRecorded", value)
@@ -1236,7 +1236,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TemperatureMaxRecordedTime As Double
         Get
-            Return CDbl(GetNumber("TemperatureMaxRecordedTime"))
+            Return GetNumber("TemperatureMaxRecordedTime")
         End Get
         Set(value As Double)
             SetNumber("TemperatureMaxRecordedTime", value)
@@ -1245,7 +1245,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TemperatureMinRecorded As Double
         Get
-            Return CDbl(GetNumber("TemperatureMinRecorded"))
+            Return GetNumber("TemperatureMinRecorded")
         End Get
         Set(value As Double)
             SetNumber("TemperatureMinRecorded", value)
@@ -1254,7 +1254,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TemperatureMinRecordedTime As Double
         Get
-            Return CDbl(GetNumber("TemperatureMinRecordedTime"))
+            Return GetNumber("TemperatureMinRecordedTime")
         End Get
         Set(value As Double)
             SetNumber("TemperatureMinRecordedTime", value)
@@ -1263,7 +1263,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TestByteStartingOffsetHigh As Double
         Get
-            Return CDbl(GetNumber("TestByteStartingOffsetHigh"))
+            Return GetNumber("TestByteStartingOffsetHigh")
         End Get
         Set(value As Double)
             SetNumber("TestByteStartingOffsetHigh", value)
@@ -1272,7 +1272,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TestByteStartingOffsetLow As Double
         Get
-            Return CDbl(GetNumber("TestByteStartingOffsetLow"))
+            Return GetNumber("TestByteStartingOffsetLow")
         End Get
         Set(value As Double)
             SetNumber("TestByteStartingOffsetLow", value)
@@ -1281,7 +1281,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TestCellNumberControl As Double
         Get
-            Return CDbl(GetNumber("TestCellNumberControl"))
+            Return GetNumber("TestCellNumberControl")
         End Get
         Set(value As Double)
             SetNumber("TestCellNumberControl", value)
@@ -1290,7 +1290,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TestCellNumberICT As Double
         Get
-            Return CDbl(GetNumber("TestCellNumberICT"))
+            Return GetNumber("TestCellNumberICT")
         End Get
         Set(value As Double)
             SetNumber("TestCellNumberICT", value)
@@ -1299,7 +1299,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TestCellNumberMotor As Double
         Get
-            Return CDbl(GetNumber("TestCellNumberMotor"))
+            Return GetNumber("TestCellNumberMotor")
         End Get
         Set(value As Double)
             SetNumber("TestCellNumberMotor", value)
@@ -1308,7 +1308,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TestCountControl As Double
         Get
-            Return CDbl(GetNumber("TestCountControl"))
+            Return GetNumber("TestCountControl")
         End Get
         Set(value As Double)
             SetNumber("TestCountControl", value)
@@ -1317,7 +1317,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TestCountMotor As Double
         Get
-            Return CDbl(GetNumber("TestCountMotor"))
+            Return GetNumber("TestCountMotor")
         End Get
         Set(value As Double)
             SetNumber("TestCountMotor", value)
@@ -1326,7 +1326,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property ThermalShockCount As Double
         Get
-            Return CDbl(GetNumber("ThermalShockCount"))
+            Return GetNumber("ThermalShockCount")
         End Get
         Set(value As Double)
             SetNumber("ThermalShockCount", value)
@@ -1335,7 +1335,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TimestampLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("TimestampLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("TimestampLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("TimestampLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -1344,7 +1344,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalBadSerialPackets As Double
         Get
-            Return CDbl(GetNumber("TotalBadSerialPackets"))
+            Return GetNumber("TotalBadSerialPackets")
         End Get
         Set(value As Double)
             SetNumber("TotalBadSerialPackets", value)
@@ -1353,7 +1353,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalGoodStarts As Double
         Get
-            Return CDbl(GetNumber("TotalGoodStarts"))
+            Return GetNumber("TotalGoodStarts")
         End Get
         Set(value As Double)
             SetNumber("TotalGoodStarts", value)
@@ -1362,7 +1362,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalModuleTripEvents As Double
         Get
-            Return CDbl(GetNumber("TotalModuleTripEvents"))
+            Return GetNumber("TotalModuleTripEvents")
         End Get
         Set(value As Double)
             SetNumber("TotalModuleTripEvents", value)
@@ -1371,7 +1371,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalOscillatorStopEvents As Double
         Get
-            Return CDbl(GetNumber("TotalOscillatorStopEvents"))
+            Return GetNumber("TotalOscillatorStopEvents")
         End Get
         Set(value As Double)
             SetNumber("TotalOscillatorStopEvents", value)
@@ -1380,7 +1380,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalOutOfPositionEvents(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("TotalOutOfPositionEvents", p1))
+            Return GetNumber("TotalOutOfPositionEvents", p1)
         End Get
         Set(value As Double)
             SetNumber("TotalOutOfPositionEvents", value, p1)
@@ -1389,7 +1389,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalRunTime As Double
         Get
-            Return CDbl(GetNumber("TotalRunTime"))
+            Return GetNumber("TotalRunTime")
         End Get
         Set(value As Double)
             SetNumber("TotalRunTime", value)
@@ -1398,7 +1398,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalRunTimeInSeconds As Double
         Get
-            Return CDbl(GetNumber("TotalRunTimeInSeconds"))
+            Return GetNumber("TotalRunTimeInSeconds")
         End Get
         Set(value As Double)
             SetNumber("TotalRunTimeInSeconds", value)
@@ -1407,7 +1407,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalStallEvents As Double
         Get
-            Return CDbl(GetNumber("TotalStallEvents"))
+            Return GetNumber("TotalStallEvents")
         End Get
         Set(value As Double)
             SetNumber("TotalStallEvents", value)
@@ -1416,7 +1416,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeInCutbackInputPower As Double
         Get
-            Return CDbl(GetNumber("TotalTimeInCutbackInputPower"))
+            Return GetNumber("TotalTimeInCutbackInputPower")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeInCutbackInputPower", value)
@@ -1425,7 +1425,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeInCutbackRegion As Double
         Get
-            Return CDbl(GetNumber("TotalTimeInCutbackRegion"))
+            Return GetNumber("TotalTimeInCutbackRegion")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeInCutbackRegion", value)
@@ -1434,7 +1434,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeInCutbackRegionInSeconds As Double
         Get
-            Return CDbl(GetNumber("TotalTimeInCutbackRegionInSeconds"))
+            Return GetNumber("TotalTimeInCutbackRegionInSeconds")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeInCutbackRegionInSeconds", value)
@@ -1443,7 +1443,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeInCutbackTemperature As Double
         Get
-            Return CDbl(GetNumber("TotalTimeInCutbackTemperature"))
+            Return GetNumber("TotalTimeInCutbackTemperature")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeInCutbackTemperature", value)
@@ -1452,7 +1452,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeInCutbackTemperatureInSeconds As Double
         Get
-            Return CDbl(GetNumber("TotalTimeInCutbackTemperatureInSeconds"))
+            Return GetNumber("TotalTimeInCutbackTemperatureInSeconds")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeInCutbackTemperatureInSeconds", value)
@@ -1461,7 +1461,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeOver100PctPower As Double
         Get
-            Return CDbl(GetNumber("TotalTimeOver100PctPower"))
+            Return GetNumber("TotalTimeOver100PctPower")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeOver100PctPower", value)
@@ -1470,7 +1470,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeOver60PctPower As Double
         Get
-            Return CDbl(GetNumber("TotalTimeOver60PctPower"))
+            Return GetNumber("TotalTimeOver60PctPower")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeOver60PctPower", value)
@@ -1479,7 +1479,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeOver80PctPower As Double
         Get
-            Return CDbl(GetNumber("TotalTimeOver80PctPower"))
+            Return GetNumber("TotalTimeOver80PctPower")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeOver80PctPower", value)
@@ -1488,7 +1488,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimeOver80PctPowerInSeconds As Double
         Get
-            Return CDbl(GetNumber("TotalTimeOver80PctPowerInSeconds"))
+            Return GetNumber("TotalTimeOver80PctPowerInSeconds")
         End Get
         Set(value As Double)
             SetNumber("TotalTimeOver80PctPowerInSeconds", value)
@@ -1497,7 +1497,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimePowered As Double
         Get
-            Return CDbl(GetNumber("TotalTimePowered"))
+            Return GetNumber("TotalTimePowered")
         End Get
         Set(value As Double)
             SetNumber("TotalTimePowered", value)
@@ -1506,7 +1506,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimePoweredInSeconds As Double
         Get
-            Return CDbl(GetNumber("TotalTimePoweredInSeconds"))
+            Return GetNumber("TotalTimePoweredInSeconds")
         End Get
         Set(value As Double)
             SetNumber("TotalTimePoweredInSeconds", value)
@@ -1515,7 +1515,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalTimesThruInitialization As Double
         Get
-            Return CDbl(GetNumber("TotalTimesThruInitialization"))
+            Return GetNumber("TotalTimesThruInitialization")
         End Get
         Set(value As Double)
             SetNumber("TotalTimesThruInitialization", value)
@@ -1524,7 +1524,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalULLockouts As Double
         Get
-            Return CDbl(GetNumber("TotalULLockouts"))
+            Return GetNumber("TotalULLockouts")
         End Get
         Set(value As Double)
             SetNumber("TotalULLockouts", value)
@@ -1533,7 +1533,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property TotalWindowWatchdogShutdownEvents As Double
         Get
-            Return CDbl(GetNumber("TotalWindowWatchdogShutdownEvents"))
+            Return GetNumber("TotalWindowWatchdogShutdownEvents")
         End Get
         Set(value As Double)
             SetNumber("TotalWindowWatchdogShutdownEvents", value)
@@ -1551,7 +1551,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property UserMemoryStartingOffsetHigh As Double
         Get
-            Return CDbl(GetNumber("UserMemoryStartingOffsetHigh"))
+            Return GetNumber("UserMemoryStartingOffsetHigh")
         End Get
         Set(value As Double)
             SetNumber("UserMemoryStartingOffsetHigh", value)
@@ -1560,7 +1560,7 @@ Partial Public Class SecondaryUserMemory
 
     Public Property UserMemoryStartingOffsetLow As Double
         Get
-            Return CDbl(GetNumber("UserMemoryStartingOffsetLow"))
+            Return GetNumber("UserMemoryStartingOffsetLow")
         End Get
         Set(value As Double)
             SetNumber("UserMemoryStartingOffsetLow", value)
@@ -1574,7 +1574,7 @@ Partial Public Class SecondaryUserMemory3P0
 
     Public Property FlagsLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("FlagsLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("FlagsLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("FlagsLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -1583,7 +1583,7 @@ Partial Public Class SecondaryUserMemory3P0
 
     Public Property InputWattsLastDataPoint(Optional p1 As Object = Nothing) As Double
         Get
-            Return CDbl(GetNumber("InputWattsLastDataPoint", If(p1, LastDataPointSlot)))
+            Return GetNumber("InputWattsLastDataPoint", If(p1, LastDataPointSlot))
         End Get
         Set(value As Double)
             SetNumber("InputWattsLastDataPoint", value, If(p1, LastDataPointSlot))
@@ -1592,7 +1592,7 @@ Partial Public Class SecondaryUserMemory3P0
 
     Public Property InputWattsMaxRecorded As Double
         Get
-            Return CDbl(GetNumber("InputWattsMaxRecorded"))
+            Return GetNumber("InputWattsMaxRecorded")
         End Get
         Set(value As Double)
             SetNumber("InputWattsMaxRecorded", value)
@@ -1601,7 +1601,7 @@ Partial Public Class SecondaryUserMemory3P0
 
     Public Property InputWattsMaxRecordedTime As Double
         Get
-            Return CDbl(GetNumber("InputWattsMaxRecordedTime"))
+            Return GetNumber("InputWattsMaxRecordedTime")
         End Get
         Set(value As Double)
             SetNumber("InputWattsMaxRecordedTime", value)
@@ -1628,7 +1628,7 @@ Partial Public Class UserMemory3P0
 
     Public Property DemandMin As Double
         Get
-            Return CDbl(GetNumber("DemandMin"))
+            Return GetNumber("DemandMin")
         End Get
         Set(value As Double)
             SetNumber("DemandMin", value)
@@ -1726,7 +1726,7 @@ Partial Public Class UserMemoryCR59ICE
 
     Public Property EVRALIXDemand As Double
         Get
-            Return CDbl(GetNumber("EVRALIXDemand"))
+            Return GetNumber("EVRALIXDemand")
         End Get
         Set(value As Double)
             SetNumber("EVRALIXDemand", value)
@@ -1809,7 +1809,7 @@ Partial Public Class UserMemoryEnduraPro
 
     Public Property DemandMaxPWM As Double
         Get
-            Return CDbl(GetNumber("DemandMaxPWM"))
+            Return GetNumber("DemandMaxPWM")
         End Get
         Set(value As Double)
             SetNumber("DemandMaxPWM", value)
@@ -1833,7 +1833,7 @@ Partial Public Class UserMemoryFENVOVEL
 
     Public Property DemandConstant_Power(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("DemandConstant_Power", p1))
+            Return GetNumber("DemandConstant_Power", p1)
         End Get
         Set(value As Double)
             SetNumber("DemandConstant_Power", value, p1)
@@ -1842,7 +1842,7 @@ Partial Public Class UserMemoryFENVOVEL
 
     Public Property FeedbackConstant(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("FeedbackConstant", p1))
+            Return GetNumber("FeedbackConstant", p1)
         End Get
         Set(value As Double)
             SetNumber("FeedbackConstant", value, p1)
@@ -1952,7 +1952,7 @@ Partial Public Class UserMemoryXterior
 
     Public Property DemandMaxOriginal As Double
         Get
-            Return CDbl(GetNumber("DemandMaxOriginal"))
+            Return GetNumber("DemandMaxOriginal")
         End Get
         Set(value As Double)
             SetNumber("DemandMaxOriginal", value)
@@ -1987,7 +1987,7 @@ Partial Public Class UserMemory_MPT_29
 
     Public Property DemandLimit(p1 As Object, p2 As Object) As Double
         Get
-            Return CDbl(GetNumber("DemandLimit", p1, p2))
+            Return GetNumber("DemandLimit", p1, p2)
         End Get
         Set(value As Double)
             SetNumber("DemandLimit", value, p1, p2)
@@ -1996,7 +1996,7 @@ Partial Public Class UserMemory_MPT_29
 
     Public Property DemandMaxValue As Double
         Get
-            Return CDbl(GetNumber("DemandMaxValue"))
+            Return GetNumber("DemandMaxValue")
         End Get
         Set(value As Double)
             SetNumber("DemandMaxValue", value)
@@ -2005,7 +2005,7 @@ Partial Public Class UserMemory_MPT_29
 
     Public Property MultiplierAuxOutBlink(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("MultiplierAuxOutBlink", p1))
+            Return GetNumber("MultiplierAuxOutBlink", p1)
         End Get
         Set(value As Double)
             SetNumber("MultiplierAuxOutBlink", value, p1)
@@ -2014,7 +2014,7 @@ Partial Public Class UserMemory_MPT_29
 
     Public Property MultipliersHighLimitRate As Double
         Get
-            Return CDbl(GetNumber("MultipliersHighLimitRate"))
+            Return GetNumber("MultipliersHighLimitRate")
         End Get
         Set(value As Double)
             SetNumber("MultipliersHighLimitRate", value)
@@ -2023,7 +2023,7 @@ Partial Public Class UserMemory_MPT_29
 
     Public Property MultipliersHighLimitSpeed(p1 As Object) As Double
         Get
-            Return CDbl(GetNumber("MultipliersHighLimitSpeed", p1))
+            Return GetNumber("MultipliersHighLimitSpeed", p1)
         End Get
         Set(value As Double)
             SetNumber("MultipliersHighLimitSpeed", value, p1)
