@@ -105,8 +105,8 @@ Public Class ECM_Application
     End Sub
 
     Friend Shared Function ReadInfo(x As XElement, fileSpec As String) As ECM_Application_Info
-        Dim i As New ECM_Application_Info With {.FileSpec = fileSpec, .AppName = CStr(x.@AppName), .Customer = CStr(x.@Customer),
-            .Notes = CStr(x.@Notes), .PlantFilter = CStr(x.@PlantFilter), .SchemaVersion = CStr(x.@SchemaVersion),
+        Dim i As New ECM_Application_Info With {.FileSpec = fileSpec, .AppName = x.@AppName, .Customer = x.@Customer,
+            .Notes = x.@Notes, .PlantFilter = x.@PlantFilter, .SchemaVersion = x.@SchemaVersion,
             .MotorProductType = If(x.@MotorProductType, "")}
         For Each mx As XElement In x.Elements("Model")
             i.ModelInfos.Add(New ECM_Model_Info With {.MdlName = mx.@MdlName, .Notes = mx.@Notes, .LastEdited = If(String.IsNullOrEmpty(mx.@LastEdited), Date.MinValue, Date.Parse(mx.@LastEdited, Globalization.CultureInfo.InvariantCulture)),
