@@ -82,10 +82,9 @@ Public MustInherit Class MemoryImage
             Return CLng(ReadWord(i)) << 16 Or ReadWord(i + 2)
         End Get
         Set(value As Long)
-            Dim v As Long = value
             Dim i As Integer = OffsetOf(address)
-            WriteWord(i, CInt((v >> 16) And &HFFFF))
-            WriteWord(i + 2, CInt(v And &HFFFF))
+            WriteWord(i, CInt((value >> 16) And &HFFFF))
+            WriteWord(i + 2, CInt(value And &HFFFF))
         End Set
     End Property
 
