@@ -1,6 +1,6 @@
-' Stands in for the maker's FileOperations web service that 007's clients call.
+' Stands in for the maker's FileOperations web service that ECMProxy's clients call.
 ' Usage: mono FileOperationsService.exe [port] [folder]
-'   port    HTTP port on 127.0.0.1 (default 8731, the port of 007's URL settings)
+'   port    HTTP port on 127.0.0.1 (default 8731, the port of ECMProxy's URL settings)
 '   folder  where uploaded files are kept (default: uploads beside the program)
 Module Program
 

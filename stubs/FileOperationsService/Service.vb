@@ -1,5 +1,5 @@
 ' Stands in for the maker's FileOperations web service: an HTTP listener on 127.0.0.1 that takes
-' the SOAP 1.1 calls of 007's production and development clients (document/literal, wrapped),
+' the SOAP 1.1 calls of ECMProxy's production and development clients (document/literal, wrapped),
 ' answers each called web method from the folder of uploaded files, and replies in the namespace
 ' the call came in. Credentials (Purpose, SRA, SRD) are taken as given.
 Imports System.Net

@@ -27,7 +27,7 @@ Namespace ZALVOLOR.Airflow
             R2Error
         End Enum
 
-        ' A1..A4 stay within the limits the constants panel (002 A_Constants) accepts and the motor's packet carries.
+        ' A1..A4 stay within the limits the constants panel (ControlsConfiguration's A_Constants) accepts and the motor's packet carries.
         Private Shared ReadOnly Lower() As Double = {1, 0, 0.000000000234, 0}
         Private Shared ReadOnly Upper() As Double = {2, 1, 0.001, 2}
         Private ReadOnly m_Input As OptimizationInput
