@@ -74,7 +74,7 @@ Public Class Device
         Return Image.Skip(offset).Take(size).ToArray()
     End Function
 
-    Private Shared Function W(ByVal value As Double) As Byte()
+    Private Shared Function WordBytes(ByVal value As Double) As Byte()
         Dim v As Integer = CInt(Math.Round(value)) And &HFFFF
         Return New Byte() {CByte(v And 255), CByte(v >> 8)}
     End Function
@@ -169,7 +169,7 @@ Public Class Device
                 Case "f"c
                     Dim g1 As Byte = If(m_Vac24 AndAlso MotorPresent, m_Group1, CByte(0))
                     Dim g2 As Byte = If(m_Vac24 AndAlso MotorPresent, m_Group2, CByte(0))
-                    Return New Byte() {1, CByte(g1 And &HF), g2, CByte(g1 And &HF0)}.Concat(W(Speed())).Concat(W(Speed() / 1.2)).ToArray()
+                    Return New Byte() {1, CByte(g1 And &HF), g2, CByte(g1 And &HF0)}.Concat(WordBytes(Speed())).Concat(WordBytes(Speed() / 1.2)).ToArray()
                 Case "J"c
                     If Not MotorPresent Then Return {255, 255, 0, 0, 0, 0}
                     Return Slice(ProductTypeOffset, 6)
@@ -206,15 +206,15 @@ Public Class Device
                 Case "h"c : Return Slice(ProductTypeOffset, 44)
                 Case "p"c : Return {Image(ProfileCountOffset)}
                 Case "c"c : Return {Image(Ccfm2Offset)}
-                Case "s"c : Return W(Speed())
-                Case "q"c : Return W(TorquePercent() * 10)
-                Case "T"c : Return W(Temperature())
-                Case "U"c : Return W(230)
+                Case "s"c : Return WordBytes(Speed())
+                Case "q"c : Return WordBytes(TorquePercent() * 10)
+                Case "T"c : Return WordBytes(Temperature())
+                Case "U"c : Return WordBytes(230)
                 Case "z"c
                     Return {If(m_CutbackSpeed > 0 AndAlso Speed() >= m_CutbackSpeed, CByte(16), CByte(0))}
                 Case "m"c
-                    Return W(Speed()).Concat(W(TorquePercent() * 10)).Concat(W(230)).Concat(W(Temperature())) _
-                        .Concat(W(InputWatts())).Concat(W(ShaftWatts() * 10)).Concat(W(Speed() / 1.2)).ToArray()
+                    Return WordBytes(Speed()).Concat(WordBytes(TorquePercent() * 10)).Concat(WordBytes(230)).Concat(WordBytes(Temperature())) _
+                        .Concat(WordBytes(InputWatts())).Concat(WordBytes(ShaftWatts() * 10)).Concat(WordBytes(Speed() / 1.2)).ToArray()
                 Case "("c : m_TorqueTenths = Word(data, 0) : m_Mode = "T"c
                 Case "D"c : m_Airflow = Word(data, 0) : m_Mode = "A"c
                 Case "K"c : m_SpeedDemand = Word(data, 0) : m_Mode = "S"c
