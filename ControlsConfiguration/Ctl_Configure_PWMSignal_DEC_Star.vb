@@ -256,6 +256,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
             Exit Sub
         End If
 
+        If MinDC > 100 Then
+            MessageBox.Show("Min duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _MinDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
         If Not chkInvertedSignal.Checked Then
             ' Normal signal: the min duty cycle must be below on by 0.4% of on (for example, with
             ' on = 20 the min must be below 19.92). Inverted: on must be below min instead.
@@ -317,6 +324,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star
 
         If OnDC > 100 Then
             MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
+        If OnDC < 0 Then
+            MessageBox.Show("On duty cycle must be > 0.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             _OnDCCancelled = True
             e.Cancel = True
             Exit Sub

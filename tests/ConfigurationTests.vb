@@ -227,6 +227,40 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
+    ''' <summary>A DEC Star image with an inverted signal: max demand in the Low level, min demand in the High one.</summary>
+    Private Shared Function InvertedDecStar() As UserMemoryDECStar
+        Dim ee As New UserMemoryDECStar("")
+        ee.PWMDemand(UserMemory.PWMDemandLevel.Low) = 200
+        ee.PWMDemand(UserMemory.PWMDemandLevel.High) = 50
+        ee.PWMTurnOffPoint = 51
+        ee.PWMTurnOnPoint = 102
+        Return ee
+    End Function
+
+    <Fact>
+    Public Sub TheDecStarPanelRefusesAnInvertedMinDutyCycleAbove100()
+        Dim ee = InvertedDecStar()
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_DEC_Star()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtMinDC"), "150", Find(Of TextBox)(panel, "txtMaxDemand")))
+            Assert.Equal(51.0, ee.PWMTurnOffPoint)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDecStarPanelRefusesAnInvertedOnDutyCycleBelow0()
+        Dim ee = InvertedDecStar()
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_DEC_Star()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtOnDC"), "-10", Find(Of TextBox)(panel, "txtMaxDemand")))
+            Assert.Equal(102.0, ee.PWMTurnOnPoint)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheMultiplierPanelWritesTheAuxOutputAndRejectsAnUnknownOne()
         Dim ee As New UserMemory59("")
