@@ -238,6 +238,25 @@ Public Class ConfigurationTests
     End Function
 
     <Fact>
+    Public Sub TheDecStarPanelShowsANormalImageAfterAnInvertedOneAsNormal()
+        Dim normal As New UserMemoryDECStar("")
+        normal.PWMDemand(UserMemory.PWMDemandLevel.Low) = 50
+        normal.PWMDemand(UserMemory.PWMDemandLevel.High) = 200
+        normal.PWMTurnOffPoint = 38
+        normal.PWMTurnOnPoint = 51
+        Using fresh As New Ctl_Configure_PWMSignal_DEC_Star(), panel As New Ctl_Configure_PWMSignal_DEC_Star()
+            fresh.EE = normal
+            panel.EE = InvertedDecStar()
+            Assert.True(Find(Of CheckBox)(panel, "chkInvertedSignal").Checked)
+            panel.EE = normal
+            Assert.False(Find(Of CheckBox)(panel, "chkInvertedSignal").Checked)
+            For Each box In {"txtMinDC", "txtOnDC", "txtMinDemand", "txtMaxDemand"}
+                Assert.Equal(Find(Of TextBox)(fresh, box).Text, Find(Of TextBox)(panel, box).Text)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheDecStarPanelRefusesAnInvertedMinDutyCycleAbove100()
         Dim ee = InvertedDecStar()
         Using host As New Form(), panel As New Ctl_Configure_PWMSignal_DEC_Star()
@@ -258,6 +277,36 @@ Public Class ConfigurationTests
             panel.EE = ee
             DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtOnDC"), "-10", Find(Of TextBox)(panel, "txtMaxDemand")))
             Assert.Equal(102.0, ee.PWMTurnOnPoint)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheXteriorMultiplierPanelCanBeDisabled()
+        Using panel As New Ctl_Multiplier_Xterior()
+            panel.DisableInteraction()
+            Assert.False(Find(Of ComboBox)(panel, "_auxOutCmb").Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCcfm2ConstantsStoreAClearedBoxAsZero()
+        Using host As New Form(), consts As New A_Constants_CCFM2()
+            host.Controls.Add(consts)
+            host.Show()
+            consts.ConstantA0 = 32768.0
+            TypeInto(Find(Of TextBox)(consts, "txtConstantA0"), "", Find(Of TextBox)(consts, "txtConstantA1"))
+            Assert.Equal(0.0, consts.ConstantA0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheGainConstantsKeepTheirGainWhenANegativeOneIsRefused()
+        Using host As New Form(), gains As New K_Constants()
+            host.Controls.Add(gains)
+            host.Show()
+            gains.ConstantKp = 10
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(gains, "txtConstantKp"), "-5", Find(Of TextBox)(gains, "txtConstantKi")))
+            Assert.Equal(10.0, gains.ConstantKp)
         End Using
     End Sub
 
