@@ -304,6 +304,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
             Exit Sub
         End If
 
+        If MinDC > 100.0R Then
+            MessageBox.Show("Min duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _MinDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
         If Not chkInvertedSignal.Checked Then
 
             ' Non-inverted order is min below on by 0.4% of on: with on at 20, min must be below
@@ -423,6 +430,13 @@ Public Class Ctl_Configure_PWMSignal_DEC_Star_EVRALIX
 
         If OnDC > 100.0R Then
             MessageBox.Show("On duty cycle must not be greater than 100%.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _OnDCCancelled = True
+            e.Cancel = True
+            Exit Sub
+        End If
+
+        If OnDC < 0.0R Then
+            MessageBox.Show("On duty cycle must be > 0.", "ECM Toolbox - Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             _OnDCCancelled = True
             e.Cancel = True
             Exit Sub

@@ -281,6 +281,24 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub TheDecStarEvralixPanelRefusesAnInvertedMinDutyCycleAbove100()
+        Dim ee As New UserMemoryDECStarEVRALIX("")
+        ee.RegMode = UserMemory.RegulationMode.Airflow_CFM
+        ee.AirflowDemandMax = 1000
+        ee.PWMDemand(UserMemory.PWMDemandLevel.MinDemand) = 200
+        ee.PWMDemand(UserMemory.PWMDemandLevel.MaxDemand) = 50
+        ee.PWMTurnOffPoint = 51
+        ee.PWMTurnOnPoint = 102
+        Using host As New Form(), panel As New Ctl_Configure_PWMSignal_DEC_Star_EVRALIX()
+            host.Controls.Add(panel)
+            host.Show()
+            panel.EE = ee
+            DeviceJobTests.Answering(Sub() TypeInto(Find(Of TextBox)(panel, "txtMinDC"), "150", Find(Of TextBox)(panel, "txtMaxDemand")))
+            Assert.Equal(51.0, ee.PWMTurnOffPoint)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheXteriorMultiplierPanelCanBeDisabled()
         Using panel As New Ctl_Multiplier_Xterior()
             panel.DisableInteraction()
