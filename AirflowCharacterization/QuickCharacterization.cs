@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using ECM_Objects.ZALVOLOR.Airflow;
+using EcmMath.ZALVOLOR.Math;
 
 namespace AirflowCharacterization
 {
@@ -28,6 +29,8 @@ namespace AirflowCharacterization
 
             tempStep.MaxAirFlow = session.CurrentSessionStep.MaxAirFlow;
 
+            tempStep.CalculatedConstants = session.CurrentSessionStep.CalculatedConstants;
+
             tempStep.OriginalPoints = DataGeneration(session.CurrentSessionStep);
 
             tempSession.SessionSteps.Add(tempStep);
@@ -49,6 +52,10 @@ namespace AirflowCharacterization
 
                 session.CurrentSessionStep.CalculatedPoints.Clear();
 
+                // The step's constants are held in storage form, whether just fitted or entered
+                // for a manual run, so they are converted back with kF = 65535 / MaxAirflow.
+                double[] a = AirflowHelper.ConvertConstantsFromStorage(new double[] { session.CurrentSessionStep.CalculatedConstants.A0, session.CurrentSessionStep.CalculatedConstants.A1, session.CurrentSessionStep.CalculatedConstants.A2, session.CurrentSessionStep.CalculatedConstants.A3, session.CurrentSessionStep.CalculatedConstants.A4, session.CurrentSessionStep.CalculatedConstants.A5, session.CurrentSessionStep.CalculatedConstants.A6 }, 65535 / session.CurrentSessionStep.MaxAirFlow);
+
                 foreach (Point item in session.CurrentSessionStep.OriginalPoints)
                 {
                     Point itemToAdd = new Point();
@@ -57,15 +64,12 @@ namespace AirflowCharacterization
                     itemToAdd.Speed = item.Speed;
                     itemToAdd.ActualAirflow = item.ActualAirflow;
 
-                    // Reads the static CCFM2.A constants set by the fit just above. In manual mode
-                    // those statics are not updated, so they still hold whatever the last
-                    // automatic fit left.
-                    double torquePercent = CCFM2.A0 +
-                                           CCFM2.A1 * itemToAdd.ActualAirflow +
-                                           CCFM2.A2 * itemToAdd.Speed +
-                                           CCFM2.A3 * Math.Pow(itemToAdd.Speed, CCFM2.A6) +
-                                           CCFM2.A4 * Math.Pow(itemToAdd.ActualAirflow, CCFM2.AirflowExponent) +
-                                           CCFM2.A5 * itemToAdd.ActualAirflow * item.Speed;
+                    double torquePercent = a[0] +
+                                           a[1] * itemToAdd.ActualAirflow +
+                                           a[2] * itemToAdd.Speed +
+                                           a[3] * Math.Pow(itemToAdd.Speed, a[6]) +
+                                           a[4] * Math.Pow(itemToAdd.ActualAirflow, CCFM2.AirflowExponent) +
+                                           a[5] * itemToAdd.ActualAirflow * item.Speed;
 
                     if (torquePercent > 100)
                     {

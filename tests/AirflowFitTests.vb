@@ -68,4 +68,31 @@ Public Class AirflowFitTests
         Next
         Assert.InRange(session.CurrentSessionStep.StatErrorAmount, 0.999, 1.0001)
     End Sub
+
+    ' A manual run evaluates the constants entered in storage form (here the known ones with A0 = 3) at the measured points.
+    <Fact>
+    Public Sub QuickCharacterizationInManualModeUsesTheEnteredConstants()
+        Dim pts As New List(Of Point)
+        For Each ratio As Double In {0.4, 0.8}
+            For Each t As Double In {6, 10, 20, 40, 60, 80}
+                Dim s As Double = 400 * ratio + 10 * t
+                pts.Add(New Point With {.Speed = s, .ActualAirflow = ratio * s, .TorquePercent = t})
+            Next
+        Next
+        Dim session As Session = NewSession(pts)
+        Dim k() As Double = EcmMath.ZALVOLOR.Math.AirflowHelper.ConvertConstantsToStorage({3, Known(1), Known(2), Known(3), Known(4), Known(5), Known(6)}, 65535 / 1000)
+        Dim a() As Double = EcmMath.ZALVOLOR.Math.AirflowHelper.ConvertConstantsFromStorage(k, 65535 / 1000)
+        session.CurrentSessionStep.CalculatedConstants = New AirflowConstants(k(0), k(1), k(2), k(3), k(4), k(5), k(6))
+
+        Assert.True(QuickCharacterization.CalculateConstants(session, True))
+
+        Assert.Equal(k(0), session.CurrentSessionStep.CalculatedConstants.A0)
+        Dim calc As PointCollection = session.CurrentSessionStep.CalculatedPoints
+        Assert.Equal(12, calc.Count)
+        For i As Integer = 0 To 11
+            Dim f As Double = pts(i).ActualAirflow, sp As Double = pts(i).Speed
+            Assert.Equal(a(0) + a(1) * f + a(2) * sp + a(3) * Math.Pow(sp, a(6)) + a(4) * Math.Pow(f, 1.95) + a(5) * f * sp, calc(i).TorquePercent, 9)
+            Assert.Equal(Math.Abs(pts(i).TorquePercent - calc(i).TorquePercent), calc(i).RegressionError.AbsoluteError, 3)
+        Next
+    End Sub
 End Class
