@@ -437,17 +437,18 @@ Public Class Report
 
         Try
 
-            ' An existing file is truncated in place and receives Definition exactly as held.
+            ' An existing file is truncated in place and receives Definition encoded as a label
+            ' export is, the form that label import decodes.
             If System.IO.File.Exists(filePath) Then
                 Using fs As New System.IO.FileStream(filePath, System.IO.FileMode.Truncate, System.IO.FileAccess.ReadWrite)
                     ' Encoding.Unicode writes UTF-16 little-endian with a byte-order mark.
                     ' Readers of the file must expect that.
                     Using sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Unicode)
-                        sw.Write(Me.Definition)
+                        sw.Write(Utility.Encode(Me.Definition))
                     End Using
                 End Using
             Else
-                ' A new file gets the result of Utility.Encode instead. CreateDirectory does
+                ' A new file gets the same encoded Definition. CreateDirectory does
                 ' nothing for a folder that already exists. A bare file name gives an empty
                 ' directory name, so no folder is created and the file goes to the current folder.
                 Dim dirName As String = System.IO.Path.GetDirectoryName(filePath)

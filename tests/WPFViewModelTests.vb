@@ -29,4 +29,20 @@ Public Class WPFViewModelTests
         Assert.Equal(image, ee.vEE)
         Assert.Equal(22.1, row.OnSlew)
     End Sub
+
+    ' Label import decodes what it reads, as label export encodes what it writes.
+    <Fact>
+    Public Sub ALabelSavedOverAnExistingFileIsEncodedAsANewOneIs()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".lbl")
+        Dim label As New WPF_Controls.Report With {.Definition = "<DrawablePicture />"}
+        Try
+            Assert.True(label.Save(path))
+            Assert.Equal(label.Definition, UserMemory.Decode(IO.File.ReadAllText(path)))
+            label.Definition = "<DrawablePicture PageSettings_Landscape=""true"" />"
+            Assert.True(label.Save(path))
+            Assert.Equal(label.Definition, UserMemory.Decode(IO.File.ReadAllText(path)))
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
 End Class
