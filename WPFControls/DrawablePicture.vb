@@ -44,8 +44,8 @@ Imports System.Drawing.Printing
     ''' <summary>
     ''' Auto data from report field is stored here for display
     ''' </summary>
-    <XmlIgnore()> Public ReportData As DataRow
-    <XmlIgnore()> Public BackColor As Windows.Media.Color = Windows.Media.Colors.White
+    <XmlIgnore(), NonSerialized()> Public ReportData As DataRow
+    <XmlIgnore(), NonSerialized()> Public BackColor As Windows.Media.Color = Windows.Media.Colors.White
     <XmlIgnore()> Private _PrintMode As Boolean = False
     Private _DrawingScale As Single = 1.0!
     Private _SelectedDrawable As New DrawableCollection
@@ -143,12 +143,17 @@ Imports System.Drawing.Printing
     ''' Perform a deep copy of this object
     ''' </summary>
     ''' <returns>The new object (clone) a duplicate of this object</returns>
-    Public Function Clone() As Drawable
+    ''' <remarks>Neither a WPF Color nor a DataRow can go through the binary formatter, so the back
+    ''' color and the report data are set on the copy after the round trip.</remarks>
+    Public Function Clone() As DrawablePicture
         Dim ms As New MemoryStream()
         Dim formatter As BinaryFormatter = New BinaryFormatter
         formatter.Serialize(ms, Me)
         ms.Position = 0
-        Return CType(formatter.Deserialize(ms), Drawable)
+        Dim copy As DrawablePicture = CType(formatter.Deserialize(ms), DrawablePicture)
+        copy.BackColor = BackColor
+        copy.ReportData = ReportData
+        Return copy
     End Function
 
     ''' <summary>
