@@ -18,7 +18,7 @@ Public Class MotorProgrammingInterface
 
     Private Const WS_Acct = "Programmer"
     Private Const SLT2 As String = "SALT_PLACEHOLDER"
-    Private Const CONNECTION_URL As String = "http://programmer.example/production/"
+    Private Const CONNECTION_URL As String = "https://programmer.example/production/"
     Private Const UPDATE_EXTENSION As String = "bin/"
 
     Public Sub New()
