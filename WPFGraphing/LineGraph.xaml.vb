@@ -758,8 +758,8 @@ Partial Public Class LineGraph
 #Region " Private Methods "
 
     Private Sub UpdateLog()
-        ' A missing file, including the empty name left when the save dialog was cancelled, turns
-        ' logging off and releases the toggle on the next tick.
+        ' A missing log file, such as one deleted while logging, turns logging off and releases the
+        ' toggle on the next tick.
         If Not File.Exists(logFileName) Then
             ' Reset file logging indicator.
             Me._enableFileLogging = False
@@ -879,9 +879,10 @@ Partial Public Class LineGraph
                 logFileName = filePathInfo.FileName
                 Me.btnTurnOnActiveFileLogging.ToolTip = "Click to stop - Actively Logging to" & ControlChars.CrLf & logFileName
             Else
-                ' Cancelling the dialog leaves logFileName unchanged and unchecks the toggle; no
-                ' file is opened.
+                ' Cancelling the dialog leaves logFileName unchanged, turns logging off and unchecks
+                ' the toggle; no file is opened.
                 enabled = False
+                Me._enableFileLogging = False
                 Me.btnTurnOnActiveFileLogging.IsChecked = False
             End If
         Else
@@ -945,8 +946,8 @@ Partial Public Class LineGraph
             Return Me._enableFileLogging
         End Get
         Set(ByVal value As Boolean)
-            ' The field is set before SetFileLogging runs. If the dialog is then cancelled, the
-            ' field stays True until UpdateLog finds no file.
+            ' The field is set before SetFileLogging runs. If the dialog is then cancelled,
+            ' SetFileLogging clears it again.
             Me._enableFileLogging = value
             SetFileLogging(value)
         End Set
