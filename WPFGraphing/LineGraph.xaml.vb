@@ -699,10 +699,10 @@ Partial Public Class LineGraph
         ' enumerating it would break the For Each.
         Dim list As New List(Of XYDataSeries)
         For Each item As XYDataSeries In performanceGraph.Data.Children
-            ' And evaluates both sides, so the cast and the (0) index run for every series in the
-            ' chart, data lines included, not only markers. A marker still on screen or at the
-            ' right edge has X >= AxisX.Min; markers scrolled off the left are kept.
-            If markers.Contains(item) And CType(item.ItemsSource, ObservableCollection(Of Point))(0).X >= performanceGraph.View.AxisX.Min Then
+            ' AndAlso reads the first point of markers only; a data line, empty after the graph is
+            ' cleared, is skipped. A marker still on screen or at the right edge has X >= AxisX.Min;
+            ' markers scrolled off the left are kept.
+            If markers.Contains(item) AndAlso CType(item.ItemsSource, ObservableCollection(Of Point))(0).X >= performanceGraph.View.AxisX.Min Then
                 list.Add(item)
             End If
         Next
