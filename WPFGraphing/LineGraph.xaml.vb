@@ -777,6 +777,8 @@ Partial Public Class LineGraph
                     val = line.Points.Item(line.Points.Count - 1)(0)
                     logData &= val.ToString & ","
                 End If
+                ' Each line's newest value follows, in the header's column order.
+                logData &= line.Last.ToString & ","
             Next
             If markers.Count > 0 Then
                 ' A marker is placed at the current newest X, and the next tick plots at that X +
