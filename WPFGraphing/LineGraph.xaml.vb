@@ -72,6 +72,7 @@ Partial Public Class LineGraph
 #End Region
 
     Private PrinterSettings As New System.Drawing.Printing.PrinterSettings
+    Private PageSettings As System.Drawing.Printing.PageSettings = PrinterSettings.DefaultPageSettings
     Private _yAxisMaximum As Integer = 3000
 
 #End Region
@@ -478,7 +479,8 @@ Partial Public Class LineGraph
     Private Sub btnPrintSetup_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
         Dim dlg As New PageSetupDialog()
         dlg.PrinterSettings = Me.PrinterSettings
-        ' The settings are kept only when the dialog returns True.
+        ' OK writes the page settings into Me.PageSettings itself; ShowDialog never returns True.
+        dlg.PageSettings = Me.PageSettings
         If dlg.ShowDialog() = True Then
             Me.PrinterSettings = dlg.PrinterSettings
         End If

@@ -14,15 +14,25 @@ Public Class PageSetupDialog
     End Sub
 
     ''' <summary>
-    ''' OK writes into this object directly and Cancel leaves it untouched. ShowDialog returns
-    ''' False either way because DialogResult is never set.
+    ''' Supplies the paper sizes and sources to choose from.
     ''' </summary>
     Public Property PrinterSettings As System.Drawing.Printing.PrinterSettings
+
+    ''' <summary>
+    ''' OK writes into this object directly and Cancel leaves it untouched. ShowDialog returns
+    ''' False either way because DialogResult is never set. Left empty, it starts as the printer's
+    ''' default page settings. PrinterSettings.DefaultPageSettings itself cannot hold the changes,
+    ''' because each read of it returns a new copy.
+    ''' </summary>
+    Public Property PageSettings As PageSettings
 
     Public Sub PageSetupDialog_Loaded(sender As Object, _
                                       e As RoutedEventArgs)
         If PrinterSettings Is Nothing Then
             PrinterSettings = New System.Drawing.Printing.PrinterSettings
+        End If
+        If PageSettings Is Nothing Then
+            PageSettings = PrinterSettings.DefaultPageSettings
         End If
 
         ' Load Paper Sizes
@@ -31,7 +41,7 @@ Public Class PageSetupDialog
         For Each currentPaperSize As PaperSize In cboSize.Items
             ' A lone size is chosen even without a name match. Among several sizes with no
             ' match, nothing is selected.
-            If currentPaperSize.PaperName = PrinterSettings.DefaultPageSettings.PaperSize.PaperName _
+            If currentPaperSize.PaperName = PageSettings.PaperSize.PaperName _
                 Or cboSize.Items.Count = 1 Then
                 cboSize.SelectedItem = currentPaperSize
                 Exit For
@@ -43,7 +53,7 @@ Public Class PageSetupDialog
         cboSource.ItemsSource = PrinterSettings.PaperSources
 
         For Each source As PaperSource In cboSource.Items
-            If source.SourceName = PrinterSettings.DefaultPageSettings.PaperSource.SourceName _
+            If source.SourceName = PageSettings.PaperSource.SourceName _
                 Or cboSource.Items.Count = 1 Then
                 cboSource.SelectedItem = source
                 Exit For
@@ -52,7 +62,7 @@ Public Class PageSetupDialog
 
 
         ' Page Orientation
-        If PrinterSettings.DefaultPageSettings.Landscape = True Then
+        If PageSettings.Landscape = True Then
             rbLandscape.IsChecked = New Nullable(Of Boolean)(True)
         Else
             rbPortrait.IsChecked = New Nullable(Of Boolean)(True)
@@ -60,11 +70,11 @@ Public Class PageSetupDialog
 
 
         ' Load margins
-        txtLeft.Text = Math.Round(Convert.ToDouble(PrinterSettings.DefaultPageSettings.Margins.Left) / 100, 2).ToString("0.00")
+        txtLeft.Text = Math.Round(Convert.ToDouble(PageSettings.Margins.Left) / 100, 2).ToString("0.00")
         ' Margins are in hundredths of an inch, so 75 shows as "0.75".
-        txtRight.Text = Math.Round(Convert.ToDouble(PrinterSettings.DefaultPageSettings.Margins.Right) / 100, 2).ToString("0.00")
-        txtTop.Text = Math.Round(Convert.ToDouble(PrinterSettings.DefaultPageSettings.Margins.Top) / 100, 2).ToString("0.00")
-        txtBottom.Text = Math.Round(Convert.ToDouble(PrinterSettings.DefaultPageSettings.Margins.Bottom) / 100, 2).ToString("0.00")
+        txtRight.Text = Math.Round(Convert.ToDouble(PageSettings.Margins.Right) / 100, 2).ToString("0.00")
+        txtTop.Text = Math.Round(Convert.ToDouble(PageSettings.Margins.Top) / 100, 2).ToString("0.00")
+        txtBottom.Text = Math.Round(Convert.ToDouble(PageSettings.Margins.Bottom) / 100, 2).ToString("0.00")
     End Sub
 
 
@@ -81,16 +91,16 @@ Public Class PageSetupDialog
             Return
         End If
 
-        Me.PrinterSettings.DefaultPageSettings.PaperSize = CType(cboSize.SelectedItem, PaperSize)
-        Me.PrinterSettings.DefaultPageSettings.PaperSource = CType(cboSource.SelectedItem, PaperSource)
+        Me.PageSettings.PaperSize = CType(cboSize.SelectedItem, PaperSize)
+        Me.PageSettings.PaperSource = CType(cboSource.SelectedItem, PaperSource)
         ' Loading always checks exactly one orientation button, so IsChecked has a value here.
-        Me.PrinterSettings.DefaultPageSettings.Landscape = rbLandscape.IsChecked.Value
+        Me.PageSettings.Landscape = rbLandscape.IsChecked.Value
 
         ' Save margins
-        Me.PrinterSettings.DefaultPageSettings.Margins.Left = Convert.ToInt32(leftMargin * 100)
-        Me.PrinterSettings.DefaultPageSettings.Margins.Right = Convert.ToInt32(rightMargin * 100)
-        Me.PrinterSettings.DefaultPageSettings.Margins.Top = Convert.ToInt32(topMargin * 100)
-        Me.PrinterSettings.DefaultPageSettings.Margins.Bottom = Convert.ToInt32(bottomMargin * 100)
+        Me.PageSettings.Margins.Left = Convert.ToInt32(leftMargin * 100)
+        Me.PageSettings.Margins.Right = Convert.ToInt32(rightMargin * 100)
+        Me.PageSettings.Margins.Top = Convert.ToInt32(topMargin * 100)
+        Me.PageSettings.Margins.Bottom = Convert.ToInt32(bottomMargin * 100)
 
         Close()
     End Sub
