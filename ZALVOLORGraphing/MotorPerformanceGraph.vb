@@ -2,14 +2,14 @@ Option Strict On
 
 Imports ZALVOLOR
 ''' <summary>
-''' This hosts a PerformanceGraph. Row i of listLines always stands for Graph.Lines item i, and
-''' every index-based lookup below depends on that.
+''' This hosts a PerformanceGraph. Each row of listLines holds its Graph.Lines item in its Tag, so
+''' a row still finds its own line after RemoveLine has taken out a row before it.
 ''' </summary>
 Public Class MotorPerformanceGraph
     Inherits System.Windows.Forms.UserControl
 
     ''' <summary>
-    ''' These values are indexes into Graph.Lines and into listLines rows. They must follow the
+    ''' These values are indexes into Graph.Lines, which keeps every line. They must follow the
     ''' order of the AddLine calls in PopulateLines, and LineData needs the line count to equal the
     ''' number of distinct values.
     ''' </summary>
@@ -296,7 +296,7 @@ Public Class MotorPerformanceGraph
 
     ''' <summary>
     ''' Each row gets five subitems for Last, Min, Max, Avg and Samples, in the column order of
-    ''' listLines. Every row starts checked.
+    ''' listLines, and its line in Tag. Every row starts checked.
     ''' </summary>
     Private Sub PopulateLineList()
         Dim item As ListViewItem
@@ -307,6 +307,7 @@ Public Class MotorPerformanceGraph
 
         For Each Line As PerformanceGraphLine In Graph.Lines
             item = New ListViewItem(Line.Label)
+            item.Tag = Line
 
             If Line.Enabled Then
                 item.ForeColor = Line.Color
@@ -329,11 +330,11 @@ Public Class MotorPerformanceGraph
     End Sub
 
     ''' <summary>
-    ''' Only the list row at the line's index is removed. Graph.Lines is not changed.
+    ''' Only the line's list row is removed. Graph.Lines is not changed.
     ''' </summary>
     Public Sub RemoveLine(ByVal Line As PerformanceGraphLine)
-        For Index As Integer = 0 To Graph.Lines.Count - 1
-            If Line Is Graph.Lines.Item(Index) Then
+        For Index As Integer = 0 To listLines.Items.Count - 1
+            If Line Is listLines.Items.Item(Index).Tag Then
                 listLines.Items.RemoveAt(Index)
                 Exit For
             End If
@@ -425,7 +426,7 @@ Public Class MotorPerformanceGraph
                 For i As Integer = 0 To .Count - 1
                     Dim line As PerformanceGraphLine
 
-                    line = Graph.Lines.Item(i)
+                    line = CType(.Item(i).Tag, PerformanceGraphLine)
 
                     If Not line.Values Is Nothing Then
                         .Item(i).SubItems(1).Text = LineSampleText(line.Value, "N2")
@@ -466,7 +467,7 @@ Public Class MotorPerformanceGraph
 
                 'log the line data.
                 For i As Integer = 0 To listLines.Items.Count - 1
-                    Dim line As PerformanceGraphLine = Graph.Lines.Item(i)
+                    Dim line As PerformanceGraphLine = CType(listLines.Items.Item(i).Tag, PerformanceGraphLine)
 
                     ' Single.Equals treats NaN as equal to NaN, while the = operator does not, so
                     ' Equals is used here. A missing value still writes the delimiter so the
@@ -833,7 +834,7 @@ Public Class MotorPerformanceGraph
     Private Sub listLines_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles listLines.ItemCheck
         Dim line As PerformanceGraphLine
 
-        line = Graph.Lines.Item(e.Index)
+        line = CType(listLines.Items.Item(e.Index).Tag, PerformanceGraphLine)
 
         ' A disabled line cannot be checked, so the new state is forced back to unchecked.
         If line.Enabled = False And e.NewValue = CheckState.Checked Then
@@ -855,7 +856,7 @@ Public Class MotorPerformanceGraph
     End Sub
 
     ''' <summary>
-    ''' The first selected row selects the line at the same index.
+    ''' The first selected row selects its line.
     ''' </summary>
     Private Sub listLines_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles listLines.SelectedIndexChanged
         If Me.listLines.SelectedIndices Is Nothing = False Then
@@ -863,7 +864,7 @@ Public Class MotorPerformanceGraph
                 Dim index As Integer = Me.listLines.SelectedIndices(0)
 
                 If index >= 0 Then
-                    Graph.SelectedLine = Graph.Lines.Item(index)
+                    Graph.SelectedLine = CType(listLines.Items.Item(index).Tag, PerformanceGraphLine)
                 End If
             End If
         End If
@@ -915,8 +916,8 @@ Public Class MotorPerformanceGraph
     ''' </summary>
     Private Sub Line_OnEnabledChanged(ByVal sender As PerformanceGraphLine, ByVal enabled As Boolean)
         If Graph.Lines Is Nothing = False Then
-            For Index As Integer = 0 To Graph.Lines.Count - 1
-                If sender Is Graph.Lines.Item(Index) Then
+            For Index As Integer = 0 To listLines.Items.Count - 1
+                If sender Is listLines.Items.Item(Index).Tag Then
                     If enabled Then
                         listLines.Items.Item(Index).ForeColor = sender.Color
                     Else
@@ -930,8 +931,8 @@ Public Class MotorPerformanceGraph
 
     Private Sub Line_OnLabelChanged(ByVal sender As PerformanceGraphLine, ByVal NewValue As String)
         If Graph.Lines Is Nothing = False Then
-            For Index As Integer = 0 To Graph.Lines.Count - 1
-                If sender Is Graph.Lines.Item(Index) Then
+            For Index As Integer = 0 To listLines.Items.Count - 1
+                If sender Is listLines.Items.Item(Index).Tag Then
                     listLines.Items.Item(Index).Text = NewValue
                 End If
             Next
@@ -949,8 +950,8 @@ Public Class MotorPerformanceGraph
         m_AllowListItemLineUpdate = False
 
         If Graph.Lines Is Nothing = False Then
-            For Index As Integer = 0 To Graph.Lines.Count - 1
-                If sender Is Graph.Lines.Item(Index) Then
+            For Index As Integer = 0 To listLines.Items.Count - 1
+                If sender Is listLines.Items.Item(Index).Tag Then
                     listLines.Items.Item(Index).Checked = sender.Visible
                     Exit For
                 End If

@@ -63,4 +63,22 @@ Public Class GraphingTests
             Assert.StartsWith("Torque(%) = ", graph.MeasureLines(0).Text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AfterRemovingAMiddleLineEachListRowStillWorksItsOwnLine()
+        Using frm As New System.Windows.Forms.Form With {.ClientSize = New Size(800, 500)}
+            Dim perf As New MotorPerformanceGraph With {.Dock = System.Windows.Forms.DockStyle.Fill}
+            frm.Controls.Add(perf)
+            frm.Show()
+            System.Windows.Forms.Application.DoEvents()
+            perf.RemoveLine(perf.GraphLineTorque)
+
+            Dim rows As System.Windows.Forms.ListView = ProgramTests.Ctl(Of System.Windows.Forms.ListView)(perf, "listLines")
+            Dim cfmRow As System.Windows.Forms.ListViewItem = rows.Items.Cast(Of System.Windows.Forms.ListViewItem)().Single(Function(r) r.Text = "CFM")
+            cfmRow.Checked = False
+
+            Assert.False(perf.GraphLineCFM.Visible)
+            Assert.True(perf.GraphLineTorque.Visible)
+        End Using
+    End Sub
 End Class
