@@ -651,8 +651,8 @@ Public Class MotorPerformanceGraph
 
     ''' <summary>
     ''' Without append, an existing file is overwritten and the header is written: Time, one column
-    ''' per line label, then Mark. This matches the row layout in UpdateSampleData. With append, the
-    ''' file is only created if missing and no header is written.
+    ''' per listed line's label, then Mark. This matches the row layout in UpdateSampleData. With
+    ''' append, the file is only created if missing and no header is written.
     ''' </summary>
     Public Sub SetFileLogging(ByVal enabled As Boolean, ByVal filename As String, ByVal append As Boolean)
         m_EnableFileLogging = enabled
@@ -672,8 +672,8 @@ Public Class MotorPerformanceGraph
 
                 header = "Time"
 
-                For i As Integer = 0 To Graph.Lines.Count - 1
-                    header &= m_LogFileDelim & Graph.Lines.Item(i).Label
+                For i As Integer = 0 To listLines.Items.Count - 1
+                    header &= m_LogFileDelim & CType(listLines.Items.Item(i).Tag, PerformanceGraphLine).Label
                 Next
 
                 header &= m_LogFileDelim & "Mark"

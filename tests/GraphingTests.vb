@@ -81,4 +81,25 @@ Public Class GraphingTests
             Assert.True(perf.GraphLineTorque.Visible)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AFileLogAfterALineIsRemovedHasAsManyHeaderColumnsAsRowColumns()
+        Using frm As New System.Windows.Forms.Form With {.ClientSize = New Size(800, 500)}
+            Dim perf As New MotorPerformanceGraph With {.Dock = System.Windows.Forms.DockStyle.Fill}
+            frm.Controls.Add(perf)
+            frm.Show()
+            System.Windows.Forms.Application.DoEvents()
+            perf.RemoveLine(perf.GraphLineEfficiency)
+            Dim path As String = IO.Path.GetTempFileName()
+            perf.SetFileLogging(True, path, False)
+            GetType(MotorPerformanceGraph).GetMethod("UpdateSampleData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(perf, {0, 0})
+            perf.SetFileLogging(False)
+            Dim log As String() = IO.File.ReadAllLines(path)
+            IO.File.Delete(path)
+
+            ' The log starts with a title line and a blank line, then the header and one row.
+            Assert.Equal("Time,Speed (RPM),Torque (%),CFM,Power (watts),Temperature (C),Voltage (V),Mark", log(2))
+            Assert.Equal(log(2).Split(","c).Length, log(3).Split(","c).Length)
+        End Using
+    End Sub
 End Class
