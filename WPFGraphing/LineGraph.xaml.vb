@@ -72,6 +72,7 @@ Partial Public Class LineGraph
 #End Region
 
     Private PrinterSettings As New System.Drawing.Printing.PrinterSettings
+    Private PageSettings As System.Drawing.Printing.PageSettings = PrinterSettings.DefaultPageSettings
     Private _yAxisMaximum As Integer = 3000
 
 #End Region
@@ -478,7 +479,8 @@ Partial Public Class LineGraph
     Private Sub btnPrintSetup_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
         Dim dlg As New PageSetupDialog()
         dlg.PrinterSettings = Me.PrinterSettings
-        ' The settings are kept only when the dialog returns True.
+        ' OK writes the page settings into Me.PageSettings itself; ShowDialog never returns True.
+        dlg.PageSettings = Me.PageSettings
         If dlg.ShowDialog() = True Then
             Me.PrinterSettings = dlg.PrinterSettings
         End If
@@ -699,10 +701,10 @@ Partial Public Class LineGraph
         ' enumerating it would break the For Each.
         Dim list As New List(Of XYDataSeries)
         For Each item As XYDataSeries In performanceGraph.Data.Children
-            ' And evaluates both sides, so the cast and the (0) index run for every series in the
-            ' chart, data lines included, not only markers. A marker still on screen or at the
-            ' right edge has X >= AxisX.Min; markers scrolled off the left are kept.
-            If markers.Contains(item) And CType(item.ItemsSource, ObservableCollection(Of Point))(0).X >= performanceGraph.View.AxisX.Min Then
+            ' AndAlso reads the first point of markers only; a data line, empty after the graph is
+            ' cleared, is skipped. A marker still on screen or at the right edge has X >= AxisX.Min;
+            ' markers scrolled off the left are kept.
+            If markers.Contains(item) AndAlso CType(item.ItemsSource, ObservableCollection(Of Point))(0).X >= performanceGraph.View.AxisX.Min Then
                 list.Add(item)
             End If
         Next
@@ -758,8 +760,8 @@ Partial Public Class LineGraph
 #Region " Private Methods "
 
     Private Sub UpdateLog()
-        ' A missing file, including the empty name left when the save dialog was cancelled, turns
-        ' logging off and releases the toggle on the next tick.
+        ' A missing log file, such as one deleted while logging, turns logging off and releases the
+        ' toggle on the next tick.
         If Not File.Exists(logFileName) Then
             ' Reset file logging indicator.
             Me._enableFileLogging = False
@@ -777,6 +779,8 @@ Partial Public Class LineGraph
                     val = line.Points.Item(line.Points.Count - 1)(0)
                     logData &= val.ToString & ","
                 End If
+                ' Each line's newest value follows, in the header's column order.
+                logData &= line.Last.ToString & ","
             Next
             If markers.Count > 0 Then
                 ' A marker is placed at the current newest X, and the next tick plots at that X +
@@ -879,9 +883,10 @@ Partial Public Class LineGraph
                 logFileName = filePathInfo.FileName
                 Me.btnTurnOnActiveFileLogging.ToolTip = "Click to stop - Actively Logging to" & ControlChars.CrLf & logFileName
             Else
-                ' Cancelling the dialog leaves logFileName unchanged and unchecks the toggle; no
-                ' file is opened.
+                ' Cancelling the dialog leaves logFileName unchanged, turns logging off and unchecks
+                ' the toggle; no file is opened.
                 enabled = False
+                Me._enableFileLogging = False
                 Me.btnTurnOnActiveFileLogging.IsChecked = False
             End If
         Else
@@ -945,8 +950,8 @@ Partial Public Class LineGraph
             Return Me._enableFileLogging
         End Get
         Set(ByVal value As Boolean)
-            ' The field is set before SetFileLogging runs. If the dialog is then cancelled, the
-            ' field stays True until UpdateLog finds no file.
+            ' The field is set before SetFileLogging runs. If the dialog is then cancelled,
+            ' SetFileLogging clears it again.
             Me._enableFileLogging = value
             SetFileLogging(value)
         End Set
