@@ -19,7 +19,7 @@ Partial Public Class Ctl_Diagnostic
     Private ImportDataTableInitialized As Boolean
     Private ImportDataTableRowCounter As Integer
     Private ImportDataTableRowCurrent As Integer
-    Private m_DelimChar As Char
+    Private m_DelimChar As Char = ","c
 
     Private Const dataFoldername As String = "Diagnostic Data"
 

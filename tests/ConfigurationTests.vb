@@ -271,6 +271,34 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
+    ''' <summary>A black box with a point in each of its four slots, the newest in slot 3.</summary>
+    Private Shared Function HistoryBox() As SecondaryUserMemory
+        Dim box = ECM_Objects.Globals.NewSecondaryMemory(CType(229, UserMemory.ProductTypes), SecondaryUserMemory.ReadType.Diagnostic)
+        box.Group("") = "G42"
+        box.LastDataPointSlot = 3
+        For slot As Integer = 0 To 3
+            box.ShaftWattsLastDataPoint(CType(slot, SecondaryUserMemory.DataPointSlots)) = 20 + 10 * slot
+        Next
+        Return box
+    End Function
+
+    ''' <summary>Runs a private method of the diagnostic control, picked by its parameter types.</summary>
+    Private Shared Sub RunDiagnostic(diag As Ctl_Diagnostic, name As String, ParamArray args As Object())
+        GetType(Ctl_Diagnostic).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(diag, args)
+    End Sub
+
+    <Fact>
+    Public Sub TheDiagnosticExportSeparatesItsFieldsWithCommas()
+        Dim file As String = Path.GetTempFileName()
+        Using diag As New Ctl_Diagnostic()
+            diag.EE = HistoryBox()
+            RunDiagnostic(diag, "ExportData", file, False)
+        End Using
+        Dim lines = IO.File.ReadAllLines(file)
+        Assert.StartsWith("Diagnostic Date,Diagnostic Time,Motor Group,", lines(0))
+        Assert.Equal(lines(0).Split(","c).Length, lines(1).Split(","c).Length)
+    End Sub
+
     <Fact>
     Public Sub TheDecStarScreenWritesTheFieldAndTestModesItsAnalyzerReads()
         MainFormTests.NewApp()
