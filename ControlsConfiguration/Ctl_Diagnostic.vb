@@ -516,88 +516,88 @@ Partial Public Class Ctl_Diagnostic
             End If
         End If
         'Shaft Watts (History 1) = eeLast_pout_1
-        gLD.AddItem("Shaft Watts (History 1)" & vbTab & Convert.ToString(EE.ShaftWattsLastDataPoint) & vbTab & "eeLast_pout_1")
+        gLD.AddItem("Shaft Watts (History 1)" & vbTab & Convert.ToString(EE.ShaftWattsLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots))) & vbTab & "eeLast_pout_1")
         'BusVoltage (History 1) = eeLast_busV_1
-        gLD.AddItem("Bus Voltage (History 1)" & vbTab & EE.BusVoltageLastDataPoint & vbTab & "eeLast_busV_1")
+        gLD.AddItem("Bus Voltage (History 1)" & vbTab & EE.BusVoltageLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_busV_1")
         Select Case m_MotorProductType
             Case UserMemory.ProductTypes.Epic
                 'Input Watts (History 1) = eeLast_temp_1
-                gLD.AddItem("Input Watts (History 1)" & vbTab & CType(EE, SecondaryUserMemory3P0).InputWattsLastDataPoint & vbTab & "eeLast_temp_1")
+                gLD.AddItem("Input Watts (History 1)" & vbTab & CType(EE, SecondaryUserMemory3P0).InputWattsLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_temp_1")
                 'Flags (History 1) = eeLast_time1_L
-                gLD.AddItem("Flags (History 1)" & vbTab & SecondaryUserMemory3P0.DecToBin(Convert.ToInt16(CType(EE, SecondaryUserMemory3P0).FlagsLastDataPoint)) & vbTab & "eeLast_time1_L")
+                gLD.AddItem("Flags (History 1)" & vbTab & SecondaryUserMemory3P0.DecToBin(Convert.ToInt16(CType(EE, SecondaryUserMemory3P0).FlagsLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots)))) & vbTab & "eeLast_time1_L")
 
             Case Else
                 'Module Temp(History 1) = eeLast_temp_1
                 gLD.AddItem("Module Temperature (History 1)" & vbTab & EE.TemperatureLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_temp_1")
                 'Speed (History 1) = speed_1
-                gLD.AddItem("Speed (History 1)" & vbTab & EE.SpeedLastDataPoint & vbTab & "speed_1")
+                gLD.AddItem("Speed (History 1)" & vbTab & EE.SpeedLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots)) & vbTab & "speed_1")
         End Select
         'Torque(History 1) = eeLast_torque_1
-        gLD.AddItem("Torque (History 1)" & vbTab & EE.DemandLastDataPoint & vbTab & "eeLast_torque_1")
+        gLD.AddItem("Torque (History 1)" & vbTab & EE.DemandLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_torque_1")
         'Timestamp (History 1) = eeLast_time1_L
 
         If EE.BlakBoxType = eBlakBoxVer.V5 OrElse _
             EE.BlakBoxType = eBlakBoxVer.V8 Then
 
             If EE.DisplayInDiagnosticGUI(EE.GetIDForParameter("eeLast_time1_L"), InternalUser) Then
-                gLD.AddItem("Data Point Timestamp (Yrs-Dys hrs:min:sec) (History 1)" & vbTab & EE.TimestampLastDataPoint & vbTab & "eeLast_time1_L")
+                gLD.AddItem("Data Point Timestamp (Yrs-Dys hrs:min:sec) (History 1)" & vbTab & EE.TimestampLastDataPoint(DirectCast(EE.LastDataPointSlot - 1, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_time1_L")
             End If
         End If
 
         'Shaft Watts (History 2) = eeLast_pout_2
-        gLD.AddItem("Shaft Watts (History 2)" & vbTab & EE.ShaftWattsLastDataPoint & vbTab & "eeLast_pout_2")
+        gLD.AddItem("Shaft Watts (History 2)" & vbTab & EE.ShaftWattsLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_pout_2")
         'Bus Voltage (History 2) = eeLast_busV_2
-        gLD.AddItem("Bus Voltage (History 2)" & vbTab & EE.BusVoltageLastDataPoint & vbTab & "eeLast_busV_2")
+        gLD.AddItem("Bus Voltage (History 2)" & vbTab & EE.BusVoltageLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_busV_2")
         Select Case m_MotorProductType
             Case UserMemory.ProductTypes.Epic
                 'Input Watts (History 2) = eeLast_temp_2
-                gLD.AddItem("Input Watts (History 2)" & vbTab & CType(EE, SecondaryUserMemory3P0).InputWattsLastDataPoint & vbTab & "eeLast_temp_2")
+                gLD.AddItem("Input Watts (History 2)" & vbTab & CType(EE, SecondaryUserMemory3P0).InputWattsLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_temp_2")
                 'Flags (History 2) = eeLast_time2_L
-                gLD.AddItem("Flags (History 2)" & vbTab & SecondaryUserMemory3P0.DecToBin(Convert.ToInt16(CType(EE, SecondaryUserMemory3P0).FlagsLastDataPoint)) & vbTab & "eeLast_time2_L")
+                gLD.AddItem("Flags (History 2)" & vbTab & SecondaryUserMemory3P0.DecToBin(Convert.ToInt16(CType(EE, SecondaryUserMemory3P0).FlagsLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)))) & vbTab & "eeLast_time2_L")
 
             Case Else
                 'Module Temp(History 2) = eeLast_temp_2
                 gLD.AddItem("Module Temperature (History 2)" & vbTab & EE.TemperatureLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_temp_2")
                 'Speed (History 2) = speed_2
-                gLD.AddItem("Speed (History 2)" & vbTab & EE.SpeedLastDataPoint & vbTab & "speed_2")
+                gLD.AddItem("Speed (History 2)" & vbTab & EE.SpeedLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)) & vbTab & "speed_2")
         End Select
         'Torque (History 2) = eeLast_torque_2
-        gLD.AddItem("Torque (History 2)" & vbTab & EE.DemandLastDataPoint & vbTab & "eeLast_torque_2")
+        gLD.AddItem("Torque (History 2)" & vbTab & EE.DemandLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_torque_2")
         'Timestamp (History 2) = eeLast_time2_L
 
         If EE.BlakBoxType = eBlakBoxVer.V5 OrElse _
             EE.BlakBoxType = eBlakBoxVer.V8 Then
 
             If EE.DisplayInDiagnosticGUI(EE.GetIDForParameter("eeLast_time2_L"), InternalUser) Then
-                gLD.AddItem("Data Point Timestamp (Yrs-Dys hrs:min:sec) (History 2)" & vbTab & EE.TimestampLastDataPoint & vbTab & "eeLast_time2_L")
+                gLD.AddItem("Data Point Timestamp (Yrs-Dys hrs:min:sec) (History 2)" & vbTab & EE.TimestampLastDataPoint(DirectCast(EE.LastDataPointSlot - 2, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_time2_L")
             End If
         End If
 
         'Shaft Watts (History 3) = eeLast_pout_3
 
-        gLD.AddItem("Shaft Watts (History 3)" & vbTab & EE.ShaftWattsLastDataPoint & vbTab & "eeLast_pout_3")
+        gLD.AddItem("Shaft Watts (History 3)" & vbTab & EE.ShaftWattsLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_pout_3")
         'Bus Voltage (History 3) = eeLast_busV_3
-        gLD.AddItem("Bus Voltage (History 3)" & vbTab & EE.BusVoltageLastDataPoint & vbTab & "eeLast_busV_3")
+        gLD.AddItem("Bus Voltage (History 3)" & vbTab & EE.BusVoltageLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_busV_3")
         Select Case m_MotorProductType
             Case UserMemory.ProductTypes.Epic
                 'Input Watts (History 3) = eeLast_temp_3
-                gLD.AddItem("Input Watts (History 3)" & vbTab & CType(EE, SecondaryUserMemory3P0).InputWattsLastDataPoint & vbTab & "eeLast_temp_3")
+                gLD.AddItem("Input Watts (History 3)" & vbTab & CType(EE, SecondaryUserMemory3P0).InputWattsLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_temp_3")
                 'Flags (History 3) = eeLast_time3_L
-                gLD.AddItem("Flags (History 3)" & vbTab & SecondaryUserMemory3P0.DecToBin(Convert.ToInt16(CType(EE, SecondaryUserMemory3P0).FlagsLastDataPoint)) & vbTab & "eeLast_time3_L")
+                gLD.AddItem("Flags (History 3)" & vbTab & SecondaryUserMemory3P0.DecToBin(Convert.ToInt16(CType(EE, SecondaryUserMemory3P0).FlagsLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)))) & vbTab & "eeLast_time3_L")
             Case Else
                 'Module Temp(History 3) = eeLast_temp_3
                 gLD.AddItem("Module Temperature (History 3)" & vbTab & EE.TemperatureLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_temp_3")
                 'Speed (History 3) = speed_3
-                gLD.AddItem("Speed (History 3)" & vbTab & EE.SpeedLastDataPoint & vbTab & "speed_3")
+                gLD.AddItem("Speed (History 3)" & vbTab & EE.SpeedLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)) & vbTab & "speed_3")
         End Select
         'Torque (History 3) = eeLast_torque_3
-        gLD.AddItem("Torque (History 3)" & vbTab & EE.DemandLastDataPoint & vbTab & "eeLast_torque_3")
+        gLD.AddItem("Torque (History 3)" & vbTab & EE.DemandLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_torque_3")
         'Timestamp (History 3) = eeLast_time3_L
 
         If EE.BlakBoxType = eBlakBoxVer.V5 OrElse _
             EE.BlakBoxType = eBlakBoxVer.V8 Then
             If EE.DisplayInDiagnosticGUI(EE.GetIDForParameter("eeLast_time3_L"), InternalUser) Then
-                gLD.AddItem("Data Point Timestamp (Yrs-Dys hrs:min:sec) (History 3)" & vbTab & EE.TimestampLastDataPoint & vbTab & "eeLast_time3_L")
+                gLD.AddItem("Data Point Timestamp (Yrs-Dys hrs:min:sec) (History 3)" & vbTab & EE.TimestampLastDataPoint(DirectCast(EE.LastDataPointSlot - 3, SecondaryUserMemory.DataPointSlots)) & vbTab & "eeLast_time3_L")
             End If
         End If
         ' Hide any row, if the ADO Visibility parameter is set to False.

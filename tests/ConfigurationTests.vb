@@ -288,6 +288,18 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub TheDiagnosticExportWritesEachHistoryPointFromItsOwnSlot()
+        Dim file As String = Path.GetTempFileName()
+        Using diag As New Ctl_Diagnostic()
+            diag.EE = HistoryBox()
+            RunDiagnostic(diag, "ExportData", file, False)
+        End Using
+        Dim lines = IO.File.ReadAllLines(file)
+        Dim header = lines(0).Split(","c), values = lines(1).Split(","c)
+        Assert.Equal({"50", "40", "30", "20"}, {"Last Recorded", "History 1", "History 2", "History 3"}.Select(Function(h) values(Array.FindIndex(header, Function(c) c.StartsWith("LD-Shaft Watts") AndAlso c.EndsWith("(" & h & ")")))))
+    End Sub
+
+    <Fact>
     Public Sub TheDiagnosticExportSeparatesItsFieldsWithCommas()
         Dim file As String = Path.GetTempFileName()
         Using diag As New Ctl_Diagnostic()
