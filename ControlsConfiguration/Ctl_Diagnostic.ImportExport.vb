@@ -213,6 +213,7 @@ Partial Public Class Ctl_Diagnostic
 
         ' A new memory object is created for every record, so nothing from the previously shown
         ' record remains.
+        m_MotorProductType = CType(drTest.Item(3), ProductTypes)
         EE = Globals.NewSecondaryMemory(m_MotorProductType, ECM_Objects.SecondaryUserMemory.ReadType.None)
         EE.Firmware = motorVersion
 
@@ -237,7 +238,7 @@ Partial Public Class Ctl_Diagnostic
 
     Private Sub InitializeImportDataTable(ByVal FileName As String)
         Dim strLine As String
-        Dim drColumnValues(2) As Object
+        Dim drColumnValues(3) As Object
         Dim csvValues() As String
 
         ImportDataTable = New DataTable
@@ -245,6 +246,7 @@ Partial Public Class Ctl_Diagnostic
         ImportDataTable.Columns.Add("RowID", Type.GetType("System.Int64"))
         ImportDataTable.Columns.Add("Motor Firmware", Type.GetType("System.String"))
         ImportDataTable.Columns.Add("Motor Bytes", Type.GetType("System.String"))
+        ImportDataTable.Columns.Add("Motor Product Type", GetType(ProductTypes))
 
         Dim motorInfo As New IO.StreamReader(FileName)
         ' The first line is the header. The next read replaces it, so the loop starts at the first
@@ -259,9 +261,9 @@ Partial Public Class Ctl_Diagnostic
 
             ImportDataTableRowCounter += 1
             drColumnValues(0) = ImportDataTableRowCounter
-            ' This is overwritten for every row, so after loading it holds the product type of the
-            ' last row's group. DisplayImportData then uses that type for every record.
-            m_MotorProductType = DetermineMPTFromGroup(csvValues(2))
+            ' Each row keeps the product type of its own group. DisplayImportData decodes the record
+            ' with it.
+            drColumnValues(3) = DetermineMPTFromGroup(csvValues(2))
             ' The column positions match the layout DataLine writes: group at index 2, firmware at
             ' index 4, and the raw bytes as the final field. The import splits on a comma.
             drColumnValues(1) = csvValues(4)
