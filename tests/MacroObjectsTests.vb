@@ -54,6 +54,12 @@ Public Class MacroObjectsTests
     End Sub
 
     <Fact>
+    Public Sub AGroupSavedIntoAMissingFolderFailsItsSave()
+        Dim fm As New MacroFileManager With {.UserFilesPath = Path.Combine(Path.GetTempPath(), "macros" & Guid.NewGuid.ToString("N"))}
+        Assert.ThrowsAny(Of IOException)(Sub() fm.SaveGroup(New Group With {.Name = "Morning"}))
+    End Sub
+
+    <Fact>
     Public Sub TheShippedBlowerConstantsFrameCarriesA3AsItsFormulaReads()
         ' A3 = 0.5: LN(1/A3)/LN(2)/2*4096 is read from left to right, 1 / 2 * 4096 = 2048 = &H0800.
         Dim v2 = New MacroFileManager With {.ProtocolFilesPath = AppDomain.CurrentDomain.BaseDirectory}.GetMacros(MacroFileManager.MacroTypeOptions.Protocol).Cast(Of Macro)().Single(Function(m) m.Name = "V2")

@@ -302,7 +302,7 @@ Public Class MacroFileManager
             serializer.Serialize(myWriter, grp)
             End Using
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
