@@ -94,9 +94,9 @@ Public MustInherit Class MemoryImage
         End Get
     End Property
 
-    ''' <summary>The image as hex text, two digits a byte.</summary>
+    ''' <summary>The image as text, each byte in decimal and followed by "|", as the diagnostic import reads it.</summary>
     Public Function RawBytes() As String
-        Return BitConverter.ToString(m_EE).Replace("-", "")
+        Return String.Concat(m_EE.Select(Function(b) b & "|"))
     End Function
 
     ''' <summary>The diagnostic memory read with this image (used by user memories).</summary>

@@ -401,15 +401,16 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
-    Public Sub TheDiagnosticExportSeparatesItsFieldsWithCommas()
+    Public Sub TheDiagnosticImportReadsBackItsOwnExport()
         Dim file As String = Path.GetTempFileName()
         Using diag As New Ctl_Diagnostic()
             diag.EE = HistoryBox()
             RunDiagnostic(diag, "ExportData", file, False)
         End Using
-        Dim lines = IO.File.ReadAllLines(file)
-        Assert.StartsWith("Diagnostic Date,Diagnostic Time,Motor Group,", lines(0))
-        Assert.Equal(lines(0).Split(","c).Length, lines(1).Split(","c).Length)
+        Using diag As New Ctl_Diagnostic()
+            RunDiagnostic(diag, "ImportData", file)
+            Assert.Equal(40.0, CDbl(diag.EE.ShaftWattsLastDataPoint(SecondaryUserMemory.DataPointSlots.Slot2)))
+        End Using
     End Sub
 
     <Fact>
