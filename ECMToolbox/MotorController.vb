@@ -1217,11 +1217,13 @@ Public Class MotorController
     End Sub
 
     ''' <summary>
-    ''' Each call takes the next segment. "All commands sent." is reported only once, after a
-    ''' non-empty segment has been loaded.
+    ''' Each call takes the next segment once the current one has been sent. "All commands
+    ''' sent." is reported only once, after a non-empty segment has been loaded.
     ''' </summary>
     Private Sub LoadCmdQueue()
-        If TempQueue.Count > 0 Then
+        If CommandQueue.Count > 0 Then
+            ' Commands left after an mwaitforstop are still to be sent.
+        ElseIf TempQueue.Count > 0 Then
             CommandQueue = CType(TempQueue.Dequeue, Queue)
         ElseIf Not qIsEmpty And TempQueue.Count = 0 Then
             RaiseEvent OnStatus(Me, "All commands sent.")

@@ -221,6 +221,50 @@ Public Class DeviceJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Runs a macro job as the editor's Send hands it to MotorController (each command 0.15 s after the one before), its
+    ''' commands taken from the shipped V2 and meta protocols; returns the statuses up to the stop after "All commands sent.".
+    ''' </summary>
+    Private Shared Function RunMacroJob(ByVal ParamArray commands() As (Name As String, Value As String)) As List(Of String)
+        MacroFormTests.InstallProtocols()
+        ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = ECM_Objects.Globals.InitFolder("GroupsAndMacros")
+        MainFormTests.NewApp()
+        Dim protocols As ZALVOLOR.MacroObjects.MacroCollection = New ZALVOLOR.MacroObjects.MacroFileManager With {.ProtocolFilesPath = ECM_Objects.Globals.DocumentPath}.GetMacros(ZALVOLOR.MacroObjects.MacroFileManager.MacroTypeOptions.Protocol)
+        Dim job As New Queue
+        For Each c In commands
+            Dim cmd As ZALVOLOR.MacroObjects.Command = CType(protocols.Cast(Of ZALVOLOR.MacroObjects.Macro)().Where(Function(m) m.Name = "V2" OrElse m.Name = "meta").SelectMany(Function(m) m.Commands.Cast(Of ZALVOLOR.MacroObjects.Command)()).First(Function(x) x.Name = c.Name).Clone, ZALVOLOR.MacroObjects.Command)
+            cmd.Arguments(0).Value = c.Value
+            cmd.DelayAfterSend = 0.15
+            job.Enqueue(cmd)
+        Next
+        Dim statuses As New List(Of String)
+        Dim done As New Threading.ManualResetEvent(False)
+        Dim mc As New MotorController With {.MotorProductType = ECM_Objects.UserMemory.ProductTypes.X13, .LicenseIsForInternalUse = True}
+        AddHandler mc.OnStatus, Sub(sender, status)
+                                    SyncLock statuses
+                                        statuses.Add(status)
+                                    End SyncLock
+                                    If status = "All commands sent." Then done.Set()
+                                End Sub
+        AddHandler mc.OnCompletion, Sub(sender) done.Set()
+        mc.JobQueue = job
+        mc.IsRunning = True
+        mc.StartThread()
+        done.WaitOne(20000)
+        done.Reset()
+        mc.StopMotor = True
+        done.WaitOne(20000)
+        SyncLock statuses
+            Return statuses.ToList()
+        End SyncLock
+    End Function
+
+    <Fact>
+    Public Sub AMacroRepeatedOnceSendsItsCommandsTwice()
+        Dim statuses As List(Of String) = RunMacroJob(("SetTorque", "400"), ("mrepeat", "1"), ("SetTorque", "600"))
+        Assert.Equal({"SetTorque 400 sent.", "SetTorque 400 sent.", "SetTorque 600 sent."}, statuses.Where(Function(s) s.StartsWith("SetTorque")).ToArray())
+    End Sub
+
     <Fact>
     Public Sub TheDevelopmentUnitIsOfferedTheLicensedProducts()
         MainFormTests.NewApp("AllowVirtualDevelopmentFunctions_142R", "AllowVirtualDevelopmentFunctions_X13")
