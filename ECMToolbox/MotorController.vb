@@ -1167,11 +1167,11 @@ Public Class MotorController
     ''' <summary>
     ''' Replays segments 0 to RepeatPosition-1 RepeatTimes more times after their first pass.
     ''' For example, segments [A B] and [mrepeat 2] put [A B] into TempQueue three times in all:
-    ''' once from the outer pass and twice from here. A RepeatTimes of 0 or less never sets
-    ''' StopSending here, so the loop keeps adding copies until StopMotor sets StopSending.
+    ''' once from the outer pass and twice from here. A RepeatTimes of 0 or less never ends the
+    ''' loop here, so it keeps adding copies until StopMotor sets StopSending.
     ''' </summary>
     Private Sub LoadTempQueue(ByVal RepeatTimes As Integer, ByVal RepeatPosition As Integer)
-        StopSending = False
+        Dim Done As Boolean = False
         Dim Repeats As Integer = 1
         Dim i As Integer
         Dim Q As Queue = New Queue
@@ -1192,12 +1192,12 @@ Public Class MotorController
 
             If RepeatTimes > 0 Then
                 If Repeats = RepeatTimes Then
-                    StopSending = True
+                    Done = True
                 End If
                 Repeats += 1
             End If
 
-        Loop Until StopSending
+        Loop Until Done Or StopSending
     End Sub
 
     Private Sub LoadTempQueue()
@@ -1205,6 +1205,7 @@ Public Class MotorController
         Dim Q As Queue = New Queue
         Dim cmd As Command
 
+        StopSending = False
         For i = 0 To cmdQArrayList.Count - 1
             Q = CType(cmdQArrayList(i), Queue)
             cmd = CType(Q.Peek, Command)

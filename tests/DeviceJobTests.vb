@@ -266,6 +266,13 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub ARepeatOverAnEarlierRepeatRunsItsOwnCount()
+        Dim statuses As List(Of String) = RunMacroJob(("SetTorque", "400"), ("mrepeat", "1"), ("SetTorque", "600"), ("mrepeat", "2"))
+        ' 400 400 600 once, then twice more, each pass with the earlier repeat in it.
+        Assert.Equal(Enumerable.Repeat({"SetTorque 400 sent.", "SetTorque 400 sent.", "SetTorque 600 sent."}, 3).SelectMany(Function(x) x).ToArray(), statuses.Where(Function(s) s.StartsWith("SetTorque")).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub TheDevelopmentUnitIsOfferedTheLicensedProducts()
         MainFormTests.NewApp("AllowVirtualDevelopmentFunctions_142R", "AllowVirtualDevelopmentFunctions_X13")
         Globals.dicCustomerLicense.Clear()
