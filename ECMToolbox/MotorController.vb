@@ -69,7 +69,8 @@ Public Class MotorController
     Private lastCFMPolled As Double = 0
     Private lastTorquePolled As Double = 0
     Private cmdQ As New Queue
-    Private tmpQ As New Queue
+    ' The LoadTempQueue worker thread fills it while ThreadMain takes from it, so it is synchronized.
+    Private tmpQ As Queue = Queue.Synchronized(New Queue)
     Private cmdQArrayList As New ArrayList
     Dim StopLoading As Boolean = False
     Dim delay As Double = 0
