@@ -348,6 +348,8 @@ Public Class MotorController
             End If
         Loop
 
+        ' An endless repeat stops adding segments once nothing is left to send them.
+        StopSending = True
         FinalizeCommManagerAndEffLookup()
 
         tState = ThreadStateOptions.Complete
@@ -1169,7 +1171,8 @@ Public Class MotorController
     ''' Replays segments 0 to RepeatPosition-1 RepeatTimes more times after their first pass.
     ''' For example, segments [A B] and [mrepeat 2] put [A B] into TempQueue three times in all:
     ''' once from the outer pass and twice from here. A RepeatTimes of 0 or less never ends the
-    ''' loop here, so it keeps adding copies until StopMotor sets StopSending.
+    ''' loop here, so it keeps adding copies, each once the segments still waiting are no more
+    ''' than one pass, until StopMotor or the end of ThreadMain sets StopSending.
     ''' </summary>
     Private Sub LoadTempQueue(ByVal RepeatTimes As Integer, ByVal RepeatPosition As Integer)
         Dim Done As Boolean = False
@@ -1179,6 +1182,10 @@ Public Class MotorController
         Dim cmd As Command
 
         Do
+            Do While RepeatTimes <= 0 And TempQueue.Count > RepeatPosition And Not StopSending
+                Threading.Thread.Sleep(tTimerInterval)
+            Loop
+            If StopSending Then Exit Do
             For i = 0 To (RepeatPosition - 1)
                 Q = CType(cmdQArrayList(i), Queue)
                 cmd = CType(Q.Peek, Command)

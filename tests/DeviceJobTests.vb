@@ -223,9 +223,10 @@ Public Class DeviceJobTests
 
     ''' <summary>
     ''' Runs a macro job as the editor's Send hands it to MotorController (each command 0.15 s after the one before), its
-    ''' commands taken from the shipped V2 and meta protocols; returns the statuses up to the stop after "All commands sent.".
+    ''' commands taken from the shipped V2 and meta protocols; returns the statuses up to the stop after "All commands sent.",
+    ''' or after the run's while, when one is given.
     ''' </summary>
-    Private Shared Function RunMacroJob(ByVal ParamArray commands() As (Name As String, Value As String)) As List(Of String)
+    Private Shared Function RunMacroJob(ByVal commands() As (Name As String, Value As String), Optional ByVal running As Action(Of MotorController) = Nothing) As List(Of String)
         MacroFormTests.InstallProtocols()
         ECM_Toolbox.My.MySettings.Default.MACRO_DATA_FILE_PATH = ECM_Objects.Globals.InitFolder("GroupsAndMacros")
         MainFormTests.NewApp()
@@ -250,7 +251,7 @@ Public Class DeviceJobTests
         mc.JobQueue = job
         mc.IsRunning = True
         mc.StartThread()
-        done.WaitOne(20000)
+        If running Is Nothing Then done.WaitOne(20000) Else running(mc)
         done.Reset()
         mc.StopMotor = True
         done.WaitOne(20000)
@@ -261,15 +262,28 @@ Public Class DeviceJobTests
 
     <Fact>
     Public Sub AMacroRepeatedOnceSendsItsCommandsTwice()
-        Dim statuses As List(Of String) = RunMacroJob(("SetTorque", "400"), ("mrepeat", "1"), ("SetTorque", "600"))
+        Dim statuses As List(Of String) = RunMacroJob({("SetTorque", "400"), ("mrepeat", "1"), ("SetTorque", "600")})
         Assert.Equal({"SetTorque 400 sent.", "SetTorque 400 sent.", "SetTorque 600 sent."}, statuses.Where(Function(s) s.StartsWith("SetTorque")).ToArray())
     End Sub
 
     <Fact>
     Public Sub ARepeatOverAnEarlierRepeatRunsItsOwnCount()
-        Dim statuses As List(Of String) = RunMacroJob(("SetTorque", "400"), ("mrepeat", "1"), ("SetTorque", "600"), ("mrepeat", "2"))
+        Dim statuses As List(Of String) = RunMacroJob({("SetTorque", "400"), ("mrepeat", "1"), ("SetTorque", "600"), ("mrepeat", "2")})
         ' 400 400 600 once, then twice more, each pass with the earlier repeat in it.
         Assert.Equal(Enumerable.Repeat({"SetTorque 400 sent.", "SetTorque 400 sent.", "SetTorque 600 sent."}, 3).SelectMany(Function(x) x).ToArray(), statuses.Where(Function(s) s.StartsWith("SetTorque")).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AnEndlessRepeatQueuesOnlyItsNextPassWhileItRuns()
+        Dim waiting As Integer
+        Dim statuses As List(Of String) = RunMacroJob({("SetTorque", "400"), ("mrepeat", "0")},
+                                                      Sub(mc)
+                                                          Threading.Thread.Sleep(2000)
+                                                          waiting = CType(GetType(MotorController).GetField("tmpQ", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mc), Queue).Count
+                                                      End Sub)
+        ' Sent over and over until stopped, with no more than the next pass waiting in memory.
+        Assert.True(statuses.Where(Function(s) s.StartsWith("SetTorque")).Count() > 3)
+        Assert.InRange(waiting, 0, 2)
     End Sub
 
     <Fact>
