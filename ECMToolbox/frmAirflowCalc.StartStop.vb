@@ -48,7 +48,8 @@ Partial Public Class frmAirflowCalc
                     cmdStartStop.Enabled = False
                     ' A click while running only stops the motor and re-fires LeaveCell/EnterCell
                     ' so the grid reflects the stop. It returns before any detection. An exception
-                    ' on this path is swallowed, and the start sequence below then runs.
+                    ' on this path is shown and the button enabled again, so the stop can be tried
+                    ' again; the start sequence below does not run.
                     If MotorState = MotorStates.running Then
                         StopMotor()
                         grdECMData_LeaveCell(sender, e)
@@ -56,7 +57,9 @@ Partial Public Class frmAirflowCalc
                         Exit Sub
                     End If
                 Catch ex As Exception
-
+                    cmdStartStop.Enabled = True
+                    MessageBox.Show(ex.Message, "Communications or Motor Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
                 End Try
 
 
