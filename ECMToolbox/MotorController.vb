@@ -69,7 +69,8 @@ Public Class MotorController
     Private lastCFMPolled As Double = 0
     Private lastTorquePolled As Double = 0
     Private cmdQ As New Queue
-    Private tmpQ As New Queue
+    ' The LoadTempQueue worker thread fills it while ThreadMain takes from it, so it is synchronized.
+    Private tmpQ As Queue = Queue.Synchronized(New Queue)
     Private cmdQArrayList As New ArrayList
     Dim StopLoading As Boolean = False
     Dim delay As Double = 0
@@ -347,6 +348,8 @@ Public Class MotorController
             End If
         Loop
 
+        ' An endless repeat stops adding segments once nothing is left to send them.
+        StopSending = True
         FinalizeCommManagerAndEffLookup()
 
         tState = ThreadStateOptions.Complete
@@ -1167,17 +1170,22 @@ Public Class MotorController
     ''' <summary>
     ''' Replays segments 0 to RepeatPosition-1 RepeatTimes more times after their first pass.
     ''' For example, segments [A B] and [mrepeat 2] put [A B] into TempQueue three times in all:
-    ''' once from the outer pass and twice from here. A RepeatTimes of 0 or less never sets
-    ''' StopSending here, so the loop keeps adding copies until StopMotor sets StopSending.
+    ''' once from the outer pass and twice from here. A RepeatTimes of 0 or less never ends the
+    ''' loop here, so it keeps adding copies, each once the segments still waiting are no more
+    ''' than one pass, until StopMotor or the end of ThreadMain sets StopSending.
     ''' </summary>
     Private Sub LoadTempQueue(ByVal RepeatTimes As Integer, ByVal RepeatPosition As Integer)
-        StopSending = False
+        Dim Done As Boolean = False
         Dim Repeats As Integer = 1
         Dim i As Integer
         Dim Q As Queue = New Queue
         Dim cmd As Command
 
         Do
+            Do While RepeatTimes <= 0 And TempQueue.Count > RepeatPosition And Not StopSending
+                Threading.Thread.Sleep(tTimerInterval)
+            Loop
+            If StopSending Then Exit Do
             For i = 0 To (RepeatPosition - 1)
                 Q = CType(cmdQArrayList(i), Queue)
                 cmd = CType(Q.Peek, Command)
@@ -1192,12 +1200,12 @@ Public Class MotorController
 
             If RepeatTimes > 0 Then
                 If Repeats = RepeatTimes Then
-                    StopSending = True
+                    Done = True
                 End If
                 Repeats += 1
             End If
 
-        Loop Until StopSending
+        Loop Until Done Or StopSending
     End Sub
 
     Private Sub LoadTempQueue()
@@ -1205,6 +1213,7 @@ Public Class MotorController
         Dim Q As Queue = New Queue
         Dim cmd As Command
 
+        StopSending = False
         For i = 0 To cmdQArrayList.Count - 1
             Q = CType(cmdQArrayList(i), Queue)
             cmd = CType(Q.Peek, Command)
@@ -1217,11 +1226,13 @@ Public Class MotorController
     End Sub
 
     ''' <summary>
-    ''' Each call takes the next segment. "All commands sent." is reported only once, after a
-    ''' non-empty segment has been loaded.
+    ''' Each call takes the next segment once the current one has been sent. "All commands
+    ''' sent." is reported only once, after a non-empty segment has been loaded.
     ''' </summary>
     Private Sub LoadCmdQueue()
-        If TempQueue.Count > 0 Then
+        If CommandQueue.Count > 0 Then
+            ' Commands left after an mwaitforstop are still to be sent.
+        ElseIf TempQueue.Count > 0 Then
             CommandQueue = CType(TempQueue.Dequeue, Queue)
         ElseIf Not qIsEmpty And TempQueue.Count = 0 Then
             RaiseEvent OnStatus(Me, "All commands sent.")
