@@ -72,7 +72,7 @@ Partial Public Class LineGraph
 #End Region
 
     Private PrinterSettings As New System.Drawing.Printing.PrinterSettings
-    Private PageSettings As System.Drawing.Printing.PageSettings = PrinterSettings.DefaultPageSettings
+    Private PageSettings As System.Drawing.Printing.PageSettings
     Private _yAxisMaximum As Integer = 3000
 
 #End Region
@@ -479,11 +479,13 @@ Partial Public Class LineGraph
     Private Sub btnPrintSetup_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
         Dim dlg As New PageSetupDialog()
         dlg.PrinterSettings = Me.PrinterSettings
-        ' OK writes the page settings into Me.PageSettings itself; ShowDialog never returns True.
+        ' OK writes into the dialog's PageSettings, which starts as the printer's default when none is
+        ' kept yet, and Cancel leaves it untouched; ShowDialog never returns True.
         dlg.PageSettings = Me.PageSettings
         If dlg.ShowDialog() = True Then
             Me.PrinterSettings = dlg.PrinterSettings
         End If
+        Me.PageSettings = dlg.PageSettings
     End Sub
 
     Private Sub btnPrintPreview_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
