@@ -120,11 +120,11 @@ Partial Public Class frmAirflowCalc
                 'also check CCFM to make sure target airflow value is between 1 and MAXCFM
                 If Session.CurrentSessionStep.OperatingMode = SessionStep.OperatingModeOptions.CCFM Then
                     ' CCFM mode needs a numeric Max Airflow above 0. The row's target airflow must
-                    ' parse as a Short within 1 to Max Airflow inclusive. With Max Airflow 1200,
-                    ' targets of 0 or 1201 are rejected and 1 or 1200 pass.
+                    ' be a number within 1 to Max Airflow inclusive. With Max Airflow 1200,
+                    ' targets of 0 or 1201 are rejected and 1, 600.5 or 1200 pass.
                     If IsNumeric(txtMaxAirflow.Text) AndAlso CDbl(txtMaxAirflow.Text) > 0 Then
                         'Make sure airflow value is filled and between 1 and MAXCFM
-                        If Not grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM) Is Nothing AndAlso IsNumeric(grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM)) = True AndAlso Short.Parse(CType(grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM), String)) >= 1 AndAlso Short.Parse(CType(grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM), String)) <= Short.Parse(txtMaxAirflow.Text) Then
+                        If Not grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM) Is Nothing AndAlso IsNumeric(grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM)) = True AndAlso CDbl(grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM)) >= 1 AndAlso CDbl(grdECMData(grdECMData.Row, ColumnSessionGridCheck.TargetAirflowCCFM)) <= Short.Parse(txtMaxAirflow.Text) Then
 
                             ' Algorithm versions 2 and 3 use seven constants, A0 to A6, from
                             ' ActiveConstants2. Every other version uses four, A1 to A4, from

@@ -198,6 +198,25 @@ Public Class AirflowFormTests
             End Sub)
     End Sub
 
+    ''' <summary>A CCFM step whose target airflow is typed with a fraction starts the motor in airflow mode.</summary>
+    <Fact>
+    Public Sub AFractionalTargetAirflowStartsTheMotor()
+        WithDecStarMotor("Blower 16",
+            Sub(af, dev)
+                af.Session.CurrentSessionStep.OriginalPoints.Add(New ECM_Objects.ZALVOLOR.Airflow.Point With {.ObjectiveAirflow = 600})
+                af.Session.CurrentSessionStep.OperatingMode = ECM_Objects.ZALVOLOR.Airflow.SessionStep.OperatingModeOptions.CCFM
+                af.Session.CurrentSessionStep.MaxAirFlow = 1200
+                af.Session.CurrentSessionStep.OriginalConstants = New ECM_Objects.ZALVOLOR.Airflow.AirflowConstants With {.A1 = 1.2, .A2 = 0.3, .A3 = 0.0002, .A4 = 1}
+                Run(af, "UpdateUI")
+                Ctl(Of TextBox)(af, "txtMaxAirflow").Text = "1200"
+                Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(af, "grdECMData")(1, 5) = "600.5"
+                Assert.Empty(DeviceJobTests.Answering(Sub() Run(af, "cmdStartStop_Click", af, EventArgs.Empty)))
+                Assert.Equal("A"c, DeviceState(dev, "m_Mode"))
+                Assert.Equal(600, DeviceState(dev, "m_Airflow"))
+                Run(af, "StopMotor")
+            End Sub)
+    End Sub
+
     ''' <summary>Points as the torque step measures them: torque in percent, speed, and an airflow within 2 % of A1..A4 = 1.2, 0.3, 2E-4, 1.</summary>
     Private Shared Sub AddPoints(ByVal af As frmAirflowCalc)
         For t As Integer = 10 To 90 Step 10
