@@ -632,7 +632,8 @@ Partial Public Class Lab_Configuration
         End If
 
         ' Entry length is capped by size: 1 character for a byte, 2 for a word, 4 for a long word.
-        ' An empty entry stores Chr(0).
+        ' Each character fills its own byte from the offset on, the first in the high byte as the
+        ' hex column shows it. An empty entry stores Chr(0).
         Select Case CurrentMode
             Case Mode.ascval
                 Select Case psize
@@ -658,7 +659,9 @@ Partial Public Class Lab_Configuration
                         End If
                 End Select
                 If strValue.Length > 0 Then
-                    m_EE.AsciiValueAt(Convert.ToInt16(offset)) = strValue.Chars(0)
+                    For i As Integer = 0 To strValue.Length - 1
+                        m_EE.AsciiValueAt(Convert.ToInt16(offset + i)) = strValue.Chars(i)
+                    Next
                 Else
                     m_EE.AsciiValueAt(Convert.ToInt16(offset)) = Chr(0)
                 End If

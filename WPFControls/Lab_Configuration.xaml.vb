@@ -454,8 +454,11 @@ Public Class Lab_Configuration
                     End Select
 
                     If EditText.Length > 0 Then
-                        ' Only the first character is stored. Empty text stores Nothing.
-                        m_EE.AsciiValueAt(Convert.ToInt16(iOffset_Dec)) = EditText(0)
+                        ' Each character fills its own byte from the offset on, the first in the
+                        ' high byte as the hex column shows it. Empty text stores Nothing.
+                        For i As Integer = 0 To EditText.Length - 1
+                            m_EE.AsciiValueAt(Convert.ToInt16(iOffset_Dec + i)) = EditText(i)
+                        Next
                     Else
                         m_EE.AsciiValueAt(Convert.ToInt16(iOffset_Dec)) = Nothing
                     End If
