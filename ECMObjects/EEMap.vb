@@ -1,6 +1,8 @@
 ''' <summary>
 ''' The memory map of a product's user memory: every parameter with its offset and size in the image, one
-''' table row each (ID, Parameter, Offset_Dec, Parameter_Size B/W/L/A, GUI_Lab, Parameter_Description).
+''' table row each (ID, Parameter, Offset_Dec, Parameter_Size B/W/L/A, GUI_Lab, Parameter_Description). The Lab
+''' editors' columns (Parameter_Default and its _1_4, _1_2, _1_3, _3_4 horsepower variants, Units, External_Min_Value,
+''' External_Max_Value, Internal_Min_Value, Internal_Max_Value) are there too, null in every row as no map here holds them.
 ''' </summary>
 Partial Public Class EEMap
 
@@ -49,6 +51,10 @@ Partial Public Class EEMap
         m_Table.Columns.Add("Parameter_Size", GetType(String))
         m_Table.Columns.Add("GUI_Lab", GetType(String))
         m_Table.Columns.Add("Parameter_Description", GetType(String))
+        For Each name As String In {"Parameter_Default", "Parameter_Default_1_4", "Parameter_Default_1_2", "Parameter_Default_1_3", "Parameter_Default_3_4",
+                                    "Units", "External_Min_Value", "External_Max_Value", "Internal_Min_Value", "Internal_Max_Value"}
+            m_Table.Columns.Add(name, GetType(String))
+        Next
         m_Table.PrimaryKey = {m_Table.Columns("ID")}
         _MapType = Array.IndexOf(MapTypes, t.Name)
         Dim offset As Integer = 0

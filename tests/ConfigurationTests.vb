@@ -552,4 +552,23 @@ Public Class ConfigurationTests
             Assert.Equal(1, Find(Of ComboBox)(panel, "_auxOutCmb").SelectedIndex)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheLabEditorStoresBothCharactersTypedInAWordsAsciiCell()
+        Dim ee As New UserMemoryX13("")
+        Using f As New Form(), lab As New Lab_Configuration()
+            f.Controls.Add(lab)
+            f.Show()
+            Find(Of RadioButton)(lab, "rbAscii").Checked = True
+            lab.EE = ee
+            Dim grid = Find(Of C1.Win.C1FlexGrid.C1FlexGrid)(lab, "g1")
+            Dim view As DataGridView = grid
+            Dim r As Integer = Enumerable.Range(1, grid.Rows.Count - 1).Single(Function(i) CStr(grid(i, 1)) = "ControlPowerSource")
+            view.CurrentCell = view.Rows(r).Cells(4)
+            view.BeginEdit(True)
+            view.EditingControl.Text = "AB"
+            view.EndEdit()
+            Assert.Equal("4142", CStr(grid(r, 3)))
+        End Using
+    End Sub
 End Class
