@@ -693,7 +693,7 @@ Public Class MotorController
             tmpCmd = CType(CommandQueue.Peek, Command)
 
             ' commands are sent in sequence, each after the delay of the previous one.
-            Do Until stopMtr
+            Do Until stopMtr Or tIsClosing
                 If CommandIsDue() Then
                     tmpCmd = CType(CommandQueue.Dequeue, Command)
                     ' send the command

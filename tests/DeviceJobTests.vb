@@ -222,9 +222,9 @@ Public Class DeviceJobTests
     End Sub
 
     ''' <summary>
-    ''' Runs a macro job as the editor's Send hands it to MotorController (each command 0.15 s after the one before), its
-    ''' commands taken from the shipped V2 and meta protocols; returns the statuses up to the stop after "All commands sent.",
-    ''' or after the run's while, when one is given.
+    ''' Runs a macro job as the editor's Send hands it to MotorController (each command 0.15 s after the one before, an mdelay
+    ''' its seconds), its commands taken from the shipped V2 and meta protocols; returns the statuses up to the stop after
+    ''' "All commands sent.", or after the run's while, when one is given.
     ''' </summary>
     Private Shared Function RunMacroJob(ByVal commands() As (Name As String, Value As String), Optional ByVal running As Action(Of MotorController) = Nothing) As List(Of String)
         MacroFormTests.InstallProtocols()
@@ -235,7 +235,7 @@ Public Class DeviceJobTests
         For Each c In commands
             Dim cmd As ZALVOLOR.MacroObjects.Command = CType(protocols.Cast(Of ZALVOLOR.MacroObjects.Macro)().Where(Function(m) m.Name = "V2" OrElse m.Name = "meta").SelectMany(Function(m) m.Commands.Cast(Of ZALVOLOR.MacroObjects.Command)()).First(Function(x) x.Name = c.Name).Clone, ZALVOLOR.MacroObjects.Command)
             cmd.Arguments(0).Value = c.Value
-            cmd.DelayAfterSend = 0.15
+            cmd.DelayAfterSend = If(c.Name = "mdelay", CDbl(c.Value), 0.15)
             job.Enqueue(cmd)
         Next
         Dim statuses As New List(Of String)
@@ -254,7 +254,7 @@ Public Class DeviceJobTests
         If running Is Nothing Then done.WaitOne(20000) Else running(mc)
         done.Reset()
         mc.StopMotor = True
-        done.WaitOne(20000)
+        If mc.IsRunning Then done.WaitOne(20000)
         SyncLock statuses
             Return statuses.ToList()
         End SyncLock
@@ -284,6 +284,21 @@ Public Class DeviceJobTests
         ' Sent over and over until stopped, with no more than the next pass waiting in memory.
         Assert.True(statuses.Where(Function(s) s.StartsWith("SetTorque")).Count() > 3)
         Assert.InRange(waiting, 0, 2)
+    End Sub
+
+    <Fact>
+    Public Sub StoppingTheThreadDuringADelayEndsTheRunPromptly()
+        Dim took As TimeSpan
+        Dim statuses As List(Of String) = RunMacroJob({("SetTorque", "400"), ("mdelay", "60"), ("SetTorque", "600")},
+                                                      Sub(mc)
+                                                          Threading.Thread.Sleep(1500)
+                                                          Dim watch As Stopwatch = Stopwatch.StartNew()
+                                                          mc.StopThread()
+                                                          took = watch.Elapsed
+                                                      End Sub)
+        Assert.InRange(took.TotalSeconds, 0, 5)
+        Assert.Contains("SetTorque 400 sent.", statuses)
+        Assert.DoesNotContain("SetTorque 600 sent.", statuses)
     End Sub
 
     <Fact>
