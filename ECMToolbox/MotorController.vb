@@ -625,8 +625,7 @@ Public Class MotorController
                                 Case ProductTypes.ECMPWR
                                     lastTorquePolled = PercentFromValue(CInt(lastSpeedPolled))
                                     statusMsg = "Speed% is "
-                                Case ProductTypes.UV
-                                Case ProductTypes.Evap
+                                Case ProductTypes.UV, ProductTypes.Evap
                                     Select Case MotorVersion
                                         Case 1
                                             lastTorquePolled = .RequestTorqueV1

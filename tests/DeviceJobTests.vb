@@ -302,6 +302,22 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub AUVMotorPolledForTorqueReportsItsTorque()
+        ' A control revision polled one value at a time.
+        m_Device.PutWord(EcmDevice.Device.RevisionOffset, &H30)
+        m_Device.Motor(1, CByte(AscW("G"c)), {})
+        Dim statuses As List(Of String) = RunMacroJob({("SetTorque", "400")},
+                                                      Sub(mc)
+                                                          mc.MotorProductType = ECM_Objects.UserMemory.ProductTypes.UV
+                                                          mc.PollOrder = {"torque"}
+                                                          mc.ReportPollingStatusMessages = True
+                                                          mc.EnablePolling = True
+                                                          Threading.Thread.Sleep(2000)
+                                                      End Sub)
+        Assert.Contains("Torque is 40.0%", statuses)
+    End Sub
+
+    <Fact>
     Public Sub TheDevelopmentUnitIsOfferedTheLicensedProducts()
         MainFormTests.NewApp("AllowVirtualDevelopmentFunctions_142R", "AllowVirtualDevelopmentFunctions_X13")
         Globals.dicCustomerLicense.Clear()
