@@ -264,6 +264,7 @@ Public Class MotorController
 
         tIsRunning = False
         tIsClosing = True
+        StopSending = True
 
         ' wait for the thread to exit gracefully (fail safe this at 20 seconds).
         failSafe = CInt(GetTicks() + 20)
@@ -1171,7 +1172,7 @@ Public Class MotorController
     ''' For example, segments [A B] and [mrepeat 2] put [A B] into TempQueue three times in all:
     ''' once from the outer pass and twice from here. A RepeatTimes of 0 or less never ends the
     ''' loop here, so it keeps adding copies, each once the segments still waiting are no more
-    ''' than one pass, until StopMotor or the end of ThreadMain sets StopSending.
+    ''' than one pass, until StopMotor, StopThread or the end of ThreadMain sets StopSending.
     ''' </summary>
     Private Sub LoadTempQueue(ByVal RepeatTimes As Integer, ByVal RepeatPosition As Integer)
         Dim Done As Boolean = False
