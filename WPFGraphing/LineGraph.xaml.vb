@@ -522,8 +522,6 @@ Partial Public Class LineGraph
                     'get the fixed document and set it to
                     fdoc = xpsdoc.GetFixedDocumentSequence 'prepares the pages for printing
                     pv.Document = fdoc
-                    xpsdoc.Close()
-                    System.IO.File.Delete(fname)
                     spGraph.LayoutTransform = t
                     lblNotes.Content = Nothing
                     lblDate.Content = Nothing
@@ -537,6 +535,8 @@ Partial Public Class LineGraph
                     children.Clear()
                     spLegend.Visibility = Windows.Visibility.Hidden
                     pv.ShowDialog()
+                    xpsdoc.Close()
+                    System.IO.File.Delete(fname)
                 Case OutputType.Data
                     Dim str As String = LineData(",", legend.Lines)
                     fname = System.IO.Path.GetTempPath 'get the windows temp folder
@@ -551,9 +551,9 @@ Partial Public Class LineGraph
                     'get the fixed document and set it to
                     fdoc = xpsdoc.GetFixedDocumentSequence 'prepares the pages for printing
                     pv.Document = fdoc
+                    pv.ShowDialog()
                     xpsdoc.Close()
                     System.IO.File.Delete(fname)
-                    pv.ShowDialog()
             End Select
         End If
     End Sub
